@@ -1,3 +1,4 @@
+Imports GarlaRen.PMMain
 Imports TORTERIO
 Imports TORTERIO.BLL
 Imports TORTERIO.XMLStructure

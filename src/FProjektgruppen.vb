@@ -1,8 +1,9 @@
-Imports ISH
-Imports ISH.XMLStructure
+Imports GarlaRen.Dblayer
+Imports TORTERIO
+Imports TORTERIO.XMLStructure
 
 Public Class FProjektgruppen
-  Private m_ds As ISHDataSource
+  Private m_ds As TORTERIODataSource
   Private m_dt As New DataTable
   Private m_fmsNodes As New Dictionary(Of Integer, FmsNode)
   Private m_ParentNode As FmsNode
@@ -10,7 +11,7 @@ Public Class FProjektgruppen
   Private m_projektnr As Integer
   Private m_ParentNodeSuche As String
 
-  Public Sub New(ByVal ds As ISHDataSource, ByVal ProjektID As Integer)
+  Public Sub New(ByVal ds As TORTERIODataSource, ByVal ProjektID As Integer)
     InitializeComponent()
     m_ds = ds
     m_projektID = ProjektID
@@ -264,7 +265,7 @@ Public Class FProjektgruppen
       ' loaded from the database or dropped from trv1.
       For Each trNode As TreeNode In trvZuw.Nodes(0).Nodes
         Dim sql2 As String = "insert into T_BAUP_PROJEKTGRUPPEN_zuw(projektid,projektgruppenid,chuid,chdat) " & vbNewLine
-        sql2 = sql2 & "values (" & CInt(trNode.Tag) & "," & CInt(cmbProjektgruppen.SelectedValue) & "," & LROOESecurityProvider.CurrentUser.ID & ",getdate())"
+        sql2 = sql2 & "values (" & CInt(trNode.Tag) & "," & CInt(cmbProjektgruppen.SelectedValue) & "," & DRARALIOSecurityProvider.CurrentUser.ID & ",getdate())"
         m_ds.ExcecuteNonQuery(sql2)
       Next
       cmdSave.Enabled = False

@@ -1,9 +1,9 @@
-Imports ISH
-Imports ISH.XMLStructure
-Imports ISH.BLL
+Imports TORTERIO
+Imports TORTERIO.XMLStructure
+Imports TORTERIO.BLL
 
 Public Class FReport_Projektstamm
-    Private m_ds As ISHDataSource
+    Private m_ds As TORTERIODataSource
 
     Private m_Speicherort As String
     Private m_AuswertungProjekt As String
@@ -15,7 +15,7 @@ Public Class FReport_Projektstamm
     Private Const FilenameSpeichernProjekt = "Projektdaten.xlsx"
     Private Const FilenameSpeichernAuftrag = "Auftragsdaten.xlsx"
 
-    Public Sub New(ByVal ds As ISHDataSource)
+    Public Sub New(ByVal ds As TORTERIODataSource)
         InitializeComponent()
         m_ds = ds
 
@@ -54,7 +54,7 @@ Public Class FReport_Projektstamm
 
             End If
         Catch ex As Exception
-            ISH.LogHandler.ShowError(GetType(FReport_Projektstamm), "Fehler beim Starten der Finauswertung" & ex.Message, ex)
+            TORTERIO.LogHandler.ShowError(GetType(FReport_Projektstamm), "Fehler beim Starten der Finauswertung" & ex.Message, ex)
         End Try
     End Sub
 
@@ -83,7 +83,7 @@ Public Class FReport_Projektstamm
 
             End If
         Catch ex As Exception
-            ISH.LogHandler.ShowError(GetType(FReport_Projektstamm), "Fehler beim Starten der Finauswertung" & ex.Message, ex)
+            TORTERIO.LogHandler.ShowError(GetType(FReport_Projektstamm), "Fehler beim Starten der Finauswertung" & ex.Message, ex)
         End Try
     End Sub
 

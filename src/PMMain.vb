@@ -37,6 +37,7 @@ Public Class PMMain
         KnotenuebersichtNodeLevel0 = 30
         KnotenuebersichtNodeLevel1 = 31
         KnotenuebersichtNodeLevel2 = 32
+        KnotenuebersichtNodeLevel3 = 33
 
         Kosteneingabe = 40
         Projektzuweisung = 41

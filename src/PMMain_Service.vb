@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports ISH.XMLStructure
 Imports ISH.ISH2DEngine
-Imports ISH.PlugInLib
+Imports TORTERIO.PlugInLib
 
 ''' <summary>
 ''' Service plug-in whose only effect is registering ProjektSearchProvider. Every other IPlugIn
@@ -38,7 +38,7 @@ Public Class PMMain_Service
         If PlugInManager.Instance IsNot Nothing AndAlso ProjektSearchProvider.Instance Is Nothing Then
             ' The provider keeps this data source for its whole lifetime. Nothing here rebinds
             ' it if the active project changes later.
-            ProjektSearchProvider.Instance = New ProjektSearchProvider(ISH.XMLStructure.XMLProject.ActiveProject.DefaultDataSource)
+            ProjektSearchProvider.Instance = New ProjektSearchProvider(TORTERIO.XMLStructure.XMLProject.ActiveProject.DefaultDataSource)
             PlugInManager.Instance.SearchProviders.Add(ProjektSearchProvider.Instance.Id, ProjektSearchProvider.Instance)
         End If
     End Sub
@@ -100,7 +100,7 @@ Public Class PMMain_Service
     Sub PublishInformation(ByVal Receiver As String, ByVal Sender As String, ByVal Key As String, ByVal Data As Object) Implements ISH.PlugInLib.IPlugIn.PublishInformation
     End Sub
 
-    Sub SelectedGraphElementsChanged(ByVal Elements As ISH.ISHCollections.ISHHashArrayList) Implements ISH.PlugInLib.IPlugIn.SelectedGraphElementsChanged
+    Sub SelectedGraphElementsChanged(ByVal Elements As TORTERIOCollections.TORTERIOHashArrayList) Implements ISH.PlugInLib.IPlugIn.SelectedGraphElementsChanged
     End Sub
 
     Sub UpgradeElementProperties(ByVal BaseElement As ISH.ISH2DEngine.ISHGraphObjects.ISHGBase, ByVal Values As ISH.XMLStructure.ISHTypeDescriptor) Implements ISH.PlugInLib.IPlugIn.UpgradeElementProperties

@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 Imports ISH.Search
-Imports ISH.BLL
+Imports TORTERIO.BLL
 
 
 ''' <summary>
@@ -11,7 +11,7 @@ Public Class ProjektSearchProvider
     Inherits SearchProviderBase
 
     Private Shared m_Instance As ProjektSearchProvider
-    Private m_ds As ISH.XMLStructure.ISHDataSource
+    Private m_ds As TORTERIO.XMLStructure.TORTERIODataSource
 
     ''' <summary>
     ''' Set only by PMMain_Service.RegisterSearchProvider, and only while it is still Nothing. A
@@ -43,7 +43,7 @@ Public Class ProjektSearchProvider
 #End Region
 
 #Region "Constructor"
-    Public Sub New(ds As ISH.XMLStructure.ISHDataSource)
+    Public Sub New(ds As TORTERIO.XMLStructure.TORTERIODataSource)
         m_Id = Guid.NewGuid
         m_ds = ds
 
@@ -120,15 +120,15 @@ Public Class ProjektSearchProvider
             Dim result As New SearchResult
             Dim Where As String = ""
 
-            Dim SecPolicy As LROOESecurityPolicy
-            SecPolicy = LROOESecurityProvider.GetInheritedSecPolicy("Projektmanagement")
+            Dim SecPolicy As DRARALIOSecurityPolicy
+            SecPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicy("Projektmanagement")
 
             Where = GetSQLWhere(Parameter, True, Function(name, value) m_ds.GetNewParameter(name, value)).Item1
 
             If SecPolicy.GroupLevel = 600 Then
                 ' Keeps only rows whose cafm_betr contains the user's PNR followed by ";".
                 ' Single quotes are doubled so the PNR stays inside the SQL string literal.
-                Where = Where + " AND cafm_betr like '%" & Replace(LROOESecurityProvider.CurrentUser.PNR, "'", "''") & ";%' "
+                Where = Where + " AND cafm_betr like '%" & Replace(DRARALIOSecurityProvider.CurrentUser.PNR, "'", "''") & ";%' "
             End If
 
             Dim pnrsBauleiter As String = String.Empty
@@ -136,7 +136,7 @@ Public Class ProjektSearchProvider
             ' "1=2" is appended when no project IDs are found, so the query returns no rows
             ' instead of building an empty "IN ()" list.
             If SecPolicy.GroupLevel = 700 Then
-                Dim myselfColl As New List(Of String)({LROOESecurityProvider.CurrentUser.PNR})
+                Dim myselfColl As New List(Of String)({DRARALIOSecurityProvider.CurrentUser.PNR})
                 Dim projectIdsColl = PMMain.SelectProjectIdsFromBauleiterPNRs(m_ds, myselfColl)
                 If projectIdsColl.Count > 0 Then
                     pnrsBauleiter = "'" & Join(projectIdsColl.Select(Function(id) Replace(id, "'", "''")).ToArray(), "','") & "'"
@@ -149,7 +149,7 @@ Public Class ProjektSearchProvider
             If SecPolicy.GroupLevel = 900 Then
                 ' This is a two-step lookup: the user's PNR yields staff PNRs, and those yield
                 ' project IDs. If either step is empty, the result is empty.
-                Dim bauleiterPNRsColl = ISH.BLL.FMProjektLayer.GetBauleiterPNRsFromRefLtg(m_ds, LROOESecurityProvider.CurrentUser.PNR)
+                Dim bauleiterPNRsColl = TORTERIO.BLL.FMProjektLayer.GetBauleiterPNRsFromRefLtg(m_ds, DRARALIOSecurityProvider.CurrentUser.PNR)
                 If bauleiterPNRsColl.Count > 0 Then
                     Dim projectIdsColl = PMMain.SelectProjectIdsFromBauleiterPNRs(m_ds, bauleiterPNRsColl)
                     If projectIdsColl.Count > 0 Then
@@ -187,7 +187,7 @@ Public Class ProjektSearchProvider
                         Dim al As New ArrayList
                         For Each Row As DataRow In Table.Rows
                             Try
-                                If Not CType(LROOESecurityProvider.GetInheritedSecPolicyProjectDependend("Projektmanagement", Row.Item("RKV_KEY")), LROOESecurityPolicy).AllowRead Then
+                                If Not CType(DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend("Projektmanagement", Row.Item("RKV_KEY")), DRARALIOSecurityPolicy).AllowRead Then
                                     al.Add(Row)
                                 End If
                             Catch ex As Exception

@@ -1,7 +1,7 @@
 Public Class UserAuswahl
 
 
-    Dim m_ds As ISH.XMLStructure.ISHDataSource
+    Dim m_ds As TORTERIO.XMLStructure.TORTERIODataSource
 
     Dim m_dt As DataTable
 
@@ -10,7 +10,7 @@ Public Class UserAuswahl
     ''' </summary>
     Public m_UserID As Integer = -1
 
-    Public Sub New(ByVal ds As ISH.XMLStructure.ISHDataSource)
+    Public Sub New(ByVal ds As TORTERIO.XMLStructure.TORTERIODataSource)
         MyBase.New()
         InitializeComponent()
         m_ds = ds
@@ -23,11 +23,11 @@ Public Class UserAuswahl
 
     Private Sub LoadStruktur()
         Try
-            ISH.BLL.FMCommon.AddTextboxColumnToDG(dgUser, "colUserID", "UserID", "UserID", 10, 150, Windows.Forms.DataGridViewAutoSizeColumnsMode.None, True, False, "")
-            ISH.BLL.FMCommon.AddTextboxColumnToDG(dgUser, "colUser", "User", "Benutzer", 10, 150, Windows.Forms.DataGridViewAutoSizeColumnsMode.None, True, True)
+            TORTERIO.BLL.FMCommon.AddTextboxColumnToDG(dgUser, "colUserID", "UserID", "UserID", 10, 150, Windows.Forms.DataGridViewAutoSizeColumnsMode.None, True, False, "")
+            TORTERIO.BLL.FMCommon.AddTextboxColumnToDG(dgUser, "colUser", "User", "Benutzer", 10, 150, Windows.Forms.DataGridViewAutoSizeColumnsMode.None, True, True)
             dgUser.Columns("colUser").MinimumWidth = 80
-            ISH.BLL.FMCommon.AddTextboxColumnToDG(dgUser, "colName", "Name", "Name", 10, 50, Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill, True, True)
-            ISH.BLL.FMCommon.AddLinkColumnToDG(dgUser, "colAuswahl", "Auswahl", "auswahl", 80, Windows.Forms.DataGridViewAutoSizeColumnsMode.None, True, True)
+            TORTERIO.BLL.FMCommon.AddTextboxColumnToDG(dgUser, "colName", "Name", "Name", 10, 50, Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill, True, True)
+            TORTERIO.BLL.FMCommon.AddLinkColumnToDG(dgUser, "colAuswahl", "Auswahl", "auswahl", 80, Windows.Forms.DataGridViewAutoSizeColumnsMode.None, True, True)
 
 
         Catch ex As Exception
@@ -47,7 +47,7 @@ Public Class UserAuswahl
             dgUser.DataSource = m_dt
             FillList()
         Catch ex As Exception
-            ISH.LogHandler.LogError(GetType(UserAuswahl), "Fehler beim Laden der Tabelle", ex)
+            TORTERIO.LogHandler.LogError(GetType(UserAuswahl), "Fehler beim Laden der Tabelle", ex)
         End Try
     End Sub
 

@@ -1,11 +1,11 @@
-Imports ISH
-Imports ISH.BLL
-Imports ISH.XMLStructure
+Imports TORTERIO
+Imports TORTERIO.BLL
+Imports TORTERIO.XMLStructure
 
 Public Class ucKostenProjektZuw
-    Private m_ds As ISHDataSource
+    Private m_ds As TORTERIODataSource
 
-    Public Sub New(ByVal ds As ISHDataSource)
+    Public Sub New(ByVal ds As TORTERIODataSource)
         InitializeComponent()
         m_ds = ds
         dgVorlagen.AutoGenerateColumns = False
@@ -173,7 +173,7 @@ Public Class ucKostenProjektZuw
     End Function
 
     Private Sub cmdIpaSelect_Click(sender As Object, e As EventArgs) Handles cmdIpaSelect.Click
-        Dim frm As New ISH.BLL.Persons.PersonSelector(tbVerantwortlicher.Tag, 1, m_ds, ISH.BLL.Persons.PersonSelector.FormContent.iPA, ISH.BLL.Persons.PersonSelector.FormInitialState.Former, ISH.BLL.Persons.PersonSelector.ExternalActions.SearchOnly, Nothing)
+        Dim frm As New TORTERIO.BLL.Persons.PersonSelector(tbVerantwortlicher.Tag, 1, m_ds, TORTERIO.BLL.Persons.PersonSelector.FormContent.iPA, TORTERIO.BLL.Persons.PersonSelector.FormInitialState.Former, TORTERIO.BLL.Persons.PersonSelector.ExternalActions.SearchOnly, Nothing)
         frm.ShowSelector(Nothing)
         ' Tag and Text change together, and only when the selector returned a selection, so
         ' closing it without one keeps the previous person.

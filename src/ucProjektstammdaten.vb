@@ -1,4 +1,4 @@
-Imports PMRuntime.ClientInterface
+Imports TORTERIO.PM.Runtime.ClientInterface
 Imports TORTERIO
 Imports TORTERIO.XMLStructure
 Imports TORTERIO.BLL

@@ -63,6 +63,7 @@ Partial Public Class ucStammdaten
 
 #Region "Start"
     Private m_jahr As New List(Of Integer)
+    Private m_jahrAusgewaehlt As Integer
     Private m_isManuelleEingabe As Boolean = False 'Status ob manuelle Abschlagszahlungen (siehe Btn cmdQuittierungAufheben)
 
     ''' <summary>

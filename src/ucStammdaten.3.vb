@@ -1,6 +1,7 @@
-Imports ISH.PlugInLib
-Imports ISH.XMLStructure
-Imports ISH.RKVView.CommonUIControls.Tools
+Imports GarlaRen.PMMain
+Imports TORTERIO.PlugInLib
+Imports TORTERIO.XMLStructure
+Imports TORTERIO.RKVView.CommonUIControls.Tools
 Imports System.Windows.Forms
 
 Partial Public Class ucStammdaten

@@ -1,10 +1,10 @@
-Imports ISH.BLL
-Imports ISH.BLL.LROOE
-Imports ISH.PlugInLib
-Imports ISH.XMLStructure
+Imports TORTERIO.BLL
+Imports TORTERIO.BLL.DRARALIO
+Imports TORTERIO.PlugInLib
+Imports TORTERIO.XMLStructure
 Imports CaLiMain
-Imports ISH.Wpf
-Imports ISH.BLL.Persons
+Imports TORTERIO.Wpf
+Imports TORTERIO.BLL.Persons
 Imports Secure.Interface
 
 Partial Public Class ucStammdaten
@@ -218,20 +218,20 @@ Partial Public Class ucStammdaten
                     End If
                 ElseIf m_Mode = PMMain.ModeEnum.Dokumente Then
                     'Dokumente (Dokument hinzufügen)
-                    Dim sb As LROOESecurityPolicy = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend("Projektmanagement", m_rkvID)
-                    Dim AnlageSecurityPolicy As LROOESecurityPolicy = LROOESecurityProvider.GetInheritedSecPolicy("Projektmanagement")
+                    Dim sb As DRARALIOSecurityPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend("Projektmanagement", m_rkvID)
+                    Dim AnlageSecurityPolicy As DRARALIOSecurityPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicy("Projektmanagement")
 
                     Dim dr1 As DataRow = Dblayer.GetProjektNrGesamteNr(m_datasource, m_projektID)
                     ' The document key is rkvID, "-000-" and the project number. For example, "R1"
                     ' and "42" give "R1-000-42". Writing is allowed if either the
                     ' project-dependent or the inherited policy grants it.
-                    Dim newFDoc As New ISH.BLL.LROOE.FDoc(Me.m_datasource, Me.m_PluginManager, Me.m_CATID, 901, m_rkvID & "-000-" & dr1("projektnr"), sb.AllowWrite Or AnlageSecurityPolicy.AllowWrite)
+                    Dim newFDoc As New TORTERIO.BLL.DRARALIO.FDoc(Me.m_datasource, Me.m_PluginManager, Me.m_CATID, 901, m_rkvID & "-000-" & dr1("projektnr"), sb.AllowWrite Or AnlageSecurityPolicy.AllowWrite)
                     ' Each setting falls back to the given default when the property is not
                     ' configured.
-                    newFDoc.DocServerPath = ISH.PropertyService.Get(Of String)("RKVView.Documents.DocServerPath", "L:\RKVView_Dokumente")
-                    newFDoc.DocServerVerifyPath = ISH.PropertyService.Get(Of String)("RKVView.Documents.DocServerVerifyPath", "L:\RKVView_Dokumente\Verify")
-                    newFDoc.DocServerTimeOut = ISH.PropertyService.Get(Of Integer)("RKVView.Documents.Timeout", 120)
-                    newFDoc.DocServerUse = ISH.PropertyService.Get(Of Boolean)("RKVView.Documents.UseDocServer", True)
+                    newFDoc.DocServerPath = TORTERIO.PropertyService.Get(Of String)("RKVView.Documents.DocServerPath", "L:\RKVView_Dokumente")
+                    newFDoc.DocServerVerifyPath = TORTERIO.PropertyService.Get(Of String)("RKVView.Documents.DocServerVerifyPath", "L:\RKVView_Dokumente\Verify")
+                    newFDoc.DocServerTimeOut = TORTERIO.PropertyService.Get(Of Integer)("RKVView.Documents.Timeout", 120)
+                    newFDoc.DocServerUse = TORTERIO.PropertyService.Get(Of Boolean)("RKVView.Documents.UseDocServer", True)
 
                     newFDoc.ShowDialog()
                     ' A form shown with ShowDialog is not disposed when it closes, so it is
@@ -417,7 +417,6 @@ Partial Public Class ucStammdaten
     Private Sub cmdAddReferatsleiter_Click(sender As Object, e As EventArgs) Handles cmdAddReferatsleiter.Click
         Try
             ' Reloads the list even when the dialog was cancelled or nothing was chosen.
-            Dim knr As String = Dblayer.GetReferatsPNRbyAutoID(m_datasource, cbKostenLhUh.SelectedValue)
             Dim frmDlg As New PersonSelector(String.Empty, 1, m_datasource, PersonSelector.FormContent.Ma, PersonSelector.FormInitialState.IshWunschliste, PersonSelector.ExternalActions.Default, Nothing)
             If frmDlg.ShowSelector(Nothing) = System.Windows.Forms.DialogResult.OK Then
                 If frmDlg.PNRs <> String.Empty Then

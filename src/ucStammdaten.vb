@@ -1,4 +1,4 @@
-Imports ISH.PlugInLib
+Imports TORTERIO.PlugInLib
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class ucStammdaten
@@ -80,20 +80,20 @@ Partial Public Class ucStammdaten
     Public Shared DarfgewechseltWerden As Boolean = True
     Private m_Mode As PMMain.ModeEnum
 
-    Private m_datasource As ISH.XMLStructure.ISHDataSource
+    Private m_datasource As TORTERIO.XMLStructure.TORTERIODataSource
     Private m_dt As DataTable
     Private m_rkvID As String
     Private m_pnr As String
     Private m_pnr_Planbestand As String
 
-    Private m_SecPolicy As LROOESecurityPolicy
+    Private m_SecPolicy As DRARALIOSecurityPolicy
 
     ' Speichert den Zeitpunkt des letzten Tastatur-Anschlags 
     Private m_lastKeytime As Date?
 
     ' Neu-Berechnung nach dem Ende der Eingabe starten
 
-    Private m_PluginManager As ISH.PlugInLib.PlugInManager
+    Private m_PluginManager As TORTERIO.PlugInLib.PlugInManager
 
     Private m_projektID As Integer
     Private m_ProjektNr As String

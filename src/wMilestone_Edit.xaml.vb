@@ -1,6 +1,6 @@
 Option Infer On
-Imports ISH
-Imports ISH.XMLStructure
+Imports TORTERIO
+Imports TORTERIO.XMLStructure
 Imports System.Windows
 
 ''' <summary>
@@ -10,7 +10,7 @@ Imports System.Windows
 Public Class wMilestone_Edit
     Inherits Window
 
-    Private m_ds As ISHDataSource
+    Private m_ds As TORTERIODataSource
     Public Property NonModualDialogResult As Boolean?
     Private m_Milestone As DataRow
     Public Property Milestone() As DataRow
@@ -70,7 +70,7 @@ Public Class wMilestone_Edit
     ''' <summary>
     ''' The row may be Nothing for loading, but OK writes into it, so a row is needed to save.
     ''' </summary>
-    Public Sub New(ds As ISHDataSource, milestone As DataRow, isSubMileStone As Boolean)
+    Public Sub New(ds As TORTERIODataSource, milestone As DataRow, isSubMileStone As Boolean)
         ' This call is required by the designer.
         InitializeComponent()
         Me.m_ds = ds

@@ -522,7 +522,7 @@ Partial Class ucStammdaten
         'Panel3
         '
         Me.Panel3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TableLayoutPanel1.SetColumnSpan(Me.Panel3, 6)
+        Me.TableLayoutPanel1.SetColumnSpan(Me.Panel3, 4)
         Me.Panel3.Controls.Add(Me.cmdAufhebenBestand)
         Me.Panel3.Controls.Add(Me.llDokumente)
         Me.Panel3.Controls.Add(Me.cmdQuittierungAufheben)

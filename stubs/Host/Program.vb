@@ -10,7 +10,7 @@ Imports TORTERIO.XMLStructure
 Namespace Host
     Public Module Program
         Public Function Setting(key As String) As String
-            Return ConfigurationManager.AppSettings(key)
+            Return TORTERIO.HostSettings.Values(key)
         End Function
 
         ''' <summary>Everything the host does before it shows a plug-in; returns the plug-in manager.</summary>

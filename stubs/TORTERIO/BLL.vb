@@ -136,7 +136,7 @@ Namespace TORTERIO.BLL
         ''' <summary>The project row of a manually created project.</summary>
         Public Shared Sub InsertProjektData(ds As TORTERIODataSource, pnr As String, projektnr As String, liegenschaft As Object, bezeichnung As String, status As Integer, x14date As String)
             ds.ExcecuteNonQuery("insert into t_baup_projektdaten (projektnr, projektname, rkv_id, projektleiter, projektbeginn, manuelleanlage) values (@nr, @name, @rkv, @pnr, @beginn, true)",
-                ds.GetNewParameter("@nr", projektnr), ds.GetNewParameter("@name", bezeichnung), ds.GetNewParameter("@rkv", Convert.ToString(liegenschaft) & "000000"),
+                ds.GetNewParameter("@nr", projektnr), ds.GetNewParameter("@name", bezeichnung), ds.GetNewParameter("@rkv", Convert.ToString(liegenschaft)),
                 ds.GetNewParameter("@pnr", pnr & ";"), ds.GetNewParameter("@beginn", Left(x14date, 8)))
         End Sub
 

@@ -20,10 +20,15 @@ Namespace TORTERIO
         End Sub
     End Class
 
-    ''' <summary>The host's properties: the appSettings of the host program's configuration.</summary>
+    ''' <summary>The host's settings: the appSettings of the host program's configuration.</summary>
+    Public Class HostSettings
+        Public Shared ReadOnly Values As New Collections.Specialized.NameValueCollection(ConfigurationManager.AppSettings)
+    End Class
+
+    ''' <summary>The host's properties, from its settings.</summary>
     Public Class PropertyService
         Public Shared Function [Get](Of T)(key As String, defaultValue As T) As T
-            Dim v = ConfigurationManager.AppSettings(key)
+            Dim v = HostSettings.Values(key)
             If v Is Nothing Then Return defaultValue
             Return CType(Convert.ChangeType(v, GetType(T), CultureInfo.InvariantCulture), T)
         End Function

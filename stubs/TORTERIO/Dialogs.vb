@@ -202,7 +202,7 @@ Namespace TORTERIO.BLL.DRARALIO
     ''' </summary>
     Public Class DRARALIOSecurityProvider
         Private Shared Function Setting(key As String, def As String) As String
-            Return If(ConfigurationManager.AppSettings(key), def)
+            Return If(HostSettings.Values(key), def)
         End Function
 
         Public Shared ReadOnly Property CurrentUser As DRARALIOUser
@@ -220,7 +220,7 @@ Namespace TORTERIO.BLL.DRARALIO
 
         Public Shared Function GetInheritedSecPolicyProjectDependend(program As String, rkvKey As Object) As DRARALIOSecurityPolicy
             Dim pol = GetInheritedSecPolicy(program)
-            Dim keys = ConfigurationManager.AppSettings("Security." & program & ".Projects")
+            Dim keys = HostSettings.Values("Security." & program & ".Projects")
             If keys IsNot Nothing Then
                 Dim key = Convert.ToString(rkvKey)
                 Dim allowed = keys.Split(";"c).Any(Function(k) k.Trim() <> "" AndAlso key.StartsWith(k.Trim()))

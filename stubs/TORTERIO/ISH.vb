@@ -181,11 +181,11 @@ Namespace ISH.Search
         End Sub
 
         ''' <summary>
-        ''' The WHERE text for the parameters that carry a value ("$PNR$" stands for the current
+        ''' The conditions (after 1=1, so callers can append their own) for the parameters that carry a value ("$PNR$" stands for the current
         ''' user's PNR). The text holds the values as quoted literals, because callers pass only the text
         ''' on; the same values are also returned as parameters from the factory.
         ''' </summary>
-        Protected Function GetSQLWhere(parameters As List(Of ISearchParameter), withWhere As Boolean, factory As Func(Of String, Object, DbParameter)) As Tuple(Of String, List(Of DbParameter))
+        Protected Function GetSQLWhere(parameters As List(Of ISearchParameter), ignoreEmpty As Boolean, factory As Func(Of String, Object, DbParameter)) As Tuple(Of String, List(Of DbParameter))
             Dim conds As New List(Of String)
             Dim pars As New List(Of DbParameter)
             For Each p In parameters
@@ -209,9 +209,8 @@ Namespace ISH.Search
                     conds.Add(String.Format("{0} = {1}", expr, lit))
                 End If
             Next
-            Dim text = String.Join(" AND ", conds)
-            If withWhere Then text = If(text = "", " WHERE 1=1 ", " WHERE " & text)
-            Return Tuple.Create(text, pars)
+            conds.Insert(0, "1=1")
+            Return Tuple.Create(String.Join(" AND ", conds), pars)
         End Function
     End Class
 

@@ -1189,9 +1189,8 @@ Public Class PMMain
             ' while it is enumerated. A parent that becomes empty through this removal stays
             ' in the tree for this pass.
             For Each n As TreeNode In al
-                ' Remove detaches the node from whatever parent it has, so the root collection
-                ' also serves for nested nodes.
-                trv1.Nodes.Remove(n)
+                ' The node is detached from whatever parent it has.
+                n.Remove()
             Next
         Catch ex As Exception
             MsgBox("Fehler " & ex.Message, MsgBoxStyle.Exclamation)

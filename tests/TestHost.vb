@@ -1,0 +1,69 @@
+Imports TORTERIO
+Imports TORTERIO.XMLStructure
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the plug-in as the host program does, on the test database (created by tests/run from
+''' the same scripts as the start): every call resets the tables to the example data of
+''' stubs/sql/demo.sql, sets the user's level and opens PMMain in the host window.
+''' </summary>
+Public Module TestHost
+    Public Const Connection As String = "Host=localhost;Port=5432;Database=garlaren_test;Username=garlaren;Password=garlaren"
+    Private m_Started As Boolean
+
+    Public ReadOnly Property Ds As TORTERIODataSource
+        Get
+            Return XMLProject.ActiveProject.DefaultDataSource
+        End Get
+    End Property
+
+    Public Sub ResetData(level As Integer, Optional pnr As String = "0000001")
+        For Each policy In {"Projektmanagement", "Rechnungsverwaltung", "ProjektmanagementProjektStammdaten"}
+            HostSettings.Values("Security." & policy & ".Level") = level.ToString()
+            HostSettings.Values("Security." & policy & ".Read") = "True"
+            HostSettings.Values("Security." & policy & ".Write") = "True"
+        Next
+        HostSettings.Values("Security.User.ID") = "1"
+        HostSettings.Values("Security.User.PNR") = pnr
+        HostSettings.Values.Remove("Security.Projektmanagement.Projects")
+        If Not m_Started Then Host.Program.StartHost(Connection) : m_Started = True
+        Dim tables = Ds.RunQuery("select tablename from pg_tables where schemaname='public'").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())
+        Ds.ExcecuteNonQuery("truncate " & String.Join(",", tables) & " restart identity")
+        Ds.ExcecuteNonQuery(IO.File.ReadAllText(IO.Path.Combine(RepoRoot, "stubs", "sql", "demo.sql")))
+    End Sub
+
+    Public ReadOnly Property RepoRoot As String
+        Get
+            Dim d = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            While Not IO.File.Exists(IO.Path.Combine(d.FullName, "README.md"))
+                d = d.Parent
+            End While
+            Return d.FullName
+        End Get
+    End Property
+
+    ''' <summary>PMMain in a shown host window, after its Load.</summary>
+    Public Function OpenPMMain(level As Integer, Optional pnr As String = "0000001") As GarlaRen.PMMain
+        ResetData(level, pnr)
+        Dim pm As New GarlaRen.PMMain()
+        Dim w As New Host.HostWindow(pm)
+        w.Show()
+        Application.DoEvents()
+        Return pm
+    End Function
+
+    Public Function Find(Of T As Control)(parent As Control, name As String) As T
+        Return DirectCast(parent.Controls.Find(name, True).Single(), T)
+    End Function
+
+    ''' <summary>The texts of the tree's nodes, depth first, indented by level.</summary>
+    Public Function TreeText(nodes As TreeNodeCollection) As List(Of String)
+        Dim res As New List(Of String)
+        For Each n As TreeNode In nodes
+            res.Add(New String(" "c, n.Level) & n.Text)
+            res.AddRange(TreeText(n.Nodes))
+        Next
+        Return res
+    End Function
+End Module

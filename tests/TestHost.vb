@@ -6,10 +6,10 @@ Imports TORTERIO.XMLStructure
 ''' <summary>
 ''' Starts the plug-in as the host program does, on the test database (created by tests/run from
 ''' the same scripts as the start): every call resets the tables to the example data of
-''' stubs/sql/demo.sql, sets the user's level and opens PMMain in the host window.
+''' stubs/sql/demo*.sql, sets the user's level and opens PMMain in the host window.
 ''' </summary>
 Public Module TestHost
-    Public Const Connection As String = "Host=localhost;Port=5432;Database=garlaren_test;Username=garlaren;Password=garlaren"
+    Public ReadOnly Connection As String = "Host=localhost;Port=5432;Username=garlaren;Password=garlaren;Database=" & If(Environment.GetEnvironmentVariable("GARLAREN_TEST_DB"), "garlaren_test")
     Private m_Started As Boolean
 
     Public ReadOnly Property Ds As TORTERIODataSource
@@ -30,7 +30,9 @@ Public Module TestHost
         If Not m_Started Then Host.Program.StartHost(Connection) : m_Started = True
         Dim tables = Ds.RunQuery("select tablename from pg_tables where schemaname='public'").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())
         Ds.ExcecuteNonQuery("truncate " & String.Join(",", tables) & " restart identity")
-        Ds.ExcecuteNonQuery(IO.File.ReadAllText(IO.Path.Combine(RepoRoot, "stubs", "sql", "demo.sql")))
+        For Each f In IO.Directory.GetFiles(IO.Path.Combine(RepoRoot, "stubs", "sql"), "demo*.sql").OrderBy(Function(x) x, StringComparer.Ordinal)
+            Ds.ExcecuteNonQuery(IO.File.ReadAllText(f))
+        Next
     End Sub
 
     Public ReadOnly Property RepoRoot As String

@@ -101,7 +101,7 @@ Namespace TORTERIO.BLL
         End Function
     End Class
 
-    Public Class FMProjektLayer
+    Partial Public Class FMProjektLayer
         ''' <summary>The PNRs of the site managers assigned to the department head with this PNR.</summary>
         Public Shared Function GetBauleiterPNRsFromRefLtg(ds As TORTERIODataSource, pnr As String) As List(Of String)
             Dim dt = ds.RunQuery("select z.bauleiterpnr from t_baup_referatszuweisungen z join t_baup_referatsleiter r on r.autoid=z.referatsleiterid where r.referatsleiterpnr=@pnr", ds.GetNewParameter("@pnr", pnr))
@@ -140,81 +140,6 @@ Namespace TORTERIO.BLL
                 ds.GetNewParameter("@pnr", pnr & ";"), ds.GetNewParameter("@beginn", Left(x14date, 8)))
         End Sub
 
-        Public Shared Function GetMileStonesProjektAssign(ds As TORTERIODataSource, projektId As Integer) As DataTable
-            Throw New NotImplementedException()
-        End Function
-
-        Public Shared Sub InsertUpdateMileStoneAssign(ds As TORTERIODataSource, data As DataTable, projektId As Integer)
-            Throw New NotImplementedException()
-        End Sub
-
-        Public Shared Function GetMileStones(ds As TORTERIODataSource, showDeleted As Boolean?) As DataTable
-            Throw New NotImplementedException()
-        End Function
-
-        Public Shared Function GetSubMileStones(ds As TORTERIODataSource, parentUid As Guid, showDeleted As Boolean?) As DataTable
-            Throw New NotImplementedException()
-        End Function
-
-        Public Shared Sub DeleteMileStone(ds As TORTERIODataSource, uid As Guid)
-            Throw New NotImplementedException()
-        End Sub
-
-        Public Shared Sub InsertUpdateMileStone(ds As TORTERIODataSource, row As DataRow)
-            Throw New NotImplementedException()
-        End Sub
-
-        Public Shared Function GetAllProjectGroups(ds As TORTERIODataSource, projektId As Integer) As DataTable
-            Throw New NotImplementedException()
-        End Function
-    End Class
-
-    Public Class FMProjektDigitaleBaustelle
-        Public Enum ProjektMgmtAssignTypes
-            User
-            Firmen
-            Ansp
-            FMSProject
-            Masken
-        End Enum
-
-        Public Shared Function GetProjektFirmen(ds As TORTERIODataSource, projektId As Integer, group As Guid) As DataTable
-            Throw New NotImplementedException()
-        End Function
-
-        Public Shared Function GetProjektUser(ds As TORTERIODataSource, projektId As Integer, group As Guid) As DataTable
-            Throw New NotImplementedException()
-        End Function
-
-        Public Shared Function GetProjektAnsprechpersonen(ds As TORTERIODataSource, projektId As Integer, group As Guid) As DataTable
-            Throw New NotImplementedException()
-        End Function
-
-        Public Shared Function GetProjektPlane(ds As TORTERIODataSource, projektId As Integer, group As Guid) As DataTable
-            Throw New NotImplementedException()
-        End Function
-
-        Public Shared Function GetMaskControls(ds As TORTERIODataSource, projektId As Integer, group As Guid?) As String
-            Throw New NotImplementedException()
-        End Function
-
-        Public Shared Sub SetOrUpdateAssignValue(ds As TORTERIODataSource, projektId As Integer, group As Guid?, assignType As ProjektMgmtAssignTypes, value As Object)
-            Throw New NotImplementedException()
-        End Sub
-
-        Public Shared Sub SetOrUpdateProjectGroup(ds As TORTERIODataSource, userId As Integer, projektId As Integer, group As Guid, name As String)
-            Throw New NotImplementedException()
-        End Sub
-    End Class
-
-    Public Class FMTerminLayer
-        Public Shared Sub HandleTerminEvent(ds As TORTERIODataSource, termin As PM.Parameters.Termin, userId As Integer)
-            Throw New NotImplementedException()
-        End Sub
-
-        Public Shared Sub SaveDates(ds As TORTERIODataSource, prog As String, area As String, autoid As Integer, zuIdText As String, datum As Date?)
-            Throw New NotImplementedException()
-        End Sub
     End Class
 
     ''' <summary>Writes one row: the added data columns, and for updates the where columns.</summary>
@@ -280,13 +205,6 @@ Namespace TORTERIO.BLL.PM.Parameters
     End Class
 End Namespace
 
-Namespace TORTERIO.PM.Runtime.ClientInterface
-    Public Class PMClient
-        Public Shared Sub AbortEvent(ds As TORTERIODataSource, prog As String, area As String, autoid As Integer)
-            Throw New NotImplementedException()
-        End Sub
-    End Class
-End Namespace
 
 Namespace TORTERIO.BLL.Common
     Public Class ObjectKeyProvider

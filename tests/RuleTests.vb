@@ -15,3 +15,15 @@ Public Class RuleTests
         End Using
     End Sub
 End Class
+
+''' <summary>The yyyyMMdd strings the project dates are stored as.</summary>
+Public Class DateStringTests
+    <Fact>
+    Public Sub DatesRoundTripAndTheEmptySentinelsGiveNoDate()
+        Assert.Equal("20240305", Dblayer.DateToString(New Date(2024, 3, 5)))
+        Assert.Equal(New Date(2024, 12, 31), Dblayer.StringToDate("20241231"))
+        For Each empty In {"", "NULL", "00000000"}
+            Assert.Equal(Date.MinValue, Dblayer.StringToDate(empty))
+        Next
+    End Sub
+End Class

@@ -5,7 +5,8 @@ insert into fmsproject (id, parentid, classid, name, namesort, rkv_key) values
  (2, 1, 31, 'Region Nord', '2', '000001'),
  (10, 2, 2, 'Rathaus Nord', '3', '100001'),
  (11, 2, 2, 'Schule Süd', '4', '100002'),
- (12, 2, 2, 'Bauhof West', '5', '100003');
+ (12, 2, 2, 'Bauhof West', '5', '100003'),
+ (13, 2, 2, 'Gesperrt', '6', '999999');
 insert into t_liegenschaft (liegid, sapnr, wirtschaftskoerper, adresse, objekttyp) values
  ('100001', 'S100001', 'Rathaus Nord', 'Hauptstraße 1', 'Verwaltung'),
  ('100002', 'S100002', 'Schule Süd', 'Schulweg 5', 'Schule'),
@@ -24,7 +25,8 @@ insert into ixuser (id, "user", name, status, pnr) values
 insert into t_baup_projektdaten (projektnr, projektname, rkv_id, projektbeginn, projektende, projektleiter, beteiligte, manuelleanlage) values
  ('1000001', 'Dachsanierung Rathaus', '100001', '20240115', '20241220', '0000007;', '0000006;', false),
  ('1000002', 'Fenster Rathaus', '100001', '20240301', '20240930', '0000006;', '', false),
- ('1000003', 'Turnhalle Schule', '100002', '20230501', '20250630', '0000007;', '', true);
+ ('1000003', 'Turnhalle Schule', '100002', '20230501', '20250630', '0000007;', '', true),
+ ('1000009', 'Gesperrtes Projekt', '999999', '20240101', '20241231', '0000001;', '', true);
 insert into t_baup_sap_projekte (projektdefinition, projektbezeichnung, gruppierung, veranw_pnr, veranw_bezeichnung, psp_element_identifikation, psp_bezeichnung, budget, schaetzkosten, auftragsstand, obligo, zu_vergeben, abg_sachkosten, abg_gesamt, jahr, systemstatus, vondate, beginn, ende) values
  ('LH.1000001', 'Dachsanierung Rathaus', 'G1', '00000071', 'Bauleiter, Berta', 'LH.1000001', 'Dachsanierung', 100000, 95000, 80000, 5000, 10000, 40000, 45000, 2024, 'FREI', '', '20240115', '20241220'),
  ('LH.1000001', 'Dachsanierung Rathaus', 'G1', '00000071', 'Bauleiter, Berta', 'LH.1000001.100', 'Dach', 60000, 55000, 50000, 2000, 5000, 30000, 32000, 2024, 'FREI', '', '20240115', '20241220'),

@@ -1,0 +1,119 @@
+Imports GarlaRen
+
+''' <summary>J4–J8: the project tree's overview, drag and drop, import, navigation by session value and opening files.</summary>
+Public Class TreeTests
+    ''' <summary>Raises a control's event as the control itself does (its protected On… method).</summary>
+    Private Shared Sub Raise(ctrl As Control, method As String, e As EventArgs)
+        ctrl.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctrl, {e})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Node(tree As TreeView, text As String) As TreeNode
+        Return All(tree.Nodes).First(Function(n) n.Text = text)
+    End Function
+
+    Private Shared Function All(nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        Return nodes.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(All(n.Nodes)))
+    End Function
+
+    Private Shared Function Grid(pm As PMMain) As DataGridView
+        Return Find(Of DataGridView)(Find(Of SplitContainer)(pm, "splMain").Panel2, "dgStamm")
+    End Function
+
+    Private Shared Function Shown(pm As PMMain) As Control
+        Return Find(Of SplitContainer)(pm, "splMain").Panel2.Controls(0)
+    End Function
+
+    <Fact>
+    Public Sub OverviewListsProjectsBelowNodeFiltersAndOpensProject()
+        Using New MessageBoxes()
+            Dim pm = OpenPMMain(100)
+            Dim tree = Find(Of TreeView)(pm, "trv1")
+            tree.SelectedNode = Node(tree, "Land")
+            Application.DoEvents()
+            Dim dg = Grid(pm)
+            Assert.Equal({"Dachsanierung Rathaus", "Fenster Rathaus"}, dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colProjektname").Value.ToString()).ToArray())
+            Assert.Equal({"100", "1"}, dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colStatusSortierung").Value.ToString()).ToArray())
+            Dim filter = Find(Of TextBox)(Shown(pm), "txtFilter")
+            filter.Text = "Fenster"
+            Application.DoEvents()
+            Assert.Equal(1, dg.Rows.Count)
+            Assert.Equal("Fenster", PMMain.pSuchparameter)
+            tree.SelectedNode = Node(tree, "Rathaus Nord")
+            Application.DoEvents()
+            dg = Grid(pm)
+            Assert.Equal("Fenster", Find(Of TextBox)(Shown(pm), "txtFilter").Text)
+            Find(Of TextBox)(Shown(pm), "txtFilter").Text = ""
+            Assert.Equal("", PMMain.pSuchparameter)
+            Raise(dg, "OnCellContentClick", New DataGridViewCellEventArgs(dg.Columns("colProjektname").Index, 1))
+            Assert.Equal("Fenster Rathaus", tree.SelectedNode.Text)
+            Assert.IsType(Of ucBaubeschreibung)(Shown(pm))
+        End Using
+    End Sub
+
+    ''' <summary>Drags a node of the unassigned list over the target node and drops it there, as the mouse does.</summary>
+    Private Shared Sub Drop(pm As PMMain, dragged As String, target As TreeNode)
+        Dim tree = Find(Of TreeView)(pm, "trv1")
+        Dim item = Node(Find(Of TreeView)(pm, "TreeNichtzugewieseneProjekte"), dragged)
+        target.EnsureVisible()
+        Application.DoEvents()
+        Dim p = tree.PointToScreen(New Drawing.Point(target.Bounds.X + 5, target.Bounds.Y + target.Bounds.Height \ 2))
+        For Each m In {"OnDragEnter", "OnDragOver", "OnDragDrop"}
+            Raise(tree, m, New DragEventArgs(New DataObject(item), 1, p.X, p.Y, DragDropEffects.Move, DragDropEffects.Move))
+        Next
+    End Sub
+
+    Private Shared Function ProjectCount() As Integer
+        Return CInt(Ds.RunQuery("select count(*) from t_baup_projektdaten").Rows(0)(0))
+    End Function
+
+    <Fact>
+    Public Sub DroppingUnassignedProjectOnPropertyAssignsAndSelectsIt()
+        Using New MessageBoxes()
+            Dim pm = OpenPMMain(100)
+            Dim tree = Find(Of TreeView)(pm, "trv1")
+            Node(tree, "Rathaus Nord").Expand()
+            Drop(pm, "Parkplatz Bauhof", Node(tree, "Rathaus Nord"))
+            Assert.Equal("100001", Ds.RunQuery("select rkv_id from t_baup_projektdaten where projektnr='2000001'").Rows(0)(0))
+            Assert.Equal("Parkplatz Bauhof", tree.SelectedNode.Text)
+            Assert.Equal("Rathaus Nord", tree.SelectedNode.Parent.Text)
+            Assert.Equal({"Heizung Schule"}, Find(Of TreeView)(pm, "TreeNichtzugewieseneProjekte").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("Rathaus Nord")>
+    <InlineData("Region Nord")>
+    <InlineData("Fenster Rathaus")>
+    Public Sub DropOnInvalidNodeChangesNothing(target As String)
+        Using New MessageBoxes()
+            Dim pm = OpenPMMain(100)
+            Dim tree = Find(Of TreeView)(pm, "trv1")
+            Node(tree, "Region Nord").Collapse(False)
+            Node(tree, "Region Nord").Expand()
+            Node(tree, "Schule Süd").Expand()
+            Drop(pm, "Parkplatz Bauhof", Node(tree, target))
+            Assert.Equal(3, ProjectCount())
+            Assert.Equal(2, Find(Of TreeView)(pm, "TreeNichtzugewieseneProjekte").Nodes.Count)
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData(100, True, True)>
+    <InlineData(100, False, False)>
+    <InlineData(500, True, False)>
+    Public Sub OnlyAdministratorWithWriteMayDrag(level As Integer, write As Boolean, allowed As Boolean)
+        Using New MessageBoxes()
+            ResetData(level)
+            TORTERIO.HostSettings.Values("Security.Projektmanagement.Write") = write.ToString()
+            Dim pm As New PMMain()
+            Dim w As New Host.HostWindow(pm)
+            w.Show()
+            Application.DoEvents()
+            Dim list = Find(Of TreeView)(pm, "TreeNichtzugewieseneProjekte")
+            Assert.Equal(allowed, list.Enabled)
+            ' A started drag would wait for the mouse; a refused one returns at once.
+            If Not allowed Then Raise(list, "OnItemDrag", New ItemDragEventArgs(MouseButtons.Left, list.Nodes(0)))
+        End Using
+    End Sub
+End Class

@@ -98,6 +98,73 @@ Public Class TreeTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ImportAssignsSapProjectsToPropertiesBySapNumber()
+        Using boxes As New MessageBoxes()
+            Dim pm = OpenPMMain(100)
+            Find(Of Button)(pm, "cmdImport").PerformClick()
+            Application.DoEvents()
+            Dim tree = Find(Of TreeView)(pm, "trv1")
+            Assert.Equal({"Heizung Schule", "Parkplatz Bauhof"}, Node(tree, "Bauhof West").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(t) t).ToArray())
+            Assert.Equal(0, Find(Of TreeView)(pm, "TreeNichtzugewieseneProjekte").Nodes.Count)
+            Assert.Equal({"Import erfolgreich. "}, boxes.Shown)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SessionValueOpensTheProjectAndAnUnknownNumberIsReported()
+        Using boxes As New MessageBoxes()
+            Dim pm = OpenPMMain(100)
+            Dim tree = Find(Of TreeView)(pm, "trv1")
+            TORTERIO.SessionService.SetValue("Projekt_ShowProjekt", "1000002")
+            Application.DoEvents()
+            Assert.Equal("Fenster Rathaus", tree.SelectedNode.Text)
+            Assert.IsType(Of ucBaubeschreibung)(Shown(pm))
+            TORTERIO.SessionService.SetValue("Projekt_ShowProjekt", "9999999")
+            Assert.Contains("Es konnte nicht zu dem gewünschten Element navigiert werden!" & vbCrLf & "Projekt konnte nicht gefunden werden!", boxes.Shown)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickingAPlanFileOrDrawingNodeStartsTheFile()
+        Dim root = IO.Path.Combine(IO.Path.GetTempPath(), "garlaren_plaene_" & Guid.NewGuid().ToString("N"))
+        Dim dir = IO.Path.Combine(root, "100001", "PLANARCHIV", "PROJEKTSPLAENE", "FMS1000001")
+        Dim marker = IO.Path.Combine(root, "gestartet.txt")
+        IO.Directory.CreateDirectory(dir)
+        ' The plan files are scripts, so starting them leaves a trace without a viewer.
+        For Each f In {"Grundriss.pdf", "Schnitt.dwf"}
+            IO.File.WriteAllText(IO.Path.Combine(dir, f), "#!/bin/sh" & vbLf & "basename ""$0"" >> '" & marker & "'" & vbLf)
+            Diagnostics.Process.Start("chmod", "+x " & IO.Path.Combine(dir, f)).WaitForExit()
+        Next
+        Dim oldRoot As String = Nothing
+        Try
+            Using New MessageBoxes()
+                Dim pm = OpenPMMain(100)
+                oldRoot = TORTERIO.PlugInLib.PlugInManager.Instance.PlansRoot
+                TORTERIO.PlugInLib.PlugInManager.Instance.PlansRoot = root
+                Dim tree = Find(Of TreeView)(pm, "trv1")
+                Dim plandaten = Node(tree, "Dachsanierung Rathaus").Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "Plandaten")
+                tree.SelectedNode = plandaten
+                Application.DoEvents()
+                Assert.Equal({"Grundriss.pdf", "Schnitt.dwf"}, plandaten.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(t) t).ToArray())
+                Dim drawing As New TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode(-1, -1, Nothing, "") With {.Text = "Ansicht.dwf"}
+                drawing.SetDWFFile(IO.Path.Combine(dir, "Schnitt.dwf"))
+                plandaten.Nodes.Add(drawing)
+                For Each n In {Node(tree, "Grundriss.pdf"), drawing}
+                    Raise(tree, "OnNodeMouseDoubleClick", New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 2, 0, 0))
+                Next
+                For i = 1 To 50
+                    If IO.File.Exists(marker) AndAlso IO.File.ReadAllLines(marker).Length = 2 Then Exit For
+                    Threading.Thread.Sleep(100)
+                Next
+                Assert.Equal({"Grundriss.pdf", "Schnitt.dwf"}, IO.File.ReadAllLines(marker).OrderBy(Function(t) t).ToArray())
+            End Using
+        Finally
+            TORTERIO.PlugInLib.PlugInManager.Instance.PlansRoot = oldRoot
+            IO.Directory.Delete(root, True)
+        End Try
+    End Sub
+
     <Theory>
     <InlineData(100, True, True)>
     <InlineData(100, False, False)>

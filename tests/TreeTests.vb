@@ -34,16 +34,16 @@ Public Class TreeTests
             Dim dg = Grid(pm)
             Assert.Equal({"Dachsanierung Rathaus", "Fenster Rathaus"}, dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colProjektname").Value.ToString()).ToArray())
             Assert.Equal({"100", "1"}, dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colStatusSortierung").Value.ToString()).ToArray())
-            Dim filter = Find(Of TextBox)(Shown(pm), "txtFilter")
-            filter.Text = "Fenster"
+            Find(Of TextBox)(Shown(pm), "txtFilter").Text = "Fenster"
             Application.DoEvents()
             Assert.Equal(1, dg.Rows.Count)
             Assert.Equal("Fenster", PMMain.pSuchparameter)
             tree.SelectedNode = Node(tree, "Rathaus Nord")
             Application.DoEvents()
             dg = Grid(pm)
-            Assert.Equal("Fenster", Find(Of TextBox)(Shown(pm), "txtFilter").Text)
-            Find(Of TextBox)(Shown(pm), "txtFilter").Text = ""
+            Dim filter = Find(Of TextBox)(Shown(pm), "txtFilter")
+            Assert.Equal("Fenster", filter.Text)
+            filter.Text = ""
             Assert.Equal("", PMMain.pSuchparameter)
             Raise(dg, "OnCellContentClick", New DataGridViewCellEventArgs(dg.Columns("colProjektname").Index, 1))
             Assert.Equal("Fenster Rathaus", tree.SelectedNode.Text)
@@ -63,9 +63,22 @@ Public Class TreeTests
         Next
     End Sub
 
-    Private Shared Function ProjectCount() As Integer
-        Return CInt(Ds.RunQuery("select count(*) from t_baup_projektdaten").Rows(0)(0))
-    End Function
+    <Fact>
+    Public Sub CheckingANodeSelectsTheProjectsBelowItForTheReports()
+        Using New MessageBoxes()
+            Dim pm = OpenPMMain(100)
+            Dim tree = Find(Of TreeView)(pm, "trv1")
+            Node(tree, "Region Nord").Checked = True
+            Application.DoEvents()
+            Assert.Equal({"1000001", "1000002", "1000003"}, PMMain.SelectedProjekts.OrderBy(Function(t) t).ToArray())
+            Node(tree, "Rathaus Nord").Checked = False
+            Application.DoEvents()
+            Assert.Equal({"1000003"}, PMMain.SelectedProjekts.ToArray())
+            Node(tree, "Region Nord").Checked = False
+            Application.DoEvents()
+            Assert.Empty(PMMain.SelectedProjekts)
+        End Using
+    End Sub
 
     <Fact>
     Public Sub DroppingUnassignedProjectOnPropertyAssignsAndSelectsIt()
@@ -93,8 +106,30 @@ Public Class TreeTests
             Node(tree, "Region Nord").Expand()
             Node(tree, "Schule Süd").Expand()
             Drop(pm, "Parkplatz Bauhof", Node(tree, target))
-            Assert.Equal(3, ProjectCount())
+            Assert.Equal(3L, Ds.RunQuery("select count(*) from t_baup_projektdaten").Rows(0)(0))
             Assert.Equal(2, Find(Of TreeView)(pm, "TreeNichtzugewieseneProjekte").Nodes.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PropertyOnLevelThreeShowsProjectDataAndTakesDrops()
+        Using New MessageBoxes()
+            ResetData(100)
+            Ds.ExcecuteNonQuery("insert into fmsproject values (3, 2, 31, 'Bezirk Ost', '6', '000002'), (13, 3, 2, 'Bauhof Ost', '7', '100004');" &
+                                "insert into t_baup_projektdaten (projektnr, projektname, rkv_id) values ('2000001', 'Parkplatz Bauhof', '100004')")
+            Dim pm As New PMMain()
+            Dim w As New Host.HostWindow(pm)
+            w.Show()
+            Application.DoEvents()
+            Dim tree = Find(Of TreeView)(pm, "trv1")
+            tree.SelectedNode = Node(tree, "Bauhof Ost")
+            Application.DoEvents()
+            Dim dg = Grid(pm)
+            Assert.Equal({"Parkplatz Bauhof"}, dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colName").Value.ToString()).ToArray())
+            Raise(dg, "OnCellContentClick", New DataGridViewCellEventArgs(dg.Columns("colName").Index, 0))
+            Assert.Equal("Parkplatz Bauhof", tree.SelectedNode.Text)
+            Drop(pm, "Heizung Schule", Node(tree, "Bauhof Ost"))
+            Assert.Equal("100004", Ds.RunQuery("select rkv_id from t_baup_projektdaten where projektnr='2000002'").Rows(0)(0))
         End Using
     End Sub
 
@@ -147,6 +182,7 @@ Public Class TreeTests
                 tree.SelectedNode = plandaten
                 Application.DoEvents()
                 Assert.Equal({"Grundriss.pdf", "Schnitt.dwf"}, plandaten.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(t) t).ToArray())
+                ' A drawing node as the tree makes it for DWF files (ReadSubFoldersProj with MakeFMSNode).
                 Dim drawing As New TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode(-1, -1, Nothing, "") With {.Text = "Ansicht.dwf"}
                 drawing.SetDWFFile(IO.Path.Combine(dir, "Schnitt.dwf"))
                 plandaten.Nodes.Add(drawing)

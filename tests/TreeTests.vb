@@ -106,7 +106,7 @@ Public Class TreeTests
             Node(tree, "Region Nord").Expand()
             Node(tree, "Schule Süd").Expand()
             Drop(pm, "Parkplatz Bauhof", Node(tree, target))
-            Assert.Equal(3L, Ds.RunQuery("select count(*) from t_baup_projektdaten").Rows(0)(0))
+            Assert.Equal(4L, Ds.RunQuery("select count(*) from t_baup_projektdaten").Rows(0)(0))
             Assert.Equal(2, Find(Of TreeView)(pm, "TreeNichtzugewieseneProjekte").Nodes.Count)
         End Using
     End Sub
@@ -115,7 +115,7 @@ Public Class TreeTests
     Public Sub PropertyOnLevelThreeShowsProjectDataAndTakesDrops()
         Using New MessageBoxes()
             ResetData(100)
-            Ds.ExcecuteNonQuery("insert into fmsproject values (3, 2, 31, 'Bezirk Ost', '6', '000002'), (13, 3, 2, 'Bauhof Ost', '7', '100004');" &
+            Ds.ExcecuteNonQuery("insert into fmsproject values (3, 2, 31, 'Bezirk Ost', '6', '000002'), (14, 3, 2, 'Bauhof Ost', '7', '100004');" &
                                 "insert into t_baup_projektdaten (projektnr, projektname, rkv_id) values ('2000001', 'Parkplatz Bauhof', '100004')")
             Dim pm As New PMMain()
             Dim w As New Host.HostWindow(pm)

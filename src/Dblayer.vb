@@ -1450,7 +1450,7 @@ Public Class Dblayer
 		Try
 			Dim sql As String = "select * from T_BAUP_VORLAGEN where Ebene1=@id1"
 			If EbeneID2 <> String.Empty Then
-				sql += "and Ebene2=@id2"
+				sql += " and Ebene2=@id2"
 			End If
 			Return ds.RunQuery(sql, ds.GetNewParameter("@id1", EbeneID1), ds.GetNewParameter("@id2", EbeneID2))
 		Catch ex As Exception

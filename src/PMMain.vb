@@ -242,6 +242,7 @@ Public Class PMMain
             ' The project-creation nodes depend on read access under the "Rechnungsverwaltung"
             ' policy, not on this plug-in's policy.
             If (m_SecPolicyRechnung.AllowRead = True) Then
+                AddNode(40, 1, 4, "Def. Kosteneingabe")
                 AddNode(41, 1, 4, "Projekt anlegen")
                 AddNode(42, 1, 4, "Projektvorlagen") 'Bug 809 Testphase 5
                 AddNode(43, 1, 4, "Projektstammdaten") 'Bug 809 Testphase 5

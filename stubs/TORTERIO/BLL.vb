@@ -117,7 +117,7 @@ Namespace TORTERIO.BLL
 
         ''' <summary>Writes the project evaluation (every project with its SAP totals) as a tab-separated file.</summary>
         Public Shared Sub ExcelReportAusgabe(ds As TORTERIODataSource, path As String)
-            Dim dt = ds.RunQuery("select p.projektnr, p.projektname, p.rkv_id, sum(s.budget) as budget, sum(s.abg_gesamt) as abg_gesamt from t_baup_projektdaten p left join t_baup_sap_projekte s on substring(s.projektdefinition,4,20)=p.projektnr group by p.projektnr, p.projektname, p.rkv_id order by p.projektnr")
+            Dim dt = ds.RunQuery("select p.projektnr, p.projektname, p.rkv_id, sum(s.budget) as budget, sum(s.abg_gesamt) as abg_gesamt from t_baup_projektdaten p left join t_baup_sap_projekte s on substring(s.projektdefinition,4,20)=p.projektnr and s.psp_element_identifikation=s.projektdefinition group by p.projektnr, p.projektname, p.rkv_id order by p.projektnr")
             Using w As New StreamWriter(path, False, Text.Encoding.UTF8)
                 w.WriteLine(String.Join(vbTab, dt.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName)))
                 For Each r As DataRow In dt.Rows
@@ -128,9 +128,9 @@ Namespace TORTERIO.BLL
 
         ''' <summary>One SAP row of a new project: definition (LH./UH. + number), PSP element, template text, year, responsible, grouping, description.</summary>
         Public Shared Sub InsertSAPProjektData(ds As TORTERIODataSource, projektdefinition As String, pspElement As String, pspBezeichnung As String, jahr As String, veranwPnr As String, gruppierung As String, bezeichnung As String)
-            ds.ExcecuteNonQuery("insert into t_baup_sap_projekte (projektdefinition, psp_element_identifikation, psp_bezeichnung, jahr, veranw_pnr, gruppierung, projektbezeichnung, systemstatus, beginn, ende, budget, schaetzkosten, auftragsstand, obligo, zu_vergeben, abg_sachkosten, abg_gesamt) values (@pdef, @psp, @pspbez, @jahr, @pnr, @grp, @bez, 'FREI', '00000000', '00000000', 0, 0, 0, 0, 0, 0, 0)",
+            ds.ExcecuteNonQuery("insert into t_baup_sap_projekte (projektdefinition, psp_element_identifikation, psp_bezeichnung, jahr, veranw_pnr, gruppierung, projektbezeichnung, veranw_bezeichnung, systemstatus, beginn, ende, budget, schaetzkosten, auftragsstand, obligo, zu_vergeben, abg_sachkosten, abg_gesamt) values (@pdef, @psp, @pspbez, @jahr, @pnr, @grp, @bez, (select rtrim(name) from t_fms_person where pnr=@pnr7), 'FREI', '00000000', '00000000', 0, 0, 0, 0, 0, 0, 0)",
                 ds.GetNewParameter("@pdef", projektdefinition), ds.GetNewParameter("@psp", pspElement), ds.GetNewParameter("@pspbez", pspBezeichnung), ds.GetNewParameter("@jahr", jahr),
-                ds.GetNewParameter("@pnr", veranwPnr), ds.GetNewParameter("@grp", gruppierung), ds.GetNewParameter("@bez", bezeichnung))
+                ds.GetNewParameter("@pnr", veranwPnr), ds.GetNewParameter("@pnr7", Left(veranwPnr, 7)), ds.GetNewParameter("@grp", gruppierung), ds.GetNewParameter("@bez", bezeichnung))
         End Sub
 
         ''' <summary>The project row of a manually created project.</summary>
@@ -142,7 +142,8 @@ Namespace TORTERIO.BLL
 
     End Class
 
-    ''' <summary>Writes one row: the added data columns, and for updates the where columns.</summary>
+    ''' <summary>Writes one row: the added data columns, and for updates the where columns. The data columns
+    ''' stay after an insert, so further columns and another insert write a fuller row.</summary>
     Public Class InsertUpateManager
         Private ReadOnly m_ds As TORTERIODataSource
         Private ReadOnly m_Table As String
@@ -170,9 +171,7 @@ Namespace TORTERIO.BLL
         Public Function PerformInsert() As Integer
             Dim pars = m_Data.Select(Function(kv, i) Par("d", i, kv.Value)).ToArray()
             Dim sql = String.Format("insert into {0} ({1}) values ({2})", m_Table, String.Join(",", m_Data.Select(Function(kv) kv.Key)), String.Join(",", pars.Select(Function(p) p.ParameterName)))
-            Dim n = m_ds.ExcecuteNonQuery(sql, pars)
-            m_Data.Clear()
-            Return n
+            Return m_ds.ExcecuteNonQuery(sql, pars)
         End Function
 
         Public Function PerformUpdate() As Integer

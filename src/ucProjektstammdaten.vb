@@ -529,12 +529,14 @@ Public Class ucProjektstammdaten
             ' that is not a positive number is cancelled only in the six sum columns. For example,
             ' "0" or "-5" in Auftragssumme is rejected with the "must be a number" message, while
             ' any text in Beschreibung is accepted.
-            If IsNumeric(e.FormattedValue) AndAlso e.FormattedValue > 0 Then
+            ' Mono passes the parsed value here, .NET the typed text; the cell's edited text is that text on both.
+            Dim wert As Object = dgStammdaten.Rows(e.RowIndex).Cells(e.ColumnIndex).EditedFormattedValue
+            If IsNumeric(wert) AndAlso wert > 0 Then
                 ' die Zelle ist in Ordnung, kein Cancel
             Else
                 If dgStammdaten.Columns(e.ColumnIndex).Name <> "colImgAnspr1" AndAlso dgStammdaten.Columns(e.ColumnIndex).Name <> "colImgAnspr2" _
                         AndAlso dgStammdaten.Columns(e.ColumnIndex).Name <> "colDelete" Then
-                    If e.FormattedValue <> String.Empty Then
+                    If wert <> String.Empty Then
 
                         If strPoolVerantwortlicherColumn = "colAuftragssumme" Then
                             e.Cancel = True

@@ -88,6 +88,9 @@ Public Class ProjectDataTests
                           "UH.3000001|UH.3000001.300.310|Mauerwerk|00000071|Bauleiter, Berta|G5|Neubau Garage|" & jahr, "UH.3000001|UH.3000001.400|Technik|00000071|Bauleiter, Berta|G5|Neubau Garage|" & jahr},
                          Rows("select projektdefinition, psp_element_identifikation, psp_bezeichnung, veranw_pnr, veranw_bezeichnung, gruppierung, projektbezeichnung, jahr from t_baup_sap_projekte where projektdefinition like '%.3000001' order by 2"))
             Assert.Equal({"Neubau Garage|100003|True"}, Rows("select projektname, rkv_id, manuelleanlage from t_baup_projektdaten where projektnr='3000001'"))
+            Dim pm = uc.FindForm().Controls.OfType(Of PMMain)().Single()
+            Find(Of Button)(pm, "cmdPoolUC").PerformClick()
+            Assert.Contains("   Neubau Garage", TreeText(Find(Of TreeView)(pm, "trv1").Nodes))
         End Using
     End Sub
 
@@ -127,6 +130,118 @@ Public Class ProjectDataTests
             Application.DoEvents()
             ClickCell(grid, "colDelete", 0)
             Assert.Equal("0", Ds.GetValue("select count(*) from t_baup_vorlagen where ebene1='400'"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProjektstammdatenSymbolsCompaniesContactsAmountsNewAndDeletedProjects()
+        Dim uc As ucProjektstammdaten, grid As DataGridView
+        Using mb As New MessageBoxes()
+            uc = OpenNode(Of ucProjektstammdaten)("Projektstammdaten")
+            grid = Find(Of DataGridView)(uc, "dgStammdaten")
+            Assert.Equal({"1000001", "1000002", "1000003", "1000009"}, Items(Find(Of ComboBox)(uc, "cmbProjektnr")))
+            Assert.Equal({"A01", "A02"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colSymbole").Value.ToString()).ToArray())
+            Assert.StartsWith("Berg, Bea, Lang, Lukas", grid.Rows(0).Cells("colAnsprechpartner").Value.ToString())
+            Assert.Equal("150.000,00", Find(Of TextBox)(uc, "tbSchaetzkosten").Text)
+            Find(Of TextBox)(uc, "tbSymbol").Text = "A03"
+            Find(Of Button)(uc, "cmdAdd").PerformClick()
+            Assert.Equal({"Speicherung erfolgreich"}, mb.Shown)
+            Dim vogel = CInt(Ds.GetValue("select autoid from t_firmenverwaltung where firma='Sanitär Vogel KG'"))
+            grid.Rows(2).Cells("colFirma1").Value = vogel
+            Choose("ansprechperson", "Vogel, Viktor")
+            ClickCell(grid, "colImgAnspr1", 2)
+            Assert.False(EditCell(grid, "colAuftragssumme", 2, "-5"))
+            Assert.Equal("Auftragssumme muss eine Zahl sein.", mb.Shown.Last())
+            grid.CancelEdit()
+            Assert.True(EditCell(grid, "colAuftragssumme", 2, "2500,5"))
+            Find(Of TextBox)(uc, "tbSchaetzkosten").Text = "160000"
+            Find(Of Button)(uc, "cmdSave").PerformClick()
+            Assert.Equal("Speichern erfolgreich", mb.Shown.Last())
+            Assert.Equal({"A03|" & vogel & "|" & Ds.GetValue("select autoid from t_firmenverwaltung_ansprechpartner where ansprechperson='Vogel, Viktor'") & ";|2500,50"},
+                         Rows("select symbol, firma, ansprechpartner, auftragssumme from t_baup_projektstammdaten where symbol='A03'"))
+            Assert.Equal("160000,00", Ds.GetValue("select schaetzkosten from t_baup_projektstammdaten_kosten where projektnr='1000001'"))
+            Find(Of Button)(uc, "cmdDelete").PerformClick()
+            Find(Of ComboBox)(uc, "cmbProjektnr").SelectedValue = "1000002"
+            Find(Of Button)(uc, "cmdDelete").PerformClick()
+            Assert.Equal({"Es sind noch Stammdaten vorhanden." & vbNewLine & "Keine Löschung möglich", "Dem Projekt sind noch Rechnungen zugewiesen" & vbNewLine & "Keine Löschung möglich"}, mb.Shown.Skip(3).ToArray())
+            WhenShown(Function(f) TypeOf f Is FProjektNew, Sub(f)
+                                                              For Each nr In {"", "1000001", "4000001"}
+                                                                  Find(Of TextBox)(f, "tbProjektnr").Text = nr
+                                                                  Find(Of Button)(f, "cmdAdd").PerformClick()
+                                                              Next
+                                                          End Sub)
+            Find(Of Button)(uc, "cmdProjekt").PerformClick()
+            Assert.Equal({"Projektnr. muss ausgefüllt sein", "Projektnummer bereits vorhanden." & vbCrLf & "Bitte geben Sie eine andere Projektnr. ein", "Projekt angelegt"}, mb.Shown.Skip(5).ToArray())
+            Assert.Equal("4000001", Find(Of ComboBox)(uc, "cmbProjektnr").SelectedValue)
+            Assert.Equal({"LH.4000001", "UH.4000001"}, Rows("select projektdefinition from t_baup_sap_projekte where projektdefinition like '%4000001' order by 1"))
+        End Using
+        Using New MessageBoxes(DialogResult.Yes)
+            Find(Of Button)(uc, "cmdDelete").PerformClick()
+            Assert.Equal("0", Ds.GetValue("select count(*) from t_baup_projektdaten where projektnr='4000001'"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProjektstammdatenExportsOrderListAndEvaluationToExcelAndShowsTheReport()
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "garlaren_i5_excel")
+        IO.Directory.CreateDirectory(dir)
+        For Each k In {"CreatePath", "CreatePathAuftrag"}
+            TORTERIO.HostSettings.Values("RKVView.Projektmanagement." & k) = dir & "/"
+        Next
+        TORTERIO.HostSettings.Values("RKVView.Projektmanagement.ProjektAuswertungFilename") = dir & "/Projektdaten.xlsx"
+        TORTERIO.HostSettings.Values("RKVView.Projektmanagement.ProjektAuftragFilename") = dir & "/Auftragsdaten.xlsx"
+        IO.File.WriteAllText(dir & "/Projektdaten.xlsx", "") : IO.File.WriteAllText(dir & "/Auftragsdaten.xlsx", "")
+        Dim cells As New List(Of String())
+        Dim report = ""
+        Using New MessageBoxes()
+            Dim pm = OpenPMMain(100)
+            WhenShown(Function(f) f.Controls.OfType(Of ucProjektstammdaten)().Any(),
+                Sub(f)
+                    Dim uc = f.Controls.OfType(Of ucProjektstammdaten)().Single()
+                    WhenShown(Function(r) TypeOf r Is FReport_Projektstamm,
+                        Sub(r)
+                            For Each b In {"cmdReportAuftrag", "cmdProjektauswertung"}
+                                Find(Of Button)(r, b).PerformClick()
+                                Dim x = Application.OpenForms.Cast(Of Form)().Last(Function(w) w.Name = "ExcelWindow")
+                                cells.AddRange(Find(Of DataGridView)(x, "dgCells").Rows.Cast(Of DataGridViewRow).Select(Function(row) row.Cells.Cast(Of DataGridViewCell).Select(Function(c) Convert.ToString(c.Value)).ToArray()))
+                                x.Close()
+                            Next
+                            Find(Of Button)(r, "cmdclose").PerformClick()
+                        End Sub)
+                    Find(Of Button)(uc, "cmdReportAlles").PerformClick()
+                    Find(Of Button)(uc, "cmdSchnelleUebersicht").PerformClick()
+                    Dim rep = Application.OpenForms.OfType(Of TORTERIO.BLL.DRARALIO.FReports)().Single()
+                    report = rep.ReportText
+                    rep.Close()
+                    Find(Of Button)(uc, "cmdClose").PerformClick()
+                End Sub)
+            Find(Of Button)(pm, "cmdProjektStammdaten").PerformClick()
+        End Using
+        Assert.Equal("Projektnr|Projektname|Bewilligte Summe|Auftragssumme|Auftragsumme 2|Symbol|Symbolbeschreibung|Rechnungsnummer|Rechnungstext|Firmenname|Nettobetrag", String.Join("|", cells(0)))
+        Assert.Equal("1000001|Dachsanierung Rathaus|13.000,00|12.000,00|500,00|A01|Gerüst|R-101|Gerüst Abschlag|Gerüstbau Lang GmbH|6.000,00", String.Join("|", cells(1)))
+        Assert.Equal("1000001|Dachsanierung Rathaus|8.000,00|8.000,00||A02|Sanitär||||", String.Join("|", cells(2)))
+        Assert.Equal("1000002|Fenster Rathaus||||||R-201|Sanitär Fenster|Sanitär Vogel KG|1.500,00", String.Join("|", cells(3)))
+        Assert.Equal({"1000003", "1000009", "projektnr"}, cells.Skip(4).Take(3).Select(Function(c) c(0)).ToArray())
+        Assert.Equal("1000001|Dachsanierung Rathaus|100001|120000,00|55000,00", String.Join("|", cells(7)))
+        Assert.Contains("Bericht: Projekt Stammdatenübersicht", report)
+    End Sub
+
+    <Fact>
+    Public Sub DefKosteneingabeShowsThePspElementsDescriptionsResponsibleAndGrouping()
+        Using New MessageBoxes()
+            Dim uc = OpenNode(Of ucKostenDef)("Def. Kosteneingabe")
+            Dim nr = Find(Of ComboBox)(uc, "cmbProjektnr"), id1 = Find(Of ComboBox)(uc, "cmbID1"), id2 = Find(Of ComboBox)(uc, "cmbID2")
+            Assert.Equal({"1000001", "1000002", "2000001", "2000002"}, Items(nr).OrderBy(Function(s) s).ToArray())
+            nr.SelectedValue = "2000001"
+            Assert.Equal("Parkplatz", Find(Of TextBox)(uc, "tbProjektbez").Text)
+            Assert.Equal({"300", "400"}, Items(id1).OrderBy(Function(s) s).ToArray())
+            id1.SelectedValue = "300"
+            Assert.Equal("Rohbau Parkplatz", Find(Of TextBox)(uc, "tbID1Bez").Text)
+            Assert.Equal({"310", "320"}, Items(id2).OrderBy(Function(s) s).ToArray())
+            For Each c In {"310|Pflaster|BAU|G3", "320|Randsteine|CAF|G4"}
+                id2.SelectedValue = c.Split("|"c)(0)
+                Assert.Equal(c, String.Join("|", id2.Text, Find(Of TextBox)(uc, "tbID2Bez").Text, Find(Of TextBox)(uc, "tbVerantwortlicher").Text, Find(Of TextBox)(uc, "tbGruppierung").Text))
+            Next
         End Using
     End Sub
 End Class

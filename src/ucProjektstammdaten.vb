@@ -590,6 +590,9 @@ Public Class ucProjektstammdaten
                     e.Value = FormatNumber(e.Value, 2)
                 End If
             ElseIf strColumn = "colAnsprechpartnerID" OrElse strColumn = "colAnsprechpartnerID2" Then
+            ElseIf TypeOf e.Value Is Integer AndAlso TypeOf dgStammdaten.Columns(e.ColumnIndex) Is DataGridViewComboBoxColumn Then
+                ' Mono shows a company cell's id; .NET shows the company's name, as here.
+                e.Value = CType(dgStammdaten.Columns(e.ColumnIndex), DataGridViewComboBoxColumn).DataSource.Select("firmenid=" & e.Value)(0)("firmenbezeichnung")
             End If
         Catch ex As Exception
             LogHandler.LogError(GetType(ucProjektstammdaten), "Fehler beim Zellen formatieren", ex)
@@ -759,6 +762,22 @@ Public Class ucProjektstammdaten
         End Try
     End Sub
 
+
+    ''' <summary>
+    ''' Mono parses a chosen company's name instead of taking its id, as .NET does: the id is written
+    ''' when the company is chosen.
+    ''' </summary>
+    Private Sub dgStammdaten_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles dgStammdaten.EditingControlShowing
+        Dim cb = TryCast(e.Control, ComboBox)
+        If cb Is Nothing Then Return
+        RemoveHandler cb.SelectionChangeCommitted, AddressOf FirmaGewaehlt
+        AddHandler cb.SelectionChangeCommitted, AddressOf FirmaGewaehlt
+    End Sub
+    Private Sub FirmaGewaehlt(sender As Object, e As EventArgs)
+        dgStammdaten.CurrentCell.Value = CType(sender, ComboBox).SelectedValue
+        BindingContext(m_dt).EndCurrentEdit()
+        dgStammdaten.CancelEdit()
+    End Sub
 
     ''' <summary>
     ''' Cancelling suppresses the default DataGridView error dialog. An example is a stored company

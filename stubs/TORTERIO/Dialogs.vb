@@ -54,6 +54,13 @@ Namespace TORTERIO.BLL
 
         Public Sub New(ds As TORTERIODataSource, firmaId As Integer, ids As String)
             m_Chooser = New HostChooser("Ansprechpartner auswählen", ds.RunQuery("select autoid, ansprechperson, funktion, email, telefon from t_firmenverwaltung_ansprechpartner where firmenid=@id order by ansprechperson", ds.GetNewParameter("@id", firmaId)), True)
+            ' The given contacts (ids "12;15;") start selected and stay the answer when the dialog is cancelled.
+            p_AnsprechpartnerIDs = If(ids, "")
+            AddHandler m_Chooser.Shown, Sub()
+                                            For Each r As DataGridViewRow In m_Chooser.Grid.Rows
+                                                r.Selected = (";" & p_AnsprechpartnerIDs).Contains(";" & DirectCast(r.DataBoundItem, DataRowView)("autoid").ToString() & ";")
+                                            Next
+                                        End Sub
         End Sub
 
         Public Shadows Function ShowDialog() As DialogResult

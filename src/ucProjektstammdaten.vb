@@ -529,12 +529,14 @@ Public Class ucProjektstammdaten
             ' that is not a positive number is cancelled only in the six sum columns. For example,
             ' "0" or "-5" in Auftragssumme is rejected with the "must be a number" message, while
             ' any text in Beschreibung is accepted.
-            If IsNumeric(e.FormattedValue) AndAlso e.FormattedValue > 0 Then
+            ' Mono passes the parsed value here, .NET the typed text; the cell's edited text is that text on both.
+            Dim wert As Object = dgStammdaten.Rows(e.RowIndex).Cells(e.ColumnIndex).EditedFormattedValue
+            If IsNumeric(wert) AndAlso wert > 0 Then
                 ' die Zelle ist in Ordnung, kein Cancel
             Else
                 If dgStammdaten.Columns(e.ColumnIndex).Name <> "colImgAnspr1" AndAlso dgStammdaten.Columns(e.ColumnIndex).Name <> "colImgAnspr2" _
                         AndAlso dgStammdaten.Columns(e.ColumnIndex).Name <> "colDelete" Then
-                    If e.FormattedValue <> String.Empty Then
+                    If wert <> String.Empty Then
 
                         If strPoolVerantwortlicherColumn = "colAuftragssumme" Then
                             e.Cancel = True
@@ -588,6 +590,9 @@ Public Class ucProjektstammdaten
                     e.Value = FormatNumber(e.Value, 2)
                 End If
             ElseIf strColumn = "colAnsprechpartnerID" OrElse strColumn = "colAnsprechpartnerID2" Then
+            ElseIf TypeOf e.Value Is Integer AndAlso TypeOf dgStammdaten.Columns(e.ColumnIndex) Is DataGridViewComboBoxColumn Then
+                ' Mono shows a company cell's id; .NET shows the company's name, as here.
+                e.Value = CType(dgStammdaten.Columns(e.ColumnIndex), DataGridViewComboBoxColumn).DataSource.Select("firmenid=" & e.Value)(0)("firmenbezeichnung")
             End If
         Catch ex As Exception
             LogHandler.LogError(GetType(ucProjektstammdaten), "Fehler beim Zellen formatieren", ex)
@@ -757,6 +762,22 @@ Public Class ucProjektstammdaten
         End Try
     End Sub
 
+
+    ''' <summary>
+    ''' Mono parses a chosen company's name instead of taking its id, as .NET does: the id is written
+    ''' when the company is chosen.
+    ''' </summary>
+    Private Sub dgStammdaten_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles dgStammdaten.EditingControlShowing
+        Dim cb = TryCast(e.Control, ComboBox)
+        If cb Is Nothing Then Return
+        RemoveHandler cb.SelectionChangeCommitted, AddressOf FirmaGewaehlt
+        AddHandler cb.SelectionChangeCommitted, AddressOf FirmaGewaehlt
+    End Sub
+    Private Sub FirmaGewaehlt(sender As Object, e As EventArgs)
+        dgStammdaten.CurrentCell.Value = CType(sender, ComboBox).SelectedValue
+        BindingContext(m_dt).EndCurrentEdit()
+        dgStammdaten.CancelEdit()
+    End Sub
 
     ''' <summary>
     ''' Cancelling suppresses the default DataGridView error dialog. An example is a stored company

@@ -303,15 +303,15 @@ Friend Class FReport_Projekt
                     Next
                     ' The category ids are integers from m_ListKatAutoID and are joined without
                     ' quotes.
-                    sql = "select projektid from T_BAUP_KategorieProjekt where LookupID in (" & katIds.ToString().TrimEnd(","c) & ")"
-                    sql = sql & " and ProjektId in (select AutoID from T_BAUP_PROJEKTDATEN  where Projektnr in (" & projektDefinitionen & "))"
+                    sql = "select Projektnr from T_BAUP_PROJEKTDATEN where AutoID in (select projektid from T_BAUP_KategorieProjekt where LookupID in (" & katIds.ToString().TrimEnd(","c) & "))"
+                    sql = sql & " and Projektnr in (" & projektDefinitionen & ")"
                     Dim dtKategorieProjekte As DataTable = m_datasource.RunQuery(sql)
                     For Each katRow As DataRow In dtKategorieProjekte.Rows
-                        projektIdListe &= katRow("projektid") & ","
+                        projektIdListe &= katRow("projektnr") & ","
                     Next
-                    ' From here on, projekte holds the projektid values returned by the category
-                    ' query, not project numbers. If no selected project carries one of the chosen
-                    ' categories, the list becomes one empty element and the check below fails.
+                    ' From here on, projekte holds the numbers of the selected projects that carry
+                    ' one of the chosen categories. If none does, the list becomes one empty
+                    ' element and the check below fails.
                     projekte = projektIdListe.ToString().TrimEnd(","c).Split(","c)
                 End If
                 For i As Integer = 0 To projekte.Length - 1

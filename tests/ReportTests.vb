@@ -1,0 +1,190 @@
+Imports GarlaRen
+Imports TORTERIO.BLL.DRARALIO
+
+''' <summary>J28 reports on the checked projects, J29 Offene Projekte.</summary>
+Public Class ReportTests
+    Private Shared Function Nodes(ns As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        Return ns.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(Nodes(n.Nodes)))
+    End Function
+
+    Private Shared Function OpenForm(name As String) As Form
+        Return Application.OpenForms.Cast(Of Form).Last(Function(f) f.Name = name)
+    End Function
+
+    ''' <summary>PMMain with the projects of these numbers checked in the tree, and its report window opened from the header.</summary>
+    Private Shared Function OpenReport(level As Integer, ParamArray nrs As String()) As Form
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            f.Close()
+        Next
+        Dim pm = OpenPMMain(level)
+        PMMain.SelectedProjekts.Clear()
+        For Each n In Nodes(Find(Of TreeView)(pm, "trv1").Nodes).OfType(Of ProjektNode).Where(Function(p) nrs.Contains(p.ProjektNr))
+            n.Checked = True
+        Next
+        Find(Of Button)(pm, "cmdReports").PerformClick()
+        Application.DoEvents()
+        Return OpenForm("FReport_Projekt")
+    End Function
+
+    ''' <summary>A click on a grid cell's content, as the mouse gives it.</summary>
+    Private Shared Sub Click(grid As DataGridView, row As Integer, col As String)
+        GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(grid.Columns(col).Index, row)})
+    End Sub
+
+    Private Shared Function ReportText() As String
+        Return Application.OpenForms.OfType(Of FReports).Last().ReportText
+    End Function
+
+    <Fact>
+    Public Sub ReportWindowFiltersCategoriesOpensReportsAndUnchecksTheTreeOnClose()
+        Using boxes As New MessageBoxes()
+            Dim rep = OpenReport(100, "1000001", "1000002")
+            Dim grid = Find(Of DataGridView)(rep, "dgKategorie")
+            Find(Of ComboBox)(rep, "cbKategorie").SelectedValue = 1
+            Find(Of ComboBox)(rep, "cbInhalte").SelectedValue = 2
+            Find(Of Button)(rep, "cmdAdd").PerformClick()
+            Find(Of Button)(rep, "cmdAdd").PerformClick()
+            Assert.Equal({"Eintrag bereits in der Auflistung"}, boxes.Shown)
+            Assert.Equal("Fassade", grid.Rows(0).Cells("ColInhalte").Value)
+            Find(Of Button)(rep, "cmdKostenreport").PerformClick()
+            Dim text = ReportText()
+            Assert.Contains("Bericht: Projektkostenreport", text)
+            Assert.Contains("@projects = 1000001,1000002", text)
+            Find(Of Button)(rep, "cmdBaukostenindex").PerformClick()
+            Assert.Contains("Bericht: Baukostenindex" & Environment.NewLine & "Gruppe: PRO" & Environment.NewLine & "Filter: Projekt" & Environment.NewLine & "Objekte: 000000-000-000" & Environment.NewLine & "@startyear = 2005" & Environment.NewLine & "@endyear = " & Now.Year, ReportText())
+            Click(grid, 0, "colDelete")
+            Assert.Equal(0, grid.Rows.Count)
+            Find(Of Button)(rep, "cmdClose").PerformClick()
+            Assert.Empty(PMMain.SelectedProjekts)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReportChecksOneProjectTechnicallyClosedCompleteAndInTheYears()
+        Using boxes As New MessageBoxes()
+            Dim rep = OpenReport(500, "1000001", "1000002")
+            Find(Of Button)(rep, "cmdKostenbericht").PerformClick()
+            Find(Of ComboBox)(rep, "cbKategorie").SelectedValue = 1
+            Find(Of Button)(rep, "cmdAdd").PerformClick()
+            Find(Of Button)(rep, "cmdBaukostenreporting").PerformClick()
+            rep = OpenReport(500, "1000001")
+            Find(Of Button)(rep, "cmdKostenbericht").PerformClick()
+            rep = OpenReport(500, "1000002")
+            Find(Of Button)(rep, "cmdBaukostenreporting").PerformClick()
+            Find(Of Button)(rep, "cmdKostenbericht").PerformClick()
+            Assert.Contains("@projects = 1000002", ReportText())
+            Assert.Equal({"Bitte nur ein Projekt auswählen. ", "Ein Projekt wurde noch nicht technisch abgeschlossen bzw. haben Sie keine entsprechende Berechtigung.",
+                          "Technisch noch nicht abgeschlossen. ", "Bezugsgrößen oder Baubeschreibung wurden noch nicht abgeschlossen."}, boxes.Shown)
+            rep = OpenReport(100, "1000001")
+            Find(Of CheckBox)(rep, "chkJahre").Checked = True
+            Find(Of NumericUpDown)(rep, "tbendjahr").Value = 2010
+            Find(Of Button)(rep, "cmdBaukostenreporting").PerformClick()
+            Assert.Equal("Es befindet sich kein Projekt in diesem Zeitraum.", boxes.Shown.Last())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpenDataExportWritesOneRowPerProjectWithNames()
+        Using boxes As New MessageBoxes()
+            Dim rep = OpenReport(100)
+            Ds.ExcecuteNonQuery("update t_baup_sap_projekte set veranw_pnr='71' where projektdefinition='LH.1000002'")
+            Find(Of Button)(rep, "cmdOffenDaten").PerformClick()
+            Dim cells = DirectCast(Find(Of DataGridView)(OpenForm("ExcelWindow"), "dgCells").DataSource, DataTable)
+            Assert.Equal({"Report erfolgreich. "}, boxes.Shown)
+            Assert.Equal({"1000001;Dachsanierung Rathaus;Nein;Nein;Nein;Nein;;Betreuer, Carl", "1000002;Fenster Rathaus;Nein;Nein;Ja;Nein;Bauleiter, Berta;Betreuer, Carl"},
+                         cells.Rows.Cast(Of DataRow).Skip(1).Select(Function(r) String.Join(";", r.ItemArray)))
+            Assert.Equal("Bauprojektsleiter", cells.Rows(0)(6))
+        End Using
+    End Sub
+
+    ''' <summary>Opens Offene Projekte from PMMain at this level and runs act on the dialog while it is shown.</summary>
+    Private Shared Sub WithOffeneProjekte(level As Integer, act As Action(Of Form), Optional write As Boolean = True)
+        Dim pm = OpenPMMain(level)
+        TORTERIO.HostSettings.Values("Security.Projektmanagement.Write") = write.ToString()
+        Dim err As Exception = Nothing
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               Dim f = OpenForm("FOffeneProjekte")
+                               Try
+                                   act(f)
+                               Catch ex As Exception
+                                   err = ex
+                               End Try
+                               f.Close()
+                           End Sub
+        t.Start()
+        Find(Of Button)(pm, "cmdOffeneProjekte").PerformClick()
+        t.Dispose()
+        If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
+    End Sub
+
+    Private Shared Function Rows(grid As DataGridView) As String()
+        Return grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("colBeschreibung").Value)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub OffeneProjekteListsPerPropertyFiltersAddsAndDeletes()
+        Using boxes As New MessageBoxes(DialogResult.OK, DialogResult.Yes)
+            WithOffeneProjekte(100, Sub(f)
+                                        Dim grid = Find(Of DataGridView)(f, "dgZusatz")
+                                        Dim lieg = Find(Of ComboBox)(f, "cmbLiegenschaft")
+                                        Assert.Equal({"Alle Liegenschaften", "Bauhof West", "Rathaus Nord", "Schule Süd"}, lieg.Items.Cast(Of DataRowView).Select(Function(r) r("wirtschaftskoerper")))
+                                        Assert.Equal({"Dachrinne prüfen", "Heizung entlüften"}, Rows(grid))
+                                        Assert.Equal(2, DirectCast(DirectCast(grid.Columns("colZuweisen"), DataGridViewComboBoxColumn).DataSource, DataTable).Rows.Count)
+                                        lieg.SelectedValue = "100001"
+                                        Find(Of CheckBox)(f, "chkAlleAnzeigen").Checked = True
+                                        Assert.Equal({"Dachrinne prüfen", "Schloss tauschen"}, Rows(grid))
+                                        Find(Of TORTERIO.DataGridFilterBox)(f, "DataGridFilterBox1").SetFiltertext = "schloss"
+                                        Assert.Equal({"Schloss tauschen"}, Rows(grid))
+                                        Assert.Equal("1 / 2", Find(Of Label)(f, "lblFilterCount").Text)
+                                        Find(Of TORTERIO.DataGridFilterBox)(f, "DataGridFilterBox1").SetFiltertext = ""
+                                        Find(Of TextBox)(f, "tbBeschreibung").Text = "Fenster putzen"
+                                        Find(Of Button)(f, "cmdAdd").PerformClick()
+                                        Assert.Equal({"Dachrinne prüfen", "Schloss tauschen", "Fenster putzen"}, Rows(grid))
+                                        Click(grid, 1, "colDelete")
+                                        Assert.Equal({"Dachrinne prüfen", "Fenster putzen"}, Rows(grid))
+                                    End Sub)
+            Assert.Equal({"Speichern erfolgreich", "Wollen Sie den Eintrag wirklich löschen?", "Löschen erfolgreich"}, boxes.Shown)
+        End Using
+    End Sub
+
+    Private Shared Function Termine() As String()
+        Return Ds.RunQuery("select refid, to_char(datum,'YYYY-MM-DD'), status, text from t_termine order by refid").Rows.Cast(Of DataRow).Select(Function(r) String.Join(";", r.ItemArray)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub SavingSetsTheReminderOfOpenItemsAndAbortsItForFinishedOnes()
+        Using boxes As New MessageBoxes()
+            WithOffeneProjekte(100, Sub(f)
+                                        Dim grid = Find(Of DataGridView)(f, "dgZusatz")
+                                        ' Edited as the user does: cell by cell, leaving the edited row for another.
+                                        For Each c In {grid.Rows(0).Cells("colErledigtAm"), grid.Rows(1).Cells("colErinnerung")}
+                                            grid.CurrentCell = c
+                                            c.Value = If(c.RowIndex = 0, New Date(2024, 5, 2), New Date(2024, 6, 3))
+                                        Next
+                                        grid.CurrentCell = grid.Rows(0).Cells("colBeschreibung")
+                                        Find(Of Button)(f, "cmdSave").PerformClick()
+                                    End Sub)
+            Assert.Equal({"Update erfolgreich."}, boxes.Shown)
+            Assert.Equal({"1;2024-04-01;abgebrochen;Erinnerung an offenes Projekt Dachrinne prüfen", "2;2024-06-03;offen;Erinnerung an offenes Projekt Heizung entlüften"}, Termine())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddNeedsDescriptionAndPropertyAndDeleteNeedsWriteRight()
+        Using boxes As New MessageBoxes()
+            WithOffeneProjekte(600, Sub(f)
+                                        Find(Of TextBox)(f, "tbBeschreibung").Text = "Ohne Liegenschaft"
+                                        Find(Of Button)(f, "cmdAdd").PerformClick()
+                                        Find(Of TextBox)(f, "tbBeschreibung").Text = ""
+                                        Find(Of ComboBox)(f, "cmbLiegenschaft").SelectedValue = "100002"
+                                        Find(Of Button)(f, "cmdAdd").PerformClick()
+                                        Assert.False(Find(Of DataGridView)(f, "dgZusatz").Columns.Contains("colDelete"))
+                                    End Sub, write:=False)
+            Assert.Equal(2, boxes.Shown.Count)
+            Assert.All(boxes.Shown, Sub(m) Assert.Equal("Beschreibung muss ausgefüllt sein bzw. eine Liegenschaft ausgwewählt.", m))
+            Assert.Equal("3", Ds.GetValue("select count(*) from t_baup_offene_projekte"))
+        End Using
+    End Sub
+End Class

@@ -34,8 +34,9 @@ Public Class CalendarCell
     End Sub
 
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
-        ' Set the value of the editing control to the current cell value.
-        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        ' Set the value of the editing control to the current cell value. Mono's text box cell
+        ' would put its own text box in place of the picker, so there the base is left out.
+        If Type.GetType("Mono.Runtime") Is Nothing Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
 
         ' This cast holds because EditType makes the grid create a CalendarEditingControl.
         Dim ctl = DirectCast(DataGridView.EditingControl, CalendarEditingControl)

@@ -219,6 +219,15 @@ Public Class FOffeneProjekte
         End Try
     End Sub
 
+    Private Sub dgZusatz_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles dgZusatz.CellFormatting
+        ' Mono's combo box cell shows the stored pnr; .NET shows the entry's ident.
+        Dim cmb = TryCast(dgZusatz.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+        If cmb IsNot Nothing AndAlso cmb.DataSource IsNot Nothing Then
+            Dim entry = DirectCast(cmb.DataSource, DataTable).Rows.Cast(Of DataRow).FirstOrDefault(Function(r) r("pnr").Equals(e.Value))
+            If entry IsNot Nothing Then e.Value = entry("ident") : e.FormattingApplied = True
+        End If
+    End Sub
+
     Private Sub dgZusatz_CellValueChanged(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgZusatz.CellValueChanged
         ' Any cell edit marks the form unsaved. cmdClose then refuses to close.
         cmdSave.Enabled = True

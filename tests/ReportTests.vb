@@ -132,10 +132,11 @@ Public Class ReportTests
                                         Assert.Equal({"Alle Liegenschaften", "Bauhof West", "Rathaus Nord", "Schule Süd"}, lieg.Items.Cast(Of DataRowView).Select(Function(r) r("wirtschaftskoerper")))
                                         Assert.Equal({"Dachrinne prüfen", "Heizung entlüften"}, Rows(grid))
                                         Assert.Equal(2, DirectCast(DirectCast(grid.Columns("colZuweisen"), DataGridViewComboBoxColumn).DataSource, DataTable).Rows.Count)
+                                        Assert.Equal("Bauleiter, Berta", grid.Rows(0).Cells("colZuweisen").FormattedValue)
                                         lieg.SelectedValue = "100001"
-                                        Find(Of CheckBox)(f, "chkAlleAnzeigen").Checked = True
-                                        Assert.Equal({"Dachrinne prüfen", "Schloss tauschen"}, Rows(grid))
+                                        Assert.Equal({"Dachrinne prüfen"}, Rows(grid))
                                         Find(Of TORTERIO.DataGridFilterBox)(f, "DataGridFilterBox1").SetFiltertext = "schloss"
+                                        Find(Of CheckBox)(f, "chkAlleAnzeigen").Checked = True
                                         Assert.Equal({"Schloss tauschen"}, Rows(grid))
                                         Assert.Equal("1 / 2", Find(Of Label)(f, "lblFilterCount").Text)
                                         Find(Of TORTERIO.DataGridFilterBox)(f, "DataGridFilterBox1").SetFiltertext = ""
@@ -158,10 +159,11 @@ Public Class ReportTests
         Using boxes As New MessageBoxes()
             WithOffeneProjekte(100, Sub(f)
                                         Dim grid = Find(Of DataGridView)(f, "dgZusatz")
-                                        ' Edited as the user does: cell by cell, leaving the edited row for another.
+                                        ' Edited as the user does: in the cell's date picker, leaving the edited row for another.
                                         For Each c In {grid.Rows(0).Cells("colErledigtAm"), grid.Rows(1).Cells("colErinnerung")}
                                             grid.CurrentCell = c
-                                            c.Value = If(c.RowIndex = 0, New Date(2024, 5, 2), New Date(2024, 6, 3))
+                                            grid.BeginEdit(True)
+                                            DirectCast(grid.EditingControl, DateTimePicker).Value = If(c.RowIndex = 0, New Date(2024, 5, 2), New Date(2024, 6, 3))
                                         Next
                                         grid.CurrentCell = grid.Rows(0).Cells("colBeschreibung")
                                         Find(Of Button)(f, "cmdSave").PerformClick()

@@ -63,7 +63,21 @@ Namespace TORTERIO
             Controls.Add(m_Text)
         End Sub
 
+        Private WithEvents m_Grid As DataGridView
+
+        ''' <summary>The grid whose rows are filtered; new data in it is filtered by the text as typed.</summary>
         Public Property Datagrid As DataGridView
+            Get
+                Return m_Grid
+            End Get
+            Set(value As DataGridView)
+                m_Grid = value
+            End Set
+        End Property
+
+        Private Sub m_Grid_DataSourceChanged(sender As Object, e As EventArgs) Handles m_Grid.DataSourceChanged
+            ApplyFilter()
+        End Sub
         Public Property ExcludeColumns As String() = New String() {}
         Public Property FilterLabel As Label
         Public Property FilterPrefix As String

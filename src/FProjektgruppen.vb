@@ -270,6 +270,8 @@ Public Class FProjektgruppen
       Next
       cmdSave.Enabled = False
       cmdVerwerfen.Enabled = False
+      ' Reloaded so that the saved nodes carry their assignment autoid, which the delete needs.
+      LoadTreeZuweisung()
     Catch ex As Exception
       LogHandler.ShowError(GetType(FProjektgruppen), "Fehler beim Speichern " & ex.Message, ex)
     End Try
@@ -333,7 +335,7 @@ Public Class FProjektgruppen
         If myNode.Name <> String.Empty Then
           DeleteGruppenZuweisung(m_ds, CInt(myNode.Name))
         End If
-        trvZuw.Nodes.Remove(myNode)
+        myNode.Remove()
         LoadTree()
         ' Reloading trv1 lets the project show up again as unassigned; it is then located by its
         ' text.

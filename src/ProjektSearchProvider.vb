@@ -180,14 +180,14 @@ Public Class ProjektSearchProvider
                 If SecPolicy.GroupLevel > 100 Then
 
                     ' Level 500 is filtered per row after loading, using the project-dependent
-                    ' policy for RKV_KEY. A row is also removed if that lookup throws. Rows
+                    ' policy for the row's rkv_id. A row is also removed if that lookup throws. Rows
                     ' are collected first because removing them while enumerating Table.Rows
                     ' would break the loop.
                     If SecPolicy.GroupLevel = 500 Then
                         Dim al As New ArrayList
                         For Each Row As DataRow In Table.Rows
                             Try
-                                If Not CType(DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend("Projektmanagement", Row.Item("RKV_KEY")), DRARALIOSecurityPolicy).AllowRead Then
+                                If Not CType(DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend("Projektmanagement", Row.Item("rkv_id")), DRARALIOSecurityPolicy).AllowRead Then
                                     al.Add(Row)
                                 End If
                             Catch ex As Exception

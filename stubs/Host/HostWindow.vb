@@ -1,6 +1,6 @@
 ' Stand-in for the host's main window: shows the plug-in and offers what the host gives its
-' plug-ins: the search over the registered providers, setting a session value and the
-' selection of graphic elements.
+' plug-ins: the search over the registered providers, setting a session value, the
+' selection of graphic elements and the plug-in's project groups window.
 Imports TORTERIO
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.XMLStructure
@@ -22,6 +22,7 @@ Namespace Host
             menu.Items.Add("Suche", Nothing, Sub() ShowSearch())
             menu.Items.Add("Sitzungswert setzen", Nothing, Sub() AskSessionValue())
             menu.Items.Add("Grafische Elemente auswählen", Nothing, Sub() SelectGraphicElements())
+            menu.Items.Add("Projektgruppen", Nothing, Sub() ShowProjektgruppen())
             Controls.Add(plugIn)
             Controls.Add(menu)
             MainMenuStrip = menu
@@ -31,6 +32,12 @@ Namespace Host
             Using f As New SearchWindow(PlugInManager.Instance)
                 f.ShowDialog(Me)
             End Using
+        End Sub
+
+        ''' <summary>The plug-in's project groups window, for the project selected in its tree (0 when none).</summary>
+        Private Sub ShowProjektgruppen()
+            Dim node = TryCast(CType(m_PlugIn.Controls.Find("trv1", True).Single(), TreeView).SelectedNode, GarlaRen.ProjektNode)
+            Call New GarlaRen.FProjektgruppen(XMLProject.ActiveProject.DefaultDataSource, If(node Is Nothing, 0, node.ID)).Show(Me)
         End Sub
 
         Private Sub AskSessionValue()

@@ -94,7 +94,6 @@ Namespace ISH.Search
             Me.Dataxs = dataxs
             Me.Hint = hint
             Me.SQL = If(sql, name)
-            SQLOperand = ISearchParameter.Operand.Equal
         End Sub
 
         Public ReadOnly Property Name As String Implements ISearchParameter.Name
@@ -182,7 +181,7 @@ Namespace ISH.Search
 
         ''' <summary>
         ''' The conditions (after 1=1, so callers can append their own) for the parameters that carry a value ("$PNR$" stands for the current
-        ''' user's PNR). The text holds the values as quoted literals, because callers pass only the text
+        ''' user's PNR). Text and PNR fields match a part (a PNR within a list), the others the whole value. The text holds the values as quoted literals, because callers pass only the text
         ''' on; the same values are also returned as parameters from the factory.
         ''' </summary>
         Protected Function GetSQLWhere(parameters As List(Of ISearchParameter), ignoreEmpty As Boolean, factory As Func(Of String, Object, DbParameter)) As Tuple(Of String, List(Of DbParameter))

@@ -3,12 +3,13 @@ Imports TORTERIO.PlugInLib
 
 ''' <summary>J30 the host's search through the registered project search; J31 the project groups windows.</summary>
 Public Class SearchGroupTests
-    ''' <summary>Opens the host's search, fills the named parameters as the user types them and returns the project numbers found.</summary>
+    ''' <summary>Opens the host's search, fills the named parameters as the user types them and returns the rows found (number:lead:CAD carer).</summary>
     Private Shared Function Search(ParamArray values As String()) As String
         Using w As New Host.SearchWindow(PlugInManager.Instance)
             w.Show()
             For i = 0 To values.Length - 1 Step 2
-                w.Parameters.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(0).Value) = values(i)).Cells(1).Value = values(i + 1)
+                Dim caption = values(i)
+                w.Parameters.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(0).Value) = caption).Cells(1).Value = values(i + 1)
             Next
             w.SearchButton.PerformClick()
             Dim t = CType(w.Result.DataSource, DataTable)
@@ -44,9 +45,8 @@ Public Class SearchGroupTests
     End Sub
 
     Private Shared Sub Drop(f As FProjektgruppen, project As String)
-        Dim node = Find(Of TreeView)(f, "trv1").Nodes.Find("", True).Concat(TreeNodes(Find(Of TreeView)(f, "trv1").Nodes)).First(Function(n) n.Text = project)
-        Dim trvZuw = Find(Of TreeView)(f, "trvZuw")
-        f.trvZuw_DragDrop(trvZuw, New DragEventArgs(New DataObject(node), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+        Dim node = TreeNodes(Find(Of TreeView)(f, "trv1").Nodes).First(Function(n) n.Text = project)
+        f.trvZuw_DragDrop(Find(Of TreeView)(f, "trvZuw"), New DragEventArgs(New DataObject(node), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
     End Sub
 
     Private Shared Function TreeNodes(nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)

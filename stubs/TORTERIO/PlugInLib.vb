@@ -60,7 +60,7 @@ Namespace TORTERIO.PlugInLib
             MessageBox.Show(owner, url, "Hilfe")
         End Sub
 
-        ''' <summary>Answers the questions plug-ins ask the "FMS Baum" plug-in.</summary>
+        ''' <summary>Answers the questions plug-ins ask the "FMS Baum" plug-in; a failure comes back as the Exception.</summary>
         Public Function QueryInformation(key As String, queried As String, sender As String) As Object
             If key.StartsWith("liegpath:") Then
                 Dim rkv = key.Substring(9).Trim()
@@ -68,7 +68,11 @@ Namespace TORTERIO.PlugInLib
                 Return Path.Combine(PlansRoot, Left(rkv, 6))
             End If
             If key = "nodes" Then
-                Return Directory.GetDirectories(PlansRoot)
+                Try
+                    Return Directory.GetDirectories(PlansRoot)
+                Catch ex As Exception
+                    Return ex
+                End Try
             End If
             Return Nothing
         End Function

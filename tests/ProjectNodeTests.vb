@@ -1,0 +1,196 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports GarlaRen
+Imports TORTERIO.BLL
+Imports TORTERIO.BLL.DRARALIO
+Imports TORTERIO.PlugInLib
+
+''' <summary>J18–J23: a project's nodes in PMMain's tree (Baubeschreibung, Bezugsgrößen, Dokumente, Kostenübersicht, Plandaten, Projektsabwicklung).</summary>
+Public Class ProjectNodeTests
+    Private Shared ReadOnly Example As String = IO.Path.Combine(RepoRoot, "stubs", "example")
+
+    ''' <summary>Opens PMMain and selects the project's node (or its sub-node); returns the control shown beside the tree.</summary>
+    Private Shared Function Open(level As Integer, projekt As String, Optional subNode As String = Nothing, Optional pnr As String = "0000001") As Control
+        Dim pm = OpenPMMain(level, pnr)
+        Return Pick(pm, projekt, subNode)
+    End Function
+
+    Private Shared Function Pick(pm As PMMain, projekt As String, Optional subNode As String = Nothing) As Control
+        Dim tree = Find(Of TreeView)(pm, "trv1")
+        Dim n = All(tree.Nodes).First(Function(x) TypeOf x Is ProjektNode AndAlso x.Text = projekt)
+        tree.SelectedNode = If(subNode Is Nothing, n, n.Nodes.Cast(Of TreeNode).First(Function(x) x.Text = subNode))
+        Application.DoEvents()
+        Return Find(Of SplitContainer)(pm, "splMain").Panel2.Controls(0)
+    End Function
+
+    Private Shared Function PMOf(c As Control) As PMMain
+        While Not TypeOf c Is PMMain
+            c = c.Parent
+        End While
+        Return c
+    End Function
+
+    Private Shared Function All(nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        Return nodes.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(All(n.Nodes)))
+    End Function
+
+    Private Shared Function Value(sql As String) As String
+        Return Ds.GetValue(sql)
+    End Function
+
+    ''' <summary>A click on a control that has no PerformClick (picture boxes).</summary>
+    Private Shared Sub Click(c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A click on a grid cell: raises CellClick and CellContentClick as the grid does.</summary>
+    Private Shared Sub ClickCell(g As DataGridView, row As Integer, col As String)
+        Dim e As New DataGridViewCellEventArgs(g.Columns(col).Index, row)
+        For Each m In {"OnCellClick", "OnCellContentClick"}
+            GetType(DataGridView).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {e})
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Types a value into a grid cell as the user does.</summary>
+    Private Shared Sub Type(g As DataGridView, row As Integer, col As String, text As String)
+        g.CurrentCell = g.Rows(row).Cells(col)
+        g.BeginEdit(True)
+        g.EditingControl.Text = text
+        g.EndEdit()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Answers the next shown dialog of type T (opened with ShowDialog) from a timer on the test thread.</summary>
+    Private Shared Sub OnDialog(Of T As Form)(answer As Action(Of T))
+        Dim tm As New Timer With {.Interval = 30}
+        AddHandler tm.Tick, Sub()
+                                Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                                If f Is Nothing Then Return
+                                tm.Stop() : tm.Dispose()
+                                answer(f)
+                            End Sub
+        tm.Start()
+    End Sub
+
+    ''' <summary>Chooses the persons whose names contain the texts in the host's person picker and presses OK.</summary>
+    Private Shared Sub ChoosePersons(ParamArray names As String())
+        OnDialog(Of HostChooser)(Sub(f)
+                                     For Each r As DataGridViewRow In f.Grid.Rows
+                                         r.Selected = names.Any(Function(n) r.Cells("name").Value.ToString().Contains(n))
+                                     Next
+                                     f.OkButton.PerformClick()
+                                 End Sub)
+    End Sub
+
+    Private Shared Function Rows(g As DataGridView, col As String) As String()
+        Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(col).FormattedValue).Trim()).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub BaubeschreibungEditsSavesCategoriesAndCompletes()
+        Using boxes As New MessageBoxes(DialogResult.OK, DialogResult.Yes)
+            Dim uc = Open(100, "Dachsanierung Rathaus")
+            Assert.IsType(Of ucBaubeschreibung)(uc)
+            Assert.Equal("1000001", Find(Of Label)(uc, "lbProjektnr").Text)
+            Assert.Equal("Bauleiter, Berta;", Find(Of TextBox)(uc, "tbProjektleiter").Text & ";")
+            Assert.Equal("Betreuer, Carl", Find(Of Label)(uc, "lbFmsBearbeiter").Text)
+            Dim grid = Find(Of DataGridView)(uc, "dgKagegorie")
+            Assert.Equal({"Sanierung"}, Rows(grid, "colKategorie"))
+            Dim save = Find(Of Button)(uc, "cmdSave")
+            Assert.False(save.Enabled)
+
+            Find(Of TextBox)(uc, "tbBemerkung").Text = "Dach undicht"
+            ChoosePersons("Admin", "Referent")
+            Click(Find(Of PictureBox)(uc, "IpaBeteiligte"))
+            ChoosePersons("Betreuer")
+            Click(Find(Of PictureBox)(uc, "imgProjektleiter"))
+            Assert.True(save.Enabled)
+            ' Unsaved data: the tree does not open another node.
+            Dim pm = PMOf(uc)
+            Assert.Same(uc, Pick(pm, "Dachsanierung Rathaus", "Bezugsgrößen"))
+            Assert.Contains("Daten sind noch nicht gespeichert.", boxes.Shown(0))
+
+            Find(Of ComboBox)(uc, "cmbLangtext").SelectedValue = 2
+            Application.DoEvents()
+            Find(Of Button)(uc, "cmdAddKat").PerformClick()
+            Assert.Equal({"Sanierung", "Neubau"}, Rows(grid, "colKategorie"))
+            Assert.Equal("Halle", grid.Rows(1).Cells("colLookupname").Value)
+            save.PerformClick()
+            Assert.False(save.Enabled)
+            Assert.Equal("Dach undicht|0000001;0000005;|0000006;", Value("select bemerkung || '|' || beteiligte || '|' || projektleiter from t_baup_projektdaten where autoid=1"))
+            Assert.Equal("Admin, Anna;Referent, Rolf", Find(Of TextBox)(uc, "tbBeteiligte").Text)
+
+            ClickCell(grid, 0, "colDelete")
+            Assert.Equal({"Neubau"}, Rows(grid, "colKategorie"))
+            Assert.Equal("3", Value("select string_agg(lookupid::text, ',') from t_baup_kategorieprojekt where projektid=1"))
+
+            Find(Of Button)(uc, "cmdAbschliessen").PerformClick()
+            Assert.Equal("true", Value("select bauleiter_vollstaendig from t_baup_projektdaten where autoid=1").ToLower())
+            Assert.Equal(Color.Green, Find(Of Panel)(uc, "PBaubeschreibung").BackColor)
+            Assert.False(Find(Of Button)(uc, "cmdAddKat").Enabled)
+            Find(Of Button)(uc, "cmdQuittierungAufheben").PerformClick()
+            Assert.Equal("false", Value("select bauleiter_vollstaendig from t_baup_projektdaten where autoid=1").ToLower())
+            Assert.True(Find(Of Button)(uc, "cmdAddKat").Enabled)
+            Assert.IsType(Of ucStammdaten)(Pick(pm, "Dachsanierung Rathaus", "Dokumente"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ManualProjectSavesSapFieldsAndStatusButNoEmptyName()
+        Using New MessageBoxes()
+            Dim uc = Open(100, "Turnhalle Schule")
+            Dim name = Find(Of TextBox)(uc, "tbBezeichnung")
+            Assert.False(name.ReadOnly)
+            Assert.Equal("Status auf FREI ändern", Find(Of Button)(uc, "cmdStatus").Text)
+            Assert.Equal("26,0 Monate", Find(Of Label)(uc, "lbDauer").Text)
+            name.Text = ""
+            Find(Of Button)(uc, "cmdSave").PerformClick()
+            Assert.True(Find(Of Button)(uc, "cmdSave").Enabled)
+            Assert.Equal("Turnhalle Schule", Value("select projektname from t_baup_projektdaten where projektnr='1000003'"))
+
+            name.Text = "Turnhalle Neubau"
+            Find(Of TextBox)(uc, "tbGruppierung").Text = "G9"
+            ChoosePersons("Referent")
+            Click(Find(Of PictureBox)(uc, "imgBauleiter"))
+            Find(Of Button)(uc, "cmdStatus").PerformClick()
+            Find(Of Button)(uc, "cmdSave").PerformClick()
+            Assert.Equal("Turnhalle Neubau", Value("select projektname from t_baup_projektdaten where projektnr='1000003'"))
+            Assert.Equal("Turnhalle Neubau|G9|00000051|FREI|20230501", Value("select string_agg(distinct projektbezeichnung || '|' || gruppierung || '|' || veranw_pnr || '|' || systemstatus || '|' || beginn, ',') from t_baup_sap_projekte where projektdefinition like '%1000003'"))
+            Assert.Equal("Referent, Rolf", Find(Of TextBox)(uc, "tbBauleiter").Text)
+            Assert.Equal("Status auf TABG ändern", Find(Of Button)(uc, "cmdStatus").Text)
+        End Using
+    End Sub
+
+    ''' <summary>Baubeschreibung's rights: what loadDaten/LoadBerechtigung leave enabled per level, person and completion.</summary>
+    <Theory>
+    <InlineData(100, "0000001", False, "AddKat Abschliessen Beginn Beteiligte Aufheben")>
+    <InlineData(500, "0000001", False, "AddKat Abschliessen")>
+    <InlineData(600, "0000006", False, "AddKat Abschliessen")>
+    <InlineData(600, "0000007", False, "")>
+    <InlineData(700, "0000007", False, "AddKat Abschliessen Beginn Beteiligte")>
+    <InlineData(700, "0000006", False, "")>
+    <InlineData(900, "0000005", False, "AddKat Abschliessen Beginn Beteiligte")>
+    <InlineData(100, "0000001", True, "Beginn Beteiligte Aufheben")>
+    Public Sub BaubeschreibungRightsByLevel(level As Integer, pnr As String, completed As Boolean, expected As String)
+        Using New MessageBoxes()
+            ResetData(level, pnr)
+            If completed Then Ds.ExcecuteNonQuery("update t_baup_projektdaten set bauleiter_vollstaendig=true where autoid=1")
+            Dim uc As New ucBaubeschreibung(Ds, "100001", 1)
+            Using f As New Form()
+                f.Controls.Add(uc)
+                f.Show()
+                Application.DoEvents()
+                Dim shown As New List(Of String)
+                If Find(Of Button)(uc, "cmdAddKat").Enabled Then shown.Add("AddKat")
+                If Find(Of Button)(uc, "cmdAbschliessen").Enabled Then shown.Add("Abschliessen")
+                If Find(Of DateTimePicker)(uc, "dtpBeginn").Visible Then shown.Add("Beginn")
+                If Find(Of PictureBox)(uc, "IpaBeteiligte").Visible Then shown.Add("Beteiligte")
+                If Find(Of Button)(uc, "cmdQuittierungAufheben").Visible Then shown.Add("Aufheben")
+                Assert.Equal(expected, String.Join(" ", shown))
+                Assert.Equal(expected.Contains("AddKat"), Find(Of DataGridView)(uc, "dgKagegorie").Columns("colDelete").Visible)
+            End Using
+        End Using
+    End Sub
+End Class

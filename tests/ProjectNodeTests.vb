@@ -193,4 +193,58 @@ Public Class ProjectNodeTests
             End Using
         End Using
     End Sub
+
+    <Fact>
+    Public Sub BezugsgroessenShowComputedAreasSaveValuesCompleteAndUndo()
+        Using New MessageBoxes()
+            Dim uc = Open(100, "Dachsanierung Rathaus", "Bezugsgrößen")
+            Dim g = Find(Of DataGridView)(uc, "dgStamm")
+            Assert.Equal({"Bruttogrundfläche", "Nettoraumfläche", "Bruttogeschossfläche"}, Rows(g, "colBezeichnung"))
+            Assert.Equal({"", "650,50", "1.000,75"}, Rows(g, "colAutowert"))
+            Assert.Equal({"", "640,00", ""}, Rows(g, "colEingabewert"))
+            Type(g, 0, "colEingabewert", "1250,5")
+            Type(g, 1, "colEingabewert", "650,5")
+            Find(Of Button)(uc, "cmdSave").PerformClick()
+            Assert.Equal("4:1250.5,110:650.5", Value("select string_agg(lookupid || ':' || wert, ',' order by lookupid) from t_baup_bezugsgroessen_lookup where projektautoid=1"))
+            Find(Of Button)(uc, "cmdAbschliessen").PerformClick()
+            Assert.Equal("true", Value("select bezugsgroessen_vollstaendig from t_baup_projektdaten where autoid=1").ToLower())
+            Assert.True(g.Columns("colEingabewert").ReadOnly)
+            Find(Of Button)(uc, "cmdQuittierungAufheben").PerformClick()
+            Assert.Equal("false", Value("select bezugsgroessen_vollstaendig from t_baup_projektdaten where autoid=1").ToLower())
+            Assert.False(g.Columns("colEingabewert").ReadOnly)
+        End Using
+    End Sub
+
+    ''' <summary>The Autowert areas: gross from the property's current gewerk-61 items, net from its rooms (with air spaces on request).</summary>
+    <Fact>
+    Public Sub AreasOfAProperty()
+        ResetData(100)
+        Assert.Equal(1000.75, PMMain.GetBruttoFlaeche(Ds, "100001"))
+        Assert.Equal(650.5, PMMain.GetNettoFlaeche(Ds, "100001", False))
+        Ds.ExcecuteNonQuery("insert into qrr_luftraum (rkv_id, flaeche) values ('100001-001-0001', 49.5)")
+        Assert.Equal(700.0, PMMain.GetNettoFlaeche(Ds, "100001", True))
+        Assert.Equal(0.0, PMMain.GetBruttoFlaeche(Ds, "100003"))
+    End Sub
+
+    <Fact>
+    Public Sub DokumenteListsAddsAndOpensDocuments()
+        Using New MessageBoxes()
+            Dim dir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "garlaren-doc-" & Guid.NewGuid().ToString("N"))).FullName
+            Dim doc = IO.Path.Combine(dir, "Abnahme.sh")
+            IO.File.WriteAllText(doc, "#!/bin/sh" & vbLf & "echo geöffnet > """ & dir & "/opened""" & vbLf)
+            Diagnostics.Process.Start("chmod", "+x """ & doc & """").WaitForExit()
+            Dim uc = Open(100, "Dachsanierung Rathaus", "Dokumente")
+            Dim g = Find(Of DataGridView)(uc, "dgStamm")
+            Assert.Equal({"Bauvertrag", "Leistungsverzeichnis"}, Rows(g, "colBezeichnung"))
+            OnDialog(Of FDoc)(Sub(f)
+                                  f.AddDocument(doc)
+                                  f.Close()
+                              End Sub)
+            Find(Of Button)(uc, "cmdAdd").PerformClick()
+            Assert.Equal({"Bauvertrag", "Leistungsverzeichnis", "Abnahme"}, Rows(g, "colBezeichnung"))
+            ClickCell(g, 2, "colBezeichnung")
+            Assert.True(IO.File.Exists(IO.Path.Combine(dir, "opened")))
+            IO.Directory.Delete(dir, True)
+        End Using
+    End Sub
 End Class

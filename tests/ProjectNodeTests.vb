@@ -247,4 +247,76 @@ Public Class ProjectNodeTests
             IO.Directory.Delete(dir, True)
         End Using
     End Sub
+    ''' <summary>The style CellFormatting gives a grid cell.</summary>
+    Private Shared Function Style(g As DataGridView, row As Integer, col As String) As DataGridViewCellFormattingEventArgs
+        Dim c = g.Rows(row).Cells(col)
+        Dim e As New DataGridViewCellFormattingEventArgs(c.ColumnIndex, row, c.Value, GetType(String), c.InheritedStyle.Clone())
+        GetType(DataGridView).GetMethod("OnCellFormatting", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {e})
+        Return e
+    End Function
+
+    <Fact>
+    Public Sub KostenuebersichtPerYearAndAllYearsSavedForManualProject()
+        Using New MessageBoxes()
+            Dim uc = Open(100, "Turnhalle Schule", "Kostenübersicht")
+            Dim g = Find(Of DataGridView)(uc, "dgStamm")
+            Dim jahr = Find(Of NumericUpDown)(uc, "tbJahr")
+            Assert.Equal({2023D, 2024D, 2024D}, {jahr.Minimum, jahr.Maximum, jahr.Value})
+            Assert.Equal({"LIG-Projekte     bud.wirksame Summe", "PRO UH.1000003 Turnhalle Schule", "Unterhalt Halle", "GBM-Projekte     bud.wirksame Summe", "PRO LH.1000003 Turnhalle Schule", "Turnhalle", "100 Hallenboden",
+                          "Summe LIG und GBM-Projekte   bud.wirksame Summe", "PRO 0 Turnhalle Schule", "Turnhalle", "Unterhalt Halle", "100 Hallenboden"}.Take(8), Rows(g, "colIdentifikation").Take(8))
+            Assert.Equal("44", Style(g, 6, "colSchaetzkostenProzent").Value.ToString())
+            Assert.Equal({"#fbc36e", "#f0f008", "#fefeb8"}, {0, 5, 6}.Select(Function(r) ColorTranslator.ToHtml(Style(g, r, "colBudget").CellStyle.BackColor).ToLower()))
+            Assert.Equal("64.500,00", Find(Of TextBox)(uc, "tbTextbox2").Text)
+            Assert.False(g.ReadOnly)
+
+            Type(g, 6, "colBudget", "52000")
+            Find(Of TextBox)(uc, "tbTextbox1").Text = "250000"
+            Find(Of Button)(uc, "cmdSave").PerformClick()
+            Assert.Equal("52000,00", Value("select budget from t_baup_sap_projekte where psp_element_identifikation='LH.1000003.100' and jahr=2024"))
+            Assert.Equal("250000,00", Value("select schaetzkosten from t_baup_projektstammdaten_kosten where projektnr='1000003'"))
+
+            jahr.Value = 2023
+            Application.DoEvents()
+            Assert.Equal("200.000,00", g.Rows(5).Cells("colBudget").FormattedValue)
+            Find(Of CheckBox)(uc, "chkKosten").Checked = True
+            Application.DoEvents()
+            Assert.Equal({"LIG-Projekte Gesamt     bud.wirksame Summe", "PRO  Turnhalle Schule", "Unterhalt Halle", "GBM-Projekte Gesamt      bud.wirksame Summe"}, Rows(g, "colIdentifikation").Take(4))
+            Assert.Equal("320.000,00", g.Rows(5).Cells("colBudget").FormattedValue)
+            Assert.Equal("164.000,00", Find(Of TextBox)(uc, "tbTextbox2").Text)
+
+            Find(Of Button)(uc, "cmdSchnelleUebersicht").PerformClick()
+            Dim rep = Application.OpenForms.OfType(Of FReports)().Single()
+            Assert.Contains("Projektskostenbericht", rep.ReportText)
+            Assert.Contains("@projects = 1000003", rep.ReportText)
+            rep.Close()
+            Assert.True(DirectCast(Pick(PMOf(uc), "Dachsanierung Rathaus", "Kostenübersicht").Controls.Find("dgStamm", True)(0), DataGridView).ReadOnly)
+        End Using
+    End Sub
+
+    ''' <summary>The cost overview's rows per path: '' in a column another branch makes numeric reads 0, as on SQL Server.</summary>
+    <Theory>
+    <InlineData("LH", False, "UH::0,UH::2024,LH::0,LH::2024,LH::2024")>
+    <InlineData("UH", False, "UH::0,UH::2024,LH::0,LH::2024,LH::2024")>
+    <InlineData("beide", False, "UH:0:0,UH:0:2024,LH:0:0,LH:0:2024,LH:0:2024,Ges:1:0,Ges:0:2024,Ges:0:2024,Ges:11:2024")>
+    <InlineData("beide", True, "AlleUH:1:0,AlleUH:0:0,AlleLH:1:0,AlleLH:0:0,AlleLH:11:0,AlleGes:1:0,AlleGes:0:0,AlleGes:0:0,AlleGes:11:0")>
+    Public Sub KostenuebersichtRowsPerPath(path As String, allYears As Boolean, expected As String)
+        ResetData(100)
+        Dim dt = Dblayer.GetKostenuebersicht(Ds, "1000003", path, "2024", allYears)
+        Assert.Equal(expected, String.Join(",", dt.Rows.Cast(Of DataRow).Select(Function(r) r("unterscheidung") & ":" & r("laenge") & ":" & r("jahr"))))
+    End Sub
+
+    ''' <summary>Costs of a project that is not technically completed (TABG) are hidden below the administrator.</summary>
+    <Theory>
+    <InlineData(100, "Dachsanierung Rathaus", True)>
+    <InlineData(500, "Dachsanierung Rathaus", False)>
+    <InlineData(500, "Turnhalle Schule", True)>
+    <InlineData(700, "Dachsanierung Rathaus", False)>
+    <InlineData(700, "Turnhalle Schule", True)>
+    Public Sub KostenuebersichtHiddenUntilTechnicallyCompleted(level As Integer, projekt As String, shown As Boolean)
+        Using New MessageBoxes()
+            Dim uc = Open(level, projekt, "Kostenübersicht", "0000007")
+            Assert.Equal(shown, Find(Of DataGridView)(uc, "dgStamm").Visible)
+            Assert.Equal(Not shown, Find(Of Label)(uc, "lbAusgabetext").Visible)
+        End Using
+    End Sub
 End Class

@@ -9,9 +9,18 @@ Imports TORTERIO.PlugInLib
 Public Class ProjectNodeTests
     Private Shared ReadOnly Example As String = IO.Path.Combine(RepoRoot, "stubs", "example")
 
+    ''' <summary>The root of the projects' folders (My.Settings.GBMProjRootPath; GarlaRen's settings class is Friend).</summary>
+    Private Shared WriteOnly Property GbmRoot As String
+        Set(value As String)
+            Dim settings = GetType(PMMain).Assembly.GetType("GarlaRen.My.MySettings").GetProperty("Default").GetValue(Nothing)
+            DirectCast(settings, System.Configuration.SettingsBase)("GBMProjRootPath") = value
+        End Set
+    End Property
+
     ''' <summary>Opens PMMain and selects the project's node (or its sub-node); returns the control shown beside the tree.</summary>
     Private Shared Function Open(level As Integer, projekt As String, Optional subNode As String = Nothing, Optional pnr As String = "0000001") As Control
         Dim pm = OpenPMMain(level, pnr)
+        PlugInManager.Instance.PlansRoot = IO.Path.Combine(Example, "plaene")
         Return Pick(pm, projekt, subNode)
     End Function
 
@@ -53,12 +62,13 @@ Public Class ProjectNodeTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Types a value into a grid cell as the user does.</summary>
+    ''' <summary>Types a value into a grid cell and presses Enter (to the next row) as the user does.</summary>
     Private Shared Sub Type(g As DataGridView, row As Integer, col As String, text As String)
         g.CurrentCell = g.Rows(row).Cells(col)
         g.BeginEdit(True)
         g.EditingControl.Text = text
         g.EndEdit()
+        g.CurrentCell = g.Rows(row + 1).Cells(col)
         Application.DoEvents()
     End Sub
 
@@ -317,6 +327,66 @@ Public Class ProjectNodeTests
             Dim uc = Open(level, projekt, "Kostenübersicht", "0000007")
             Assert.Equal(shown, Find(Of DataGridView)(uc, "dgStamm").Visible)
             Assert.Equal(Not shown, Find(Of Label)(uc, "lbAusgabetext").Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PlandatenAddEditDeleteCompleteStockAndPlanFiles()
+        Using New MessageBoxes(DialogResult.Yes)
+            Dim uc = Open(100, "Dachsanierung Rathaus", "Plandaten")
+            Dim node = Find(Of TreeView)(PMOf(uc), "trv1").SelectedNode
+            Assert.Equal({"Details", " Detail Traufe.pdf", "Dachaufsicht.dwf", "Grundriss EG.pdf", "Foto Dach.jpg"}, TreeText(node.Nodes).Select(Function(t) t.Substring(node.Level + 1)))
+            Dim g = Find(Of DataGridView)(uc, "dgStamm")
+            Assert.Equal({"Bestandspläne Dach", "Ausführungsplan Dach"}, Rows(g, "colBezeichnung"))
+
+            Find(Of TextBox)(uc, "tbTextbox1").Text = "Schnitt A-A"
+            Find(Of TextBox)(uc, "tbTextbox2").Text = "Entwurf"
+            Find(Of DateTimePicker)(uc, "dtpKosten").Value = New Date(2024, 5, 20)
+            Find(Of Button)(uc, "cmdAdd").PerformClick()
+            Assert.Equal("2024-05-20 00:00:00|Entwurf", Value("select datum || '|' || bemerkung from t_baup_plandaten where bezeichnung='Schnitt A-A'"))
+            Type(g, 0, "colBezeichnung", "Bestandspläne Dach und Traufe")
+            Find(Of Button)(uc, "cmdSave").PerformClick()
+            Assert.Equal("01.02.2024", Value("select datum from t_baup_plandaten where bezeichnung='Bestandspläne Dach und Traufe'"))
+            ClickCell(g, Array.IndexOf(Rows(g, "colBezeichnung"), "Ausführungsplan Dach"), "colDelete")
+            Assert.Equal({"Bestandspläne Dach und Traufe", "Schnitt A-A"}, Rows(g, "colBezeichnung").OrderBy(Function(x) x))
+
+            Find(Of Button)(uc, "cmdAbschliessen").PerformClick()
+            Assert.Equal("true", Value("select plandaten_vollstaendig from t_baup_projektdaten where autoid=1").ToLower())
+            Find(Of Button)(uc, "cmdQuittierungAufheben").PerformClick()
+            Assert.Equal("false", Value("select plandaten_vollstaendig from t_baup_projektdaten where autoid=1").ToLower())
+            Find(Of Button)(uc, "cmdAbschliessenBestand").PerformClick()
+            Assert.Equal("0000001", Value("select plandaten_bestand from t_baup_projektdaten where autoid=1"))
+            Assert.Contains("Admin, Anna", Find(Of Label)(uc, "lbTextAbstimmungBestand").Text)
+            Find(Of Button)(uc, "cmdAufhebenBestand").PerformClick()
+            Assert.Equal("", Value("select plandaten_bestand from t_baup_projektdaten where autoid=1"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProjektsabwicklungAttachesTheProjectFolder()
+        Using New MessageBoxes()
+            GbmRoot = IO.Path.Combine(Example, "gbm")
+            Dim uc = Open(100, "Dachsanierung Rathaus", "Projektsabwicklung")
+            Assert.True(Find(Of Label)(uc, "lbAusgabetext").Visible)
+            Dim node = Find(Of TreeView)(PMOf(uc), "trv1").SelectedNode
+            Assert.Equal({"Protokolle", " Protokoll 2024-02-12.txt", "Angebot Dachdecker.pdf"}, TreeText(node.Nodes).Select(Function(t) t.Substring(node.Level + 1)))
+            Assert.EndsWith("Angebot Dachdecker.pdf", node.Nodes(1).Tag.ToString())
+        End Using
+    End Sub
+
+    ''' <summary>Without a project folder (plans or GBM) the node stays empty and its control is shown.</summary>
+    <Fact>
+    Public Sub MissingFoldersAttachNothing()
+        Using boxes As New MessageBoxes()
+            GbmRoot = IO.Path.Combine(Example, "plaene")
+            Dim pm = OpenPMMain(100)
+            PlugInManager.Instance.PlansRoot = IO.Path.Combine(Example, "plaene")
+            For Each n In {"Plandaten", "Projektsabwicklung"}
+                Dim uc = Pick(pm, "Turnhalle Schule", n)
+                Assert.Equal(n, Find(Of Label)(uc, "lbUeberschrift").Text)
+                Assert.Empty(Find(Of TreeView)(pm, "trv1").SelectedNode.Nodes)
+            Next
+            Assert.Empty(boxes.Shown)
         End Using
     End Sub
 End Class

@@ -112,6 +112,7 @@ Public Class ProjectNodeTests
             Assert.False(save.Enabled)
 
             Find(Of TextBox)(uc, "tbBemerkung").Text = "Dach undicht"
+            Find(Of DateTimePicker)(uc, "dtpEnde").Value = New Date(2025, 3, 31)
             ChoosePersons("Admin", "Referent")
             Click(Find(Of PictureBox)(uc, "IpaBeteiligte"))
             ChoosePersons("Betreuer")
@@ -129,7 +130,7 @@ Public Class ProjectNodeTests
             Assert.Equal("Halle", grid.Rows(1).Cells("colLookupname").Value)
             save.PerformClick()
             Assert.False(save.Enabled)
-            Assert.Equal("Dach undicht|0000001;0000005;|0000006;", Value("select bemerkung || '|' || beteiligte || '|' || projektleiter from t_baup_projektdaten where autoid=1"))
+            Assert.Equal("Dach undicht|0000001;0000005;|0000006;|20240115-20250331", Value("select bemerkung || '|' || beteiligte || '|' || projektleiter || '|' || projektbeginn || '-' || projektende from t_baup_projektdaten where autoid=1"))
             Assert.Equal("Admin, Anna;Referent, Rolf", Find(Of TextBox)(uc, "tbBeteiligte").Text)
 
             ClickCell(grid, 0, "colDelete")
@@ -159,6 +160,9 @@ Public Class ProjectNodeTests
             Find(Of Button)(uc, "cmdSave").PerformClick()
             Assert.True(Find(Of Button)(uc, "cmdSave").Enabled)
             Assert.Equal("Turnhalle Schule", Value("select projektname from t_baup_projektdaten where projektnr='1000003'"))
+            Find(Of Button)(uc, "cmdClose").PerformClick()
+            Assert.Equal("Turnhalle Schule", name.Text)
+            Assert.False(Find(Of Button)(uc, "cmdSave").Enabled)
 
             name.Text = "Turnhalle Neubau"
             Find(Of TextBox)(uc, "tbGruppierung").Text = "G9"

@@ -24,6 +24,15 @@ Namespace Host
             PlugInManager.ReportsPath = If(Setting("ReportsPath"), "")
             PlugInManager.AppDataPath = If(Setting("AppDataPath"), "")
             PlugInManager.Instance = New PlugInManager With {.PlansRoot = If(Setting("PlansRoot"), "")}
+            ' The plug-in's user settings (GBMProjRootPath) from this program's configuration: .NET reads them; Mono lets
+            ' the absent per-user file put the defaults over them, so they are set here as .NET has them.
+            Dim section = TryCast(ConfigurationManager.GetSection("userSettings/GarlaRen.My.MySettings"), ClientSettingsSection)
+            If section IsNot Nothing Then
+                Dim settings = DirectCast(GetType(GarlaRen.PMMain).Assembly.GetType("GarlaRen.My.MySettings").GetProperty("Default").GetValue(Nothing), SettingsBase)
+                For Each s As SettingElement In section.Settings
+                    settings(s.Name) = s.Value.ValueXml.InnerText
+                Next
+            End If
             Dim service As New GarlaRen.PMMain_Service()
             Return PlugInManager.Instance
         End Function

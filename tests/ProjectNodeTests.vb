@@ -94,6 +94,18 @@ Public Class ProjectNodeTests
                                  End Sub)
     End Sub
 
+    Private Shared Sub Press(c As Control, button As String)
+        Find(Of Button)(c, button).PerformClick()
+    End Sub
+
+    ''' <summary>The style CellFormatting gives a grid cell.</summary>
+    Private Shared Function Style(g As DataGridView, row As Integer, col As String) As DataGridViewCellFormattingEventArgs
+        Dim c = g.Rows(row).Cells(col)
+        Dim e As New DataGridViewCellFormattingEventArgs(c.ColumnIndex, row, c.Value, GetType(String), c.InheritedStyle.Clone())
+        GetType(DataGridView).GetMethod("OnCellFormatting", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {e})
+        Return e
+    End Function
+
     Private Shared Function Rows(g As DataGridView, col As String) As String()
         Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(col).FormattedValue).Trim()).ToArray()
     End Function
@@ -104,7 +116,7 @@ Public Class ProjectNodeTests
             Dim uc = Open(100, "Dachsanierung Rathaus")
             Assert.IsType(Of ucBaubeschreibung)(uc)
             Assert.Equal("1000001", Find(Of Label)(uc, "lbProjektnr").Text)
-            Assert.Equal("Bauleiter, Berta;", Find(Of TextBox)(uc, "tbProjektleiter").Text & ";")
+            Assert.Equal("Bauleiter, Berta", Find(Of TextBox)(uc, "tbProjektleiter").Text)
             Assert.Equal("Betreuer, Carl", Find(Of Label)(uc, "lbFmsBearbeiter").Text)
             Dim grid = Find(Of DataGridView)(uc, "dgKagegorie")
             Assert.Equal({"Sanierung"}, Rows(grid, "colKategorie"))
@@ -125,10 +137,10 @@ Public Class ProjectNodeTests
 
             Find(Of ComboBox)(uc, "cmbLangtext").SelectedValue = 2
             Application.DoEvents()
-            Find(Of Button)(uc, "cmdAddKat").PerformClick()
+            Press(uc, "cmdAddKat")
             Assert.Equal({"Sanierung", "Neubau"}, Rows(grid, "colKategorie"))
             Assert.Equal("Halle", grid.Rows(1).Cells("colLookupname").Value)
-            save.PerformClick()
+            Press(uc, "cmdSave")
             Assert.False(save.Enabled)
             Assert.Equal("Dach undicht|0000001;0000005;|0000006;|20240115-20250331", Value("select bemerkung || '|' || beteiligte || '|' || projektleiter || '|' || projektbeginn || '-' || projektende from t_baup_projektdaten where autoid=1"))
             Assert.Equal("Admin, Anna;Referent, Rolf", Find(Of TextBox)(uc, "tbBeteiligte").Text)
@@ -137,12 +149,12 @@ Public Class ProjectNodeTests
             Assert.Equal({"Neubau"}, Rows(grid, "colKategorie"))
             Assert.Equal("3", Value("select string_agg(lookupid::text, ',') from t_baup_kategorieprojekt where projektid=1"))
 
-            Find(Of Button)(uc, "cmdAbschliessen").PerformClick()
-            Assert.Equal("true", Value("select bauleiter_vollstaendig from t_baup_projektdaten where autoid=1").ToLower())
+            Press(uc, "cmdAbschliessen")
+            Assert.Equal("True", Value("select bauleiter_vollstaendig from t_baup_projektdaten where autoid=1"))
             Assert.Equal(Color.Green, Find(Of Panel)(uc, "PBaubeschreibung").BackColor)
             Assert.False(Find(Of Button)(uc, "cmdAddKat").Enabled)
-            Find(Of Button)(uc, "cmdQuittierungAufheben").PerformClick()
-            Assert.Equal("false", Value("select bauleiter_vollstaendig from t_baup_projektdaten where autoid=1").ToLower())
+            Press(uc, "cmdQuittierungAufheben")
+            Assert.Equal("False", Value("select bauleiter_vollstaendig from t_baup_projektdaten where autoid=1"))
             Assert.True(Find(Of Button)(uc, "cmdAddKat").Enabled)
             Assert.IsType(Of ucStammdaten)(Pick(pm, "Dachsanierung Rathaus", "Dokumente"))
         End Using
@@ -157,10 +169,10 @@ Public Class ProjectNodeTests
             Assert.Equal("Status auf FREI ändern", Find(Of Button)(uc, "cmdStatus").Text)
             Assert.Equal("26,0 Monate", Find(Of Label)(uc, "lbDauer").Text)
             name.Text = ""
-            Find(Of Button)(uc, "cmdSave").PerformClick()
+            Press(uc, "cmdSave")
             Assert.True(Find(Of Button)(uc, "cmdSave").Enabled)
             Assert.Equal("Turnhalle Schule", Value("select projektname from t_baup_projektdaten where projektnr='1000003'"))
-            Find(Of Button)(uc, "cmdClose").PerformClick()
+            Press(uc, "cmdClose")
             Assert.Equal("Turnhalle Schule", name.Text)
             Assert.False(Find(Of Button)(uc, "cmdSave").Enabled)
 
@@ -168,8 +180,8 @@ Public Class ProjectNodeTests
             Find(Of TextBox)(uc, "tbGruppierung").Text = "G9"
             ChoosePersons("Referent")
             Click(Find(Of PictureBox)(uc, "imgBauleiter"))
-            Find(Of Button)(uc, "cmdStatus").PerformClick()
-            Find(Of Button)(uc, "cmdSave").PerformClick()
+            Press(uc, "cmdStatus")
+            Press(uc, "cmdSave")
             Assert.Equal("Turnhalle Neubau", Value("select projektname from t_baup_projektdaten where projektnr='1000003'"))
             Assert.Equal("Turnhalle Neubau|G9|00000051|FREI|20230501", Value("select string_agg(distinct projektbezeichnung || '|' || gruppierung || '|' || veranw_pnr || '|' || systemstatus || '|' || beginn, ',') from t_baup_sap_projekte where projektdefinition like '%1000003'"))
             Assert.Equal("Referent, Rolf", Find(Of TextBox)(uc, "tbBauleiter").Text)
@@ -218,13 +230,13 @@ Public Class ProjectNodeTests
             Assert.Equal({"", "640,00", ""}, Rows(g, "colEingabewert"))
             Type(g, 0, "colEingabewert", "1250,5")
             Type(g, 1, "colEingabewert", "650,5")
-            Find(Of Button)(uc, "cmdSave").PerformClick()
+            Press(uc, "cmdSave")
             Assert.Equal("4:1250.5,110:650.5", Value("select string_agg(lookupid || ':' || wert, ',' order by lookupid) from t_baup_bezugsgroessen_lookup where projektautoid=1"))
-            Find(Of Button)(uc, "cmdAbschliessen").PerformClick()
-            Assert.Equal("true", Value("select bezugsgroessen_vollstaendig from t_baup_projektdaten where autoid=1").ToLower())
+            Press(uc, "cmdAbschliessen")
+            Assert.Equal("True", Value("select bezugsgroessen_vollstaendig from t_baup_projektdaten where autoid=1"))
             Assert.True(g.Columns("colEingabewert").ReadOnly)
-            Find(Of Button)(uc, "cmdQuittierungAufheben").PerformClick()
-            Assert.Equal("false", Value("select bezugsgroessen_vollstaendig from t_baup_projektdaten where autoid=1").ToLower())
+            Press(uc, "cmdQuittierungAufheben")
+            Assert.Equal("False", Value("select bezugsgroessen_vollstaendig from t_baup_projektdaten where autoid=1"))
             Assert.False(g.Columns("colEingabewert").ReadOnly)
         End Using
     End Sub
@@ -254,20 +266,13 @@ Public Class ProjectNodeTests
                                   f.AddDocument(doc)
                                   f.Close()
                               End Sub)
-            Find(Of Button)(uc, "cmdAdd").PerformClick()
+            Press(uc, "cmdAdd")
             Assert.Equal({"Bauvertrag", "Leistungsverzeichnis", "Abnahme"}, Rows(g, "colBezeichnung"))
             ClickCell(g, 2, "colBezeichnung")
             Assert.True(IO.File.Exists(IO.Path.Combine(dir, "opened")))
             IO.Directory.Delete(dir, True)
         End Using
     End Sub
-    ''' <summary>The style CellFormatting gives a grid cell.</summary>
-    Private Shared Function Style(g As DataGridView, row As Integer, col As String) As DataGridViewCellFormattingEventArgs
-        Dim c = g.Rows(row).Cells(col)
-        Dim e As New DataGridViewCellFormattingEventArgs(c.ColumnIndex, row, c.Value, GetType(String), c.InheritedStyle.Clone())
-        GetType(DataGridView).GetMethod("OnCellFormatting", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {e})
-        Return e
-    End Function
 
     <Fact>
     Public Sub KostenuebersichtPerYearAndAllYearsSavedForManualProject()
@@ -277,7 +282,7 @@ Public Class ProjectNodeTests
             Dim jahr = Find(Of NumericUpDown)(uc, "tbJahr")
             Assert.Equal({2023D, 2024D, 2024D}, {jahr.Minimum, jahr.Maximum, jahr.Value})
             Assert.Equal({"LIG-Projekte     bud.wirksame Summe", "PRO UH.1000003 Turnhalle Schule", "Unterhalt Halle", "GBM-Projekte     bud.wirksame Summe", "PRO LH.1000003 Turnhalle Schule", "Turnhalle", "100 Hallenboden",
-                          "Summe LIG und GBM-Projekte   bud.wirksame Summe", "PRO 0 Turnhalle Schule", "Turnhalle", "Unterhalt Halle", "100 Hallenboden"}.Take(8), Rows(g, "colIdentifikation").Take(8))
+                          "Summe LIG und GBM-Projekte   bud.wirksame Summe", "PRO 0 Turnhalle Schule"}, Rows(g, "colIdentifikation").Take(9))
             Assert.Equal("44", Style(g, 6, "colSchaetzkostenProzent").Value.ToString())
             Assert.Equal({"#fbc36e", "#f0f008", "#fefeb8"}, {0, 5, 6}.Select(Function(r) ColorTranslator.ToHtml(Style(g, r, "colBudget").CellStyle.BackColor).ToLower()))
             Assert.Equal("64.500,00", Find(Of TextBox)(uc, "tbTextbox2").Text)
@@ -285,7 +290,7 @@ Public Class ProjectNodeTests
 
             Type(g, 6, "colBudget", "52000")
             Find(Of TextBox)(uc, "tbTextbox1").Text = "250000"
-            Find(Of Button)(uc, "cmdSave").PerformClick()
+            Press(uc, "cmdSave")
             Assert.Equal("52000,00", Value("select budget from t_baup_sap_projekte where psp_element_identifikation='LH.1000003.100' and jahr=2024"))
             Assert.Equal("250000,00", Value("select schaetzkosten from t_baup_projektstammdaten_kosten where projektnr='1000003'"))
 
@@ -298,12 +303,12 @@ Public Class ProjectNodeTests
             Assert.Equal("320.000,00", g.Rows(5).Cells("colBudget").FormattedValue)
             Assert.Equal("164.000,00", Find(Of TextBox)(uc, "tbTextbox2").Text)
 
-            Find(Of Button)(uc, "cmdSchnelleUebersicht").PerformClick()
+            Press(uc, "cmdSchnelleUebersicht")
             Dim rep = Application.OpenForms.OfType(Of FReports)().Single()
             Assert.Contains("Projektskostenbericht", rep.ReportText)
             Assert.Contains("@projects = 1000003", rep.ReportText)
             rep.Close()
-            Assert.True(DirectCast(Pick(PMOf(uc), "Dachsanierung Rathaus", "Kostenübersicht").Controls.Find("dgStamm", True)(0), DataGridView).ReadOnly)
+            Assert.True(Find(Of DataGridView)(Pick(PMOf(uc), "Dachsanierung Rathaus", "Kostenübersicht"), "dgStamm").ReadOnly)
         End Using
     End Sub
 
@@ -346,22 +351,22 @@ Public Class ProjectNodeTests
             Find(Of TextBox)(uc, "tbTextbox1").Text = "Schnitt A-A"
             Find(Of TextBox)(uc, "tbTextbox2").Text = "Entwurf"
             Find(Of DateTimePicker)(uc, "dtpKosten").Value = New Date(2024, 5, 20)
-            Find(Of Button)(uc, "cmdAdd").PerformClick()
+            Press(uc, "cmdAdd")
             Assert.Equal("2024-05-20 00:00:00|Entwurf", Value("select datum || '|' || bemerkung from t_baup_plandaten where bezeichnung='Schnitt A-A'"))
             Type(g, 0, "colBezeichnung", "Bestandspläne Dach und Traufe")
-            Find(Of Button)(uc, "cmdSave").PerformClick()
+            Press(uc, "cmdSave")
             Assert.Equal("01.02.2024", Value("select datum from t_baup_plandaten where bezeichnung='Bestandspläne Dach und Traufe'"))
             ClickCell(g, Array.IndexOf(Rows(g, "colBezeichnung"), "Ausführungsplan Dach"), "colDelete")
             Assert.Equal({"Bestandspläne Dach und Traufe", "Schnitt A-A"}, Rows(g, "colBezeichnung").OrderBy(Function(x) x))
 
-            Find(Of Button)(uc, "cmdAbschliessen").PerformClick()
-            Assert.Equal("true", Value("select plandaten_vollstaendig from t_baup_projektdaten where autoid=1").ToLower())
-            Find(Of Button)(uc, "cmdQuittierungAufheben").PerformClick()
-            Assert.Equal("false", Value("select plandaten_vollstaendig from t_baup_projektdaten where autoid=1").ToLower())
-            Find(Of Button)(uc, "cmdAbschliessenBestand").PerformClick()
+            Press(uc, "cmdAbschliessen")
+            Assert.Equal("True", Value("select plandaten_vollstaendig from t_baup_projektdaten where autoid=1"))
+            Press(uc, "cmdQuittierungAufheben")
+            Assert.Equal("False", Value("select plandaten_vollstaendig from t_baup_projektdaten where autoid=1"))
+            Press(uc, "cmdAbschliessenBestand")
             Assert.Equal("0000001", Value("select plandaten_bestand from t_baup_projektdaten where autoid=1"))
             Assert.Contains("Admin, Anna", Find(Of Label)(uc, "lbTextAbstimmungBestand").Text)
-            Find(Of Button)(uc, "cmdAufhebenBestand").PerformClick()
+            Press(uc, "cmdAufhebenBestand")
             Assert.Equal("", Value("select plandaten_bestand from t_baup_projektdaten where autoid=1"))
         End Using
     End Sub
@@ -383,8 +388,7 @@ Public Class ProjectNodeTests
     Public Sub MissingFoldersAttachNothing()
         Using boxes As New MessageBoxes()
             GbmRoot = IO.Path.Combine(Example, "plaene")
-            Dim pm = OpenPMMain(100)
-            PlugInManager.Instance.PlansRoot = IO.Path.Combine(Example, "plaene")
+            Dim pm = PMOf(Open(100, "Turnhalle Schule"))
             For Each n In {"Plandaten", "Projektsabwicklung"}
                 Dim uc = Pick(pm, "Turnhalle Schule", n)
                 Assert.Equal(n, Find(Of Label)(uc, "lbUeberschrift").Text)

@@ -106,6 +106,15 @@ Public Class ProjectNodeTests
         Return e
     End Function
 
+    ''' <summary>A document that, when started, writes the file "opened" beside it.</summary>
+    Private Shared Function Script() As String
+        Dim dir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "garlaren-doc-" & Guid.NewGuid().ToString("N"))).FullName
+        Dim doc = IO.Path.Combine(dir, "Abnahme.sh")
+        IO.File.WriteAllText(doc, "#!/bin/sh" & vbLf & "echo geöffnet > """ & dir & "/opened""" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x """ & doc & """").WaitForExit()
+        Return doc
+    End Function
+
     Private Shared Function Rows(g As DataGridView, col As String) As String()
         Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(col).FormattedValue).Trim()).ToArray()
     End Function
@@ -255,10 +264,8 @@ Public Class ProjectNodeTests
     <Fact>
     Public Sub DokumenteListsAddsAndOpensDocuments()
         Using New MessageBoxes()
-            Dim dir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "garlaren-doc-" & Guid.NewGuid().ToString("N"))).FullName
-            Dim doc = IO.Path.Combine(dir, "Abnahme.sh")
-            IO.File.WriteAllText(doc, "#!/bin/sh" & vbLf & "echo geöffnet > """ & dir & "/opened""" & vbLf)
-            Diagnostics.Process.Start("chmod", "+x """ & doc & """").WaitForExit()
+            Dim doc = Script()
+            Dim dir = IO.Path.GetDirectoryName(doc)
             Dim uc = Open(100, "Dachsanierung Rathaus", "Dokumente")
             Dim g = Find(Of DataGridView)(uc, "dgStamm")
             Assert.Equal({"Bauvertrag", "Leistungsverzeichnis"}, Rows(g, "colBezeichnung"))
@@ -269,6 +276,27 @@ Public Class ProjectNodeTests
             Press(uc, "cmdAdd")
             Assert.Equal({"Bauvertrag", "Leistungsverzeichnis", "Abnahme"}, Rows(g, "colBezeichnung"))
             ClickCell(g, 2, "colBezeichnung")
+            Assert.True(IO.File.Exists(IO.Path.Combine(dir, "opened")))
+            IO.Directory.Delete(dir, True)
+        End Using
+    End Sub
+
+    ''' <summary>Without write rights a document opens from its file path\label.ext; a missing file is reported.</summary>
+    <Fact>
+    Public Sub LockedUserOpensDocumentFromItsFile()
+        Using boxes As New MessageBoxes()
+            Dim dir = IO.Path.GetDirectoryName(Script())
+            Dim pm = OpenPMMain(500)
+            Ds.ExcecuteNonQuery("update ixdoc set path='" & dir & "', label=case when ext='pdf' then 'Abnahme' else label end, ext=case when ext='pdf' then 'sh' else ext end")
+            TORTERIO.HostSettings.Values("Security.Projektmanagement.Write") = "False"
+            Dim g = Find(Of DataGridView)(Pick(pm, "Dachsanierung Rathaus", "Dokumente"), "dgStamm")
+            ClickCell(g, Array.IndexOf(Rows(g, "colBezeichnung"), "Leistungsverzeichnis"), "colBezeichnung")
+            Assert.Equal("Dokument wurde nicht gefunden!" & vbCrLf & dir & "\Leistungsverzeichnis.txt", boxes.Shown.Single())
+            ClickCell(g, Array.IndexOf(Rows(g, "colBezeichnung"), "Bauvertrag"), "colBezeichnung")
+            Dim t = Now
+            While Not IO.File.Exists(IO.Path.Combine(dir, "opened")) AndAlso (Now - t).TotalSeconds < 10
+                Application.DoEvents()
+            End While
             Assert.True(IO.File.Exists(IO.Path.Combine(dir, "opened")))
             IO.Directory.Delete(dir, True)
         End Using

@@ -323,10 +323,11 @@ Namespace TORTERIO.BLL.DRARALIO
                 m_ds.GetNewParameter("@cat", m_Cat), m_ds.GetNewParameter("@wid", m_Type), m_ds.GetNewParameter("@key", m_Key))
         End Sub
 
-        ''' <summary>Stores a file as a document of this category and key.</summary>
+        ''' <summary>Stores a file as a document of this category and key; label and ext (no dot) are what readers build path\label.ext from.</summary>
         Public Sub AddDocument(file As String)
-            Dim id = CInt(m_ds.GetValue("insert into ixdoc (name, path, ext, tooltip, label) values (@name, @path, @ext, @name, @name) returning id",
-                m_ds.GetNewParameter("@name", Path.GetFileName(file)), m_ds.GetNewParameter("@path", Path.GetDirectoryName(file)), m_ds.GetNewParameter("@ext", Path.GetExtension(file))))
+            Dim id = CInt(m_ds.GetValue("insert into ixdoc (name, path, ext, tooltip, label) values (@name, @path, @ext, @name, @label) returning id",
+                m_ds.GetNewParameter("@name", Path.GetFileName(file)), m_ds.GetNewParameter("@path", Path.GetDirectoryName(file)), m_ds.GetNewParameter("@ext", Path.GetExtension(file).TrimStart("."c)),
+                m_ds.GetNewParameter("@label", Path.GetFileNameWithoutExtension(file))))
             m_ds.ExcecuteNonQuery("insert into t_doc_ext (categoryid, wid, docid, bezeichnung, rkv_id, datum_beginn) values (@cat, @wid, @id, @bez, @key, localtimestamp)",
                 m_ds.GetNewParameter("@cat", m_Cat), m_ds.GetNewParameter("@wid", m_Type), m_ds.GetNewParameter("@id", id), m_ds.GetNewParameter("@bez", Path.GetFileNameWithoutExtension(file)), m_ds.GetNewParameter("@key", m_Key))
             LoadDocuments()

@@ -23,8 +23,8 @@ insert into qrr_raum (rkv_id, flaeche) values
  ('100001-001-0001', 350.5),
  ('100001-001-0002', 300);
 insert into ixdoc (name, path, ext, tooltip, label) values
- ('Bauvertrag.pdf', '/tmp/garlaren/dokumente', '.pdf', 'Bauvertrag', 'Bauvertrag'),
- ('Leistungsverzeichnis.txt', '/tmp/garlaren/dokumente', '.txt', 'Leistungsverzeichnis', 'Leistungsverzeichnis');
+ ('Bauvertrag.pdf', '/tmp/garlaren/dokumente', 'pdf', 'Bauvertrag', 'Bauvertrag'),
+ ('Leistungsverzeichnis.txt', '/tmp/garlaren/dokumente', 'txt', 'Leistungsverzeichnis', 'Leistungsverzeichnis');
 insert into t_doc_ext (categoryid, wid, docid, az, bezeichnung, datum_vertrag, rkv_id)
  select 900, 901, id, 'AZ-' || id, tooltip, '2024-01-10', '100001-000-1000001' from ixdoc where path = '/tmp/garlaren/dokumente';
 insert into t_baup_plandaten (projektid, datum, bezeichnung, bemerkung)

@@ -235,7 +235,7 @@ Public Class ProjectDataTests
         Using New MessageBoxes()
             Dim uc = OpenNode(Of ucKostenDef)("Def. Kosteneingabe")
             Dim nr = Find(Of ComboBox)(uc, "cmbProjektnr"), id1 = Find(Of ComboBox)(uc, "cmbID1"), id2 = Find(Of ComboBox)(uc, "cmbID2")
-            Assert.Equal({"1000001", "1000002", "2000001", "2000002"}, Items(nr).OrderBy(Function(s) s).ToArray())
+            Assert.Equal({"1000001", "1000002", "1000003", "2000001", "2000002"}, Items(nr).OrderBy(Function(s) s).ToArray())
             nr.SelectedValue = "2000001"
             Assert.Equal("Parkplatz", Find(Of TextBox)(uc, "tbProjektbez").Text)
             Assert.Equal({"300", "400"}, Items(id1).OrderBy(Function(s) s).ToArray())

@@ -32,8 +32,8 @@ Public Class TreeTests
             tree.SelectedNode = Node(tree, "Land")
             Application.DoEvents()
             Dim dg = Grid(pm)
-            Assert.Equal({"Dachsanierung Rathaus", "Fenster Rathaus"}, dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colProjektname").Value.ToString()).ToArray())
-            Assert.Equal({"100", "1"}, dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colStatusSortierung").Value.ToString()).ToArray())
+            Assert.Equal({"Dachsanierung Rathaus", "Fenster Rathaus", "Turnhalle Schule"}, dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colProjektname").Value.ToString()).ToArray())
+            Assert.Equal({"100", "1", "1"}, dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colStatusSortierung").Value.ToString()).ToArray())
             Find(Of TextBox)(Shown(pm), "txtFilter").Text = "Fenster"
             Application.DoEvents()
             Assert.Equal(1, dg.Rows.Count)

@@ -78,18 +78,16 @@ Namespace TORTERIO.PlugInLib
             Process.Start(file)
         End Sub
 
-        ''' <summary>A tree of the drawing files below the plans root with check boxes; the callback sees each check.</summary>
+        ''' <summary>A tree of the drawing files below the plans root (ids from the host's table of them) with check boxes; the callback sees each check.</summary>
         Public Sub SelectDrawingFiles(files As List(Of String), flag As Boolean, onBeforeCheck As TreeViewEventHandler)
             Using f As New Form With {.Text = "Pläne auswählen", .Width = 500, .Height = 500}
                 Dim tv As New TreeView With {.Dock = DockStyle.Fill, .CheckBoxes = True}
                 Dim ok As New Button With {.Text = "OK", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.OK}
                 f.Controls.Add(tv) : f.Controls.Add(ok) : f.AcceptButton = ok
-                Dim id = 0
                 For Each d In If(Directory.Exists(PlansRoot), Directory.GetDirectories(PlansRoot), New String() {})
                     Dim dn As New cFMSTreeNode(0, 0, Nothing, "") With {.Text = Path.GetFileName(d)}
                     For Each fi In Directory.GetFiles(d, "*.*", SearchOption.AllDirectories)
-                        id += 1
-                        Dim fn As New cFMSTreeNode(id, 10, Nothing, fi) With {.Text = Path.GetFileName(fi)}
+                        Dim fn As New cFMSTreeNode(BLL.FMProjektDigitaleBaustelle.DrawingFileId(XMLStructure.XMLProject.ActiveProject.DefaultDataSource, Path.GetFileName(d), fi), 10, Nothing, fi) With {.Text = Path.GetFileName(fi)}
                         dn.Nodes.Add(fn)
                     Next
                     tv.Nodes.Add(dn)

@@ -34,8 +34,9 @@ Public Class CalendarCell
     End Sub
 
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
-        ' Set the value of the editing control to the current cell value.
-        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        ' Set the value of the editing control to the current cell value. The text box cell's
+        ' base is not called: on .NET it only sets up text boxes, on Mono it puts its own text box
+        ' in place of the date picker.
 
         ' This cast holds because EditType makes the grid create a CalendarEditingControl.
         Dim ctl = DirectCast(DataGridView.EditingControl, CalendarEditingControl)

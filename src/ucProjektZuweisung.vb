@@ -222,8 +222,9 @@ Public Class ucProjektZuweisung
                 If SelectedGroupUid.HasValue Then
                     ' The row must be removed before SetAssignValue runs, because that method
                     ' rebuilds the stored list from the rows that remain. Removing it afterwards
-                    ' would save the deleted ID again.
-                    dg.Rows.RemoveAt(rowIndex)
+                    ' would save the deleted ID again. The bound row is deleted, as RemoveAt does on
+                    ' .NET; Mono's RemoveAt drops only the grid's last row.
+                    DirectCast(dg.Rows(rowIndex).DataBoundItem, DataRowView).Delete()
                     SetAssignValue(assignTyp, dg, valCol, String.Empty)
                 End If
             End If
@@ -384,12 +385,13 @@ Public Class ucProjektZuweisung
                 MsgBox("Der Gruppenname darf nicht leer sein!", MsgBoxStyle.Exclamation)
                 ' A blank name is not stored. The pending change on the bound row is rejected
                 ' instead.
-                DirectCast(dgZuweisungen.Rows(e.RowIndex).DataBoundItem, DataRow).RejectChanges()
+                DirectCast(dgZuweisungen.Rows(e.RowIndex).DataBoundItem, DataRowView).Row.RejectChanges()
                 Exit Sub
             End If
-            ' After saving, the groups are loaded again so the grid matches the stored names.
+            ' After saving, the groups are loaded again so the grid matches the stored names: once
+            ' the edit has ended, since rebinding the grid while it commits the cell commits again.
             BLL.FMProjektDigitaleBaustelle.SetOrUpdateProjectGroup(m_ds, PlugInManager.Instance.SecurityProvider.CurrentUser.ID, m_ProjektID, dgZuweisungen.Rows(e.RowIndex).Cells("colGroupUID").Value, newGroupName)
-            LoadDatenGroups()
+            BeginInvoke(New MethodInvoker(AddressOf LoadDatenGroups))
         End If
     End Sub
 

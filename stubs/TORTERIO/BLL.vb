@@ -21,8 +21,11 @@ Namespace TORTERIO.BLL
 
         Public Shared Sub AddLinkColumnToDG(dg As DataGridView, name As String, header As String, field As String, width As Integer,
                                             Optional mode As DataGridViewAutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None, Optional [readOnly] As Boolean = True, Optional visible As Boolean = True)
-            dg.Columns.Add(New DataGridViewLinkColumn With {.Name = name, .HeaderText = header, .DataPropertyName = field, .Width = width, .AutoSizeMode = CType(CInt(mode), DataGridViewAutoSizeColumnMode),
-                .ReadOnly = [readOnly], .Visible = visible, .Text = header, .UseColumnTextForLinkValue = (field = "")})
+            Dim c As New DataGridViewLinkColumn With {.Name = name, .HeaderText = header, .DataPropertyName = field, .Width = width, .AutoSizeMode = CType(CInt(mode), DataGridViewAutoSizeColumnMode),
+                .ReadOnly = [readOnly], .Visible = visible}
+            dg.Columns.Add(c)
+            c.Text = header ' after Add: Mono's link column redraws its grid when these change
+            c.UseColumnTextForLinkValue = (field = "")
         End Sub
 
         Public Shared Sub AddDeleteColumnToDG(dg As DataGridView)

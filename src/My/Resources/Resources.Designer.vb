@@ -49,10 +49,11 @@ Namespace My.Resources
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Icon similar to (Icon).
         '''</summary>
-        Friend ReadOnly Property blank() As System.Drawing.Icon
+        Friend ReadOnly Property blank() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("blank", resourceCulture)
-                Return CType(obj,System.Drawing.Icon)
+                'As a Bitmap: Mono's image cells do not convert an Icon value to an Image as .NET does.
+                Return CType(obj,System.Drawing.Icon).ToBitmap()
             End Get
         End Property
         

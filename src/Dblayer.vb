@@ -166,7 +166,7 @@ Public Class Dblayer
 
 	Public Shared Sub DeleteKategorie(ds As TORTERIO.XMLStructure.TORTERIODataSource, autoid As Integer)
 		Try
-			Dim sql As String = "delete from t_baup_kategorie where autoid=" & autoid
+			Dim sql As String = "delete from t_baup_kategorien where autoid=" & autoid
 			ds.ExcecuteNonQuery(sql)
 		Catch ex As Exception
 			MsgBox("Fehler beim Löschen. " + ex.Message, MsgBoxStyle.Critical)

@@ -340,6 +340,7 @@ Partial Public Class ucStammdaten
             AddTextboxColumnToDG(dgStamm, "colBezeichnung", "Bezeichnung", "bezeichnung", 250, 200, DataGridViewAutoSizeColumnsMode.Fill, False, True, "", DataGridViewContentAlignment.MiddleLeft)
             AddTextboxColumnToDG(dgStamm, "colJahr", "Jahr", "jahr", 4, 40, DataGridViewAutoSizeColumnsMode.None, True, True, "", DataGridViewContentAlignment.MiddleLeft)
             AddTextboxColumnToDG(dgStamm, "colFaktor", "Verkettungsfaktor", "faktor", 10, 130, DataGridViewAutoSizeColumnsMode.None, False, True, "", DataGridViewContentAlignment.MiddleRight)
+            dgAddDeleteColumn(dgStamm)
             AddTextboxColumnToDG(dgStamm, "colAutoId", "autoid", "autoid", 100, 10, DataGridViewAutoSizeColumnsMode.None, True, False, "", DataGridViewContentAlignment.MiddleLeft)
             DataGridViewServiceProvider.Register(dgStamm)
 

@@ -82,6 +82,8 @@ Public Class FLookup
                         Dblayer.UpdateLookup(m_ds, r, CStr(r("short", DataRowVersion.Original)))
                 End Select
             Next
+            ' The saved names become the originals, so a later rename or discard starts from them.
+            m_dt.AcceptChanges()
 
             cmdSave.Enabled = False
             cmdVerwerfen.Enabled = False

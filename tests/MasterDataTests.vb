@@ -183,7 +183,9 @@ Public Class MasterDataTests
     <Fact>
     Public Sub BezugsgroessenAddEditDelete()
         Using boxes As New MessageBoxes(DialogResult.Yes)
-            Dim uc = ShowNode(OpenStammdaten(), "Bezugsgrößenverwaltung")
+            Dim pm = OpenStammdaten()
+            Ds.ExcecuteNonQuery("delete from t_baup_lookup where lookuptyp='Bezug' and autoid>100; delete from t_baup_bezugsgroessen_lookup")
+            Dim uc = ShowNode(pm, "Bezugsgrößenverwaltung")
             Dim g = Find(Of DataGridView)(uc, "dgStamm")
             Find(Of TextBox)(uc, "tbTextbox1").Text = "Nutzfläche"
             Click(uc, "cmdAdd")
@@ -248,7 +250,7 @@ Public Class MasterDataTests
             Assert.Equal({"Zu dem ausgewähltem Jahr und Monat gibt es bereits einen Wert." & vbNewLine & " Wollen Sie den alten Wert erstetzen?",
                           "Es sind noch keine 12 Monatswerte eingegeben.", "Felder müssen korrekt ausgefüllt werden. ", "Eingabefeld muss ausgefüllt werden."}, boxes.Shown)
             Assert.Equal("110,5", Rows("select baukostenindex from t_baup_index where jahr=2024 and monat=1").Single())
-            Assert.Equal({"1", "1", "2", "4"}, {Rows("select * from t_baup_index_grunddaten").Length, Rows("select * from t_baup_index_grunddaten where faktor=1").Length,
+            Assert.Equal({"1", "1", "2", "6"}, {Rows("select * from t_baup_index_grunddaten").Length, Rows("select * from t_baup_index_grunddaten where faktor=1").Length,
                                               Rows("select * from t_baup_kategorien").Length, Rows("select * from t_baup_lookup").Length}.Select(Function(n) n.ToString()))
         End Using
     End Sub

@@ -14,6 +14,7 @@ Namespace Host
         Public Sub New(plugIn As AbstractPlugInUC)
             Text = "Host"
             Width = 1200 : Height = 800
+            WindowState = FormWindowState.Maximized
             m_PlugIn = plugIn
             plugIn.PlugInManager = PlugInManager.Instance
             plugIn.ContainerForm = Me

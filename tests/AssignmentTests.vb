@@ -17,15 +17,6 @@ Public Class AssignmentTests
         Return pm.Controls.Find(GetType(T).Name, True).Cast(Of T).Single()
     End Function
 
-    ''' <summary>A click on a cell, as the grid reports it.</summary>
-    Private Shared Sub ClickCell(dg As DataGridView, col As String, row As Integer)
-        Dim e As New DataGridViewCellEventArgs(dg.Columns(col).Index, row)
-        For Each m In {"OnCellClick", "OnCellContentClick"}
-            GetType(DataGridView).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dg, {e})
-        Next
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>Edits a cell as a user does: begin, change, end.</summary>
     Private Shared Sub Edit(dg As DataGridView, col As String, row As Integer, value As Object)
         dg.CurrentCell = dg.Rows(row).Cells(col)

@@ -27,23 +27,6 @@ Public Class MasterDataTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>Clicks the content of a grid cell, as the mouse does.</summary>
-    Private Shared Sub ClickCell(g As DataGridView, col As String, row As Integer)
-        GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.Columns(col).Index, row)})
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>Types a value into a grid cell and commits it as Enter does; False (and the edit undone) when the grid refused it.</summary>
-    Private Shared Function EditCell(g As DataGridView, col As String, row As Integer, text As String) As Boolean
-        g.CurrentCell = g.Rows(row).Cells(col)
-        g.BeginEdit(True)
-        g.EditingControl.Text = text
-        Dim ok = g.EndEdit()
-        If ok Then g.BindingContext(g.DataSource).EndCurrentEdit() Else g.CancelEdit() : g.EndEdit()
-        Application.DoEvents()
-        Return ok
-    End Function
-
     ''' <summary>Answers the next dialog of type T that opens (ShowDialog blocks the test's thread) from a timer.</summary>
     Private Shared Function OnDialog(Of T As Form)(answer As Action(Of T)) As Timer
         m_DialogError = Nothing

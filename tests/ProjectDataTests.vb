@@ -39,21 +39,6 @@ Public Class ProjectDataTests
                                                        End Sub)
     End Sub
 
-    Private Shared Sub ClickCell(g As DataGridView, col As String, row As Integer)
-        GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {New DataGridViewCellEventArgs(g.Columns(col).Index, row)})
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>Types a value into a grid cell; returns whether the grid accepted it.</summary>
-    Private Shared Function EditCell(g As DataGridView, col As String, row As Integer, text As String) As Boolean
-        g.CurrentCell = g.Rows(row).Cells(col)
-        g.BeginEdit(True)
-        g.EditingControl.Text = text
-        Dim ok = g.EndEdit()
-        If ok Then g.BindingContext(g.DataSource).EndCurrentEdit()
-        Return ok
-    End Function
-
     Private Shared Function Rows(sql As String) As String()
         Return Ds.RunQuery(sql).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) Convert.ToString(v)))).ToArray()
     End Function

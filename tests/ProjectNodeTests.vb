@@ -53,15 +53,6 @@ Public Class ProjectNodeTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>A click on a grid cell: raises CellClick and CellContentClick as the grid does.</summary>
-    Private Shared Sub ClickCell(g As DataGridView, row As Integer, col As String)
-        Dim e As New DataGridViewCellEventArgs(g.Columns(col).Index, row)
-        For Each m In {"OnCellClick", "OnCellContentClick"}
-            GetType(DataGridView).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, {e})
-        Next
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>Types a value into a grid cell and presses Enter (to the next row) as the user does.</summary>
     Private Shared Sub Type(g As DataGridView, row As Integer, col As String, text As String)
         g.CurrentCell = g.Rows(row).Cells(col)
@@ -154,7 +145,7 @@ Public Class ProjectNodeTests
             Assert.Equal("Dach undicht|0000001;0000005;|0000006;|20240115-20250331", Value("select bemerkung || '|' || beteiligte || '|' || projektleiter || '|' || projektbeginn || '-' || projektende from t_baup_projektdaten where autoid=1"))
             Assert.Equal("Admin, Anna;Referent, Rolf", Find(Of TextBox)(uc, "tbBeteiligte").Text)
 
-            ClickCell(grid, 0, "colDelete")
+            ClickCell(grid, "colDelete", 0)
             Assert.Equal({"Neubau"}, Rows(grid, "colKategorie"))
             Assert.Equal("3", Value("select string_agg(lookupid::text, ',') from t_baup_kategorieprojekt where projektid=1"))
 
@@ -275,7 +266,7 @@ Public Class ProjectNodeTests
                               End Sub)
             Press(uc, "cmdAdd")
             Assert.Equal({"Bauvertrag", "Leistungsverzeichnis", "Abnahme"}, Rows(g, "colBezeichnung"))
-            ClickCell(g, 2, "colBezeichnung")
+            ClickCell(g, "colBezeichnung", 2)
             Assert.True(IO.File.Exists(IO.Path.Combine(dir, "opened")))
             IO.Directory.Delete(dir, True)
         End Using
@@ -290,9 +281,9 @@ Public Class ProjectNodeTests
             Ds.ExcecuteNonQuery("update ixdoc set path='" & dir & "', label=case when ext='pdf' then 'Abnahme' else label end, ext=case when ext='pdf' then 'sh' else ext end")
             TORTERIO.HostSettings.Values("Security.Projektmanagement.Write") = "False"
             Dim g = Find(Of DataGridView)(Pick(pm, "Dachsanierung Rathaus", "Dokumente"), "dgStamm")
-            ClickCell(g, Array.IndexOf(Rows(g, "colBezeichnung"), "Leistungsverzeichnis"), "colBezeichnung")
+            ClickCell(g, "colBezeichnung", Array.IndexOf(Rows(g, "colBezeichnung"), "Leistungsverzeichnis"))
             Assert.Equal("Dokument wurde nicht gefunden!" & vbCrLf & dir & "\Leistungsverzeichnis.txt", boxes.Shown.Single())
-            ClickCell(g, Array.IndexOf(Rows(g, "colBezeichnung"), "Bauvertrag"), "colBezeichnung")
+            ClickCell(g, "colBezeichnung", Array.IndexOf(Rows(g, "colBezeichnung"), "Bauvertrag"))
             Dim t = Now
             While Not IO.File.Exists(IO.Path.Combine(dir, "opened")) AndAlso (Now - t).TotalSeconds < 10
                 Application.DoEvents()
@@ -384,7 +375,7 @@ Public Class ProjectNodeTests
             Type(g, 0, "colBezeichnung", "Bestandspläne Dach und Traufe")
             Press(uc, "cmdSave")
             Assert.Equal("01.02.2024", Value("select datum from t_baup_plandaten where bezeichnung='Bestandspläne Dach und Traufe'"))
-            ClickCell(g, Array.IndexOf(Rows(g, "colBezeichnung"), "Ausführungsplan Dach"), "colDelete")
+            ClickCell(g, "colDelete", Array.IndexOf(Rows(g, "colBezeichnung"), "Ausführungsplan Dach"))
             Assert.Equal({"Bestandspläne Dach und Traufe", "Schnitt A-A"}, Rows(g, "colBezeichnung").OrderBy(Function(x) x))
 
             Press(uc, "cmdAbschliessen")

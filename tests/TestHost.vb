@@ -59,6 +59,26 @@ Public Module TestHost
         Return DirectCast(parent.Controls.Find(name, True).Single(), T)
     End Function
 
+    ''' <summary>A click on a grid cell: raises CellClick and CellContentClick as the grid does.</summary>
+    Public Sub ClickCell(g As DataGridView, col As String, row As Integer)
+        Dim e As New DataGridViewCellEventArgs(g.Columns(col).Index, row)
+        For Each m In {"OnCellClick", "OnCellContentClick"}
+            GetType(DataGridView).GetMethod(m, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {e})
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Types a value into a grid cell and commits it as Enter does; False (and the edit undone) when the grid refused it.</summary>
+    Public Function EditCell(g As DataGridView, col As String, row As Integer, text As String) As Boolean
+        g.CurrentCell = g.Rows(row).Cells(col)
+        g.BeginEdit(True)
+        g.EditingControl.Text = text
+        Dim ok = g.EndEdit()
+        If ok Then g.BindingContext(g.DataSource).EndCurrentEdit() Else g.CancelEdit() : g.EndEdit()
+        Application.DoEvents()
+        Return ok
+    End Function
+
     ''' <summary>The texts of the tree's nodes, depth first, indented by level.</summary>
     Public Function TreeText(nodes As TreeNodeCollection) As List(Of String)
         Dim res As New List(Of String)

@@ -84,7 +84,7 @@ Namespace TORTERIO.BLL
 
         ''' <summary>The group's companies (the host's company table keeps no trade or address).</summary>
         Public Shared Function GetProjektFirmen(ds As TORTERIODataSource, projektId As Integer, group As Guid) As DataTable
-            Return Query(ds, "select f.firma as ""Firma"", null::varchar as ""Gewerk"", null::varchar as ""Adresse"", f.autoid as ""FirmenID"" from " & Ids & "join t_firmenverwaltung f on f.autoid::text=v.id", projektId, group, ProjektMgmtAssignTypes.Firmen)
+            Return Query(ds, "select f.firma as ""Firma"", f.gewerk as ""Gewerk"", f.adresse as ""Adresse"", f.autoid as ""FirmenID"" from " & Ids & "join t_firmenverwaltung f on f.autoid::text=v.id", projektId, group, ProjektMgmtAssignTypes.Firmen)
         End Function
 
         Public Shared Function GetProjektUser(ds As TORTERIODataSource, projektId As Integer, group As Guid) As DataTable

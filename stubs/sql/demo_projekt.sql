@@ -1,9 +1,9 @@
 -- Example data for a project's assignments: companies with contacts, graphic elements of the
 -- drawing, the milestone catalogue, and for project 1 a company, a milestone and a group.
-insert into t_firmenverwaltung (firma, projekt) values
- ('Dachbau Meier GmbH', true),
- ('Elektro Schmidt KG', true),
- ('Fensterbau Huber', true);
+insert into t_firmenverwaltung (firma, gewerk, adresse, projekt) values
+ ('Dachbau Meier GmbH', 'Dach', 'Ziegelweg 2', true),
+ ('Elektro Schmidt KG', 'Elektro', 'Am Strom 7', true),
+ ('Fensterbau Huber', 'Fenster', 'Glasgasse 4', true);
 insert into t_firmenverwaltung_ansprechpartner (firmenid, ansprechperson, funktion, email, telefon, mobil, fax, anmerkung, ansprechtyp)
 select autoid, p, f, e, t, '', '', '', 1 from t_firmenverwaltung join (values
  ('Dachbau Meier GmbH', 'Meier, Max', 'Geschäftsführer', 'meier@dachbau.example', '0711 100'),

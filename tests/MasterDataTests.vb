@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports GarlaRen
 Imports TORTERIO.BLL
 Imports TORTERIO.BLL.DRARALIO

@@ -1,5 +1,3 @@
-Imports System.Drawing
-Imports System.Reflection
 Imports GarlaRen
 Imports TORTERIO.BLL
 Imports TORTERIO.BLL.DRARALIO

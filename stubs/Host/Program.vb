@@ -1,9 +1,6 @@
 ' Stand-in for the host program: reads its settings (App.config), sets the German culture,
 ' creates the data source, the active project and the plug-in manager, constructs the service
 ' plug-in and PMMain, and shows PMMain in the host window.
-Imports System.Configuration
-Imports System.Globalization
-Imports System.Threading
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.XMLStructure
 

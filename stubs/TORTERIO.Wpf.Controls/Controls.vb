@@ -1,7 +1,5 @@
 ' Stand-ins for WPF controls the plug-in's windows name: the host's DataViewFilter
 ' (TORTERIO.Wpf.Controls), MahApps' NumericUpDown and Prism's DelegateCommand.
-Imports System.Windows.Input
-Imports System.Windows.Markup
 
 <Assembly: XmlnsDefinition("http://metro.mahapps.com/winfx/xaml/controls", "MahApps.Metro.Controls")>
 

@@ -1,7 +1,5 @@
 ' Stand-in for the host's business layer (TORTERIO.BLL): grid helpers, the host's data layers
 ' (parameterised SQL on the host tables of stubs/sql/host.sql) and the row writer.
-Imports System.Globalization
-Imports System.IO
 Imports TORTERIO.XMLStructure
 
 Namespace TORTERIO.BLL

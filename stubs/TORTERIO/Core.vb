@@ -1,9 +1,5 @@
 ' Stand-in for the host framework's root services (TORTERIO namespace): logging, host
 ' properties, session values, the grid filter box and the advanced grid.
-Imports System.ComponentModel
-Imports System.Configuration
-Imports System.Globalization
-Imports System.IO
 
 Namespace TORTERIO
 

@@ -1,8 +1,6 @@
 ' Stand-in for the host's dialogs and security (TORTERIO.BLL, .DRARALIO, .Persons, .Documents,
 ' .FmsTreeNodes): small windows that list real rows or files and return the user's choice;
 ' the report renderer is not rebuilt (FReports names the report and its parameters).
-Imports System.Configuration
-Imports System.IO
 Imports TORTERIO.XMLStructure
 
 Namespace TORTERIO.BLL

@@ -2,9 +2,6 @@
 ' it keeps the cells of its workbooks, reads and writes ranges (Value2 as 1-based arrays), saves a
 ' workbook as a tab-separated file, opens such a file, and shows the active sheet in a window
 ' while Visible.
-Imports System.IO
-Imports System.Runtime.InteropServices
-Imports System.Text.RegularExpressions
 
 Namespace Excel
     <ComVisible(True), ProgId("Excel.Application")>

@@ -1,7 +1,5 @@
 ' Stand-in for the parts of the host framework that the plug-in names only under the host's
 ' older name ISH: the IPlugIn interface with its parameter types, and the host's search.
-Imports System.Data.Common
-Imports System.Globalization
 
 Namespace ISH
     Public Enum SearchTypeEnum

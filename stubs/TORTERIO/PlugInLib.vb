@@ -1,6 +1,5 @@
 ' Stand-in for the host's plug-in library (TORTERIO.PlugInLib): the plug-in base control, the
 ' plug-in manager, the header control and the plug-in attributes.
-Imports System.IO
 Imports TORTERIO.BLL.DRARALIO
 Imports TORTERIO.BLL.FmsTreeNodes
 

@@ -1,6 +1,5 @@
 ' Stand-in for the host's reminders (TORTERIO.BLL.FMTerminLayer, TORTERIO.PM.Runtime.ClientInterface.PMClient):
 ' one row per program, area and item in the host table t_termine.
-Imports System.Globalization
 Imports TORTERIO.XMLStructure
 
 Namespace TORTERIO.BLL

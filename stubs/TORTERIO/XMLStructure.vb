@@ -1,7 +1,5 @@
 ' Stand-in for the host's data layer (TORTERIO.XMLStructure): runs the plug-in's T-SQL on
 ' PostgreSQL through Npgsql, with the generic rewrites described in shared/database.md.
-Imports System.Text
-Imports System.Text.RegularExpressions
 Imports Npgsql
 Imports NpgsqlTypes
 

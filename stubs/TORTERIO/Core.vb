@@ -119,19 +119,20 @@ Namespace TORTERIO
             Return TryCast(src, DataView)
         End Function
 
+        ''' <summary>The row filter matching rows where any column but the excluded ones contains the text ("" for no text).</summary>
+        Public Shared Function TextFilter(table As DataTable, text As String, Optional exclude As String() = Nothing) As String
+            Dim txt = text.Replace("'", "''").Replace("[", "[[]").Replace("*", "[*]").Replace("%", "[%]")
+            If txt = "" Then Return ""
+            Return String.Join(" OR ", table.Columns.Cast(Of DataColumn).Where(Function(c) exclude Is Nothing OrElse Not exclude.Contains(c.ColumnName)).
+                Select(Function(c) String.Format("Convert([{0}], 'System.String') LIKE '%{1}%'", c.ColumnName, txt)))
+        End Function
+
         Public Sub ApplyFilter()
             Dim dv = View()
             If dv Is Nothing Then Return
             Dim parts As New List(Of String)
-            Dim txt = m_Text.Text.Replace("'", "''").Replace("[", "[[]").Replace("*", "[*]").Replace("%", "[%]")
-            If txt <> "" Then
-                Dim ors As New List(Of String)
-                For Each col As DataColumn In dv.Table.Columns
-                    If ExcludeColumns IsNot Nothing AndAlso ExcludeColumns.Contains(col.ColumnName) Then Continue For
-                    ors.Add(String.Format("Convert([{0}], 'System.String') LIKE '%{1}%'", col.ColumnName, txt))
-                Next
-                If ors.Count > 0 Then parts.Add("(" & String.Join(" OR ", ors) & ")")
-            End If
+            Dim txt = TextFilter(dv.Table, m_Text.Text, ExcludeColumns)
+            If txt <> "" Then parts.Add("(" & txt & ")")
             If Not String.IsNullOrEmpty(FilterPrefix) Then parts.Add("(" & FilterPrefix & ")")
             Dim filter = String.Join(If(FilterPrefixOr, " OR ", " AND "), parts)
             If Not String.IsNullOrEmpty(ManualFilter) Then

@@ -18,10 +18,7 @@ Namespace TORTERIO.BLL
             Grid.DataSource = data
             Controls.Add(Grid) : Controls.Add(FilterText) : Controls.Add(OkButton)
             AcceptButton = OkButton
-            AddHandler FilterText.TextChanged, Sub()
-                                                   Dim t = FilterText.Text.Replace("'", "''").Replace("[", "[[]").Replace("*", "[*]").Replace("%", "[%]")
-                                                   data.DefaultView.RowFilter = If(t = "", "", String.Join(" OR ", data.Columns.Cast(Of DataColumn).Select(Function(c) String.Format("Convert([{0}], 'System.String') LIKE '%{1}%'", c.ColumnName, t))))
-                                               End Sub
+            AddHandler FilterText.TextChanged, Sub() data.DefaultView.RowFilter = DataGridFilterBox.TextFilter(data, FilterText.Text)
         End Sub
 
         Public Function SelectedValues(column As String) As List(Of String)

@@ -82,7 +82,7 @@ Namespace TORTERIO.BLL
             Return ds.RunQuery(sql & OfGroup, ds.GetNewParameter("@pid", projektId), ds.GetNewParameter("@group", group), ds.GetNewParameter("@type", type.ToString()))
         End Function
 
-        ''' <summary>The group's companies (the host's company table keeps no trade or address).</summary>
+        ''' <summary>The group's companies with their trade and address.</summary>
         Public Shared Function GetProjektFirmen(ds As TORTERIODataSource, projektId As Integer, group As Guid) As DataTable
             Return Query(ds, "select f.firma as ""Firma"", f.gewerk as ""Gewerk"", f.adresse as ""Adresse"", f.autoid as ""FirmenID"" from " & Ids & "join t_firmenverwaltung f on f.autoid::text=v.id", projektId, group, ProjektMgmtAssignTypes.Firmen)
         End Function
@@ -92,7 +92,7 @@ Namespace TORTERIO.BLL
         End Function
 
         Public Shared Function GetProjektAnsprechpersonen(ds As TORTERIODataSource, projektId As Integer, group As Guid) As DataTable
-            Return Query(ds, "select f.firma as ""Firma"", null::varchar as ""Gewerk"", a.ansprechperson as ""Ansprechperson"", a.email as ""Email"", a.telefon as ""Telefon"", a.mobil as ""Mobil"", a.autoid as ""AnspID"" from " & Ids &
+            Return Query(ds, "select f.firma as ""Firma"", f.gewerk as ""Gewerk"", a.ansprechperson as ""Ansprechperson"", a.email as ""Email"", a.telefon as ""Telefon"", a.mobil as ""Mobil"", a.autoid as ""AnspID"" from " & Ids &
                 "join t_firmenverwaltung_ansprechpartner a on a.autoid::text=v.id left join t_firmenverwaltung f on f.autoid=a.firmenid", projektId, group, ProjektMgmtAssignTypes.Ansp)
         End Function
 

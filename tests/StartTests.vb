@@ -59,13 +59,9 @@ Public Class StartTests
     <Fact>
     Public Sub ControllerSeesOnlyPropertiesItsProjectPolicyAllows()
         Using New MessageBoxes()
-            TORTERIO.HostSettings.Values("Security.Projektmanagement.Projects") = "000000;000001;100002"
             ResetData(500)
             TORTERIO.HostSettings.Values("Security.Projektmanagement.Projects") = "000000;000001;100002"
-            Dim pm As New PMMain()
-            Dim w As New Host.HostWindow(pm)
-            w.Show()
-            Application.DoEvents()
+            Dim pm = ShowPMMain()
             Dim shown = TreeText(Find(Of TreeView)(pm, "trv1").Nodes).Where(Function(t) t.StartsWith("  ") AndAlso Not t.StartsWith("   ")).Select(Function(t) t.Trim())
             Assert.Equal({"Schule Süd"}, shown.ToArray())
         End Using

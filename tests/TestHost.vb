@@ -45,9 +45,14 @@ Public Module TestHost
         End Get
     End Property
 
-    ''' <summary>PMMain in a shown host window, after its Load.</summary>
+    ''' <summary>PMMain in a shown host window, after its Load, on freshly reset data.</summary>
     Public Function OpenPMMain(level As Integer, Optional pnr As String = "0000001") As GarlaRen.PMMain
         ResetData(level, pnr)
+        Return ShowPMMain()
+    End Function
+
+    ''' <summary>PMMain in a shown host window, after its Load, on the data as it is.</summary>
+    Public Function ShowPMMain() As GarlaRen.PMMain
         Dim pm As New GarlaRen.PMMain()
         Dim w As New Host.HostWindow(pm)
         w.Show()

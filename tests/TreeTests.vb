@@ -117,10 +117,7 @@ Public Class TreeTests
             ResetData(100)
             Ds.ExcecuteNonQuery("insert into fmsproject values (3, 2, 31, 'Bezirk Ost', '6', '000002'), (14, 3, 2, 'Bauhof Ost', '7', '100004');" &
                                 "insert into t_baup_projektdaten (projektnr, projektname, rkv_id) values ('2000001', 'Parkplatz Bauhof', '100004')")
-            Dim pm As New PMMain()
-            Dim w As New Host.HostWindow(pm)
-            w.Show()
-            Application.DoEvents()
+            Dim pm = ShowPMMain()
             Dim tree = Find(Of TreeView)(pm, "trv1")
             tree.SelectedNode = Node(tree, "Bauhof Ost")
             Application.DoEvents()
@@ -209,10 +206,7 @@ Public Class TreeTests
         Using New MessageBoxes()
             ResetData(level)
             TORTERIO.HostSettings.Values("Security.Projektmanagement.Write") = write.ToString()
-            Dim pm As New PMMain()
-            Dim w As New Host.HostWindow(pm)
-            w.Show()
-            Application.DoEvents()
+            Dim pm = ShowPMMain()
             Dim list = Find(Of TreeView)(pm, "TreeNichtzugewieseneProjekte")
             Assert.Equal(allowed, list.Enabled)
             ' A started drag would wait for the mouse; a refused one returns at once.

@@ -189,6 +189,7 @@ Public Class wMileStones
             If Not IsNothing(tTAble) Then m_Milestones = tTAble.DefaultView
 
             dgMilestones.ItemsSource = m_Milestones
+            dvfFView.View = m_Milestones
 
             ' The child grid is cleared first, so if no milestone is selected it does not keep
             ' showing the children of an earlier parent.

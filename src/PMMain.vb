@@ -678,6 +678,8 @@ Public Class PMMain
                 If e.Node.Tag IsNot Nothing AndAlso File.Exists(e.Node.Tag) Then
                     Dim plan As Process = New Process
                     plan.StartInfo.FileName = e.Node.Tag
+                    ' Mono denies starting a file that is not executable: xdg-open starts it there.
+                    If Type.GetType("Mono.Runtime") IsNot Nothing Then plan.StartInfo = New ProcessStartInfo("xdg-open", """" & e.Node.Tag & """")
                     plan.Start()
                 End If
             End If

@@ -68,6 +68,8 @@ Partial Public Class ucStammdaten
                         If System.IO.File.Exists(docstr) = True Then
                             Dim p1 As New Process
                             p1.StartInfo = New System.Diagnostics.ProcessStartInfo(docstr)
+                            ' Mono denies starting a file that is not executable: xdg-open starts it there.
+                            If Type.GetType("Mono.Runtime") IsNot Nothing Then p1.StartInfo = New ProcessStartInfo("xdg-open", """" & docstr.Replace("\", "/") & """")
 
                             Try
                                 ' ProcessStartInfo uses the shell by default in .NET Framework, so

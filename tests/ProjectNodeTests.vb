@@ -95,12 +95,11 @@ Public Class ProjectNodeTests
         Return e
     End Function
 
-    ''' <summary>A document that, when started, writes the file "opened" beside it.</summary>
-    Private Shared Function Script() As String
+    ''' <summary>A plain document in a folder of its own.</summary>
+    Private Shared Function Document() As String
         Dim dir = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "garlaren-doc-" & Guid.NewGuid().ToString("N"))).FullName
-        Dim doc = IO.Path.Combine(dir, "Abnahme.sh")
-        IO.File.WriteAllText(doc, "#!/bin/sh" & vbLf & "echo geöffnet > """ & dir & "/opened""" & vbLf)
-        Diagnostics.Process.Start("chmod", "+x """ & doc & """").WaitForExit()
+        Dim doc = IO.Path.Combine(dir, "Abnahme.pdf")
+        IO.File.WriteAllText(doc, "Abnahmeprotokoll")
         Return doc
     End Function
 
@@ -252,9 +251,8 @@ Public Class ProjectNodeTests
 
     <Fact>
     Public Sub DokumenteListsAddsAndOpensDocuments()
-        Using New MessageBoxes()
-            Dim doc = Script()
-            Dim dir = IO.Path.GetDirectoryName(doc)
+        Using boxes As New MessageBoxes(), xdg As New XdgOpen()
+            Dim doc = Document()
             Dim uc = Open(100, "Dachsanierung Rathaus", "Dokumente")
             Dim g = Find(Of DataGridView)(uc, "dgStamm")
             Assert.Equal({"Bauvertrag", "Leistungsverzeichnis"}, Rows(g, "colBezeichnung"))
@@ -265,28 +263,26 @@ Public Class ProjectNodeTests
             Press(uc, "cmdAdd")
             Assert.Equal({"Bauvertrag", "Leistungsverzeichnis", "Abnahme"}, Rows(g, "colBezeichnung"))
             ClickCell(g, "colBezeichnung", 2)
-            Assert.True(IO.File.Exists(IO.Path.Combine(dir, "opened")))
-            IO.Directory.Delete(dir, True)
+            Assert.Equal({doc}, xdg.Opened(1))
+            Assert.Empty(boxes.Shown)
+            IO.Directory.Delete(IO.Path.GetDirectoryName(doc), True)
         End Using
     End Sub
 
     ''' <summary>Without write rights a document opens from its file path\label.ext; a missing file is reported.</summary>
     <Fact>
     Public Sub LockedUserOpensDocumentFromItsFile()
-        Using boxes As New MessageBoxes()
-            Dim dir = IO.Path.GetDirectoryName(Script())
+        Using boxes As New MessageBoxes(), xdg As New XdgOpen()
+            Dim dir = IO.Path.GetDirectoryName(Document())
             Dim pm = OpenPMMain(500)
-            Ds.ExcecuteNonQuery("update ixdoc set path='" & dir & "', label=case when ext='pdf' then 'Abnahme' else label end, ext=case when ext='pdf' then 'sh' else ext end")
+            Ds.ExcecuteNonQuery("update ixdoc set path='" & dir & "', label=case when ext='pdf' then 'Abnahme' else label end")
             TORTERIO.HostSettings.Values("Security.Projektmanagement.Write") = "False"
             Dim g = Find(Of DataGridView)(Pick(pm, "Dachsanierung Rathaus", "Dokumente"), "dgStamm")
             ClickCell(g, "colBezeichnung", Array.IndexOf(Rows(g, "colBezeichnung"), "Leistungsverzeichnis"))
             Assert.Equal("Dokument wurde nicht gefunden!" & vbCrLf & dir & "\Leistungsverzeichnis.txt", boxes.Shown.Single())
             ClickCell(g, "colBezeichnung", Array.IndexOf(Rows(g, "colBezeichnung"), "Bauvertrag"))
-            Dim t = Now
-            While Not IO.File.Exists(IO.Path.Combine(dir, "opened")) AndAlso (Now - t).TotalSeconds < 10
-                Application.DoEvents()
-            End While
-            Assert.True(IO.File.Exists(IO.Path.Combine(dir, "opened")))
+            Assert.Equal({dir & "/Abnahme.pdf"}, xdg.Opened(1))
+            Assert.Single(boxes.Shown)
             IO.Directory.Delete(dir, True)
         End Using
     End Sub

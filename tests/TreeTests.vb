@@ -161,16 +161,13 @@ Public Class TreeTests
     Public Sub DoubleClickingAPlanFileOrDrawingNodeStartsTheFile()
         Dim root = IO.Path.Combine(IO.Path.GetTempPath(), "garlaren_plaene_" & Guid.NewGuid().ToString("N"))
         Dim dir = IO.Path.Combine(root, "100001", "PLANARCHIV", "PROJEKTSPLAENE", "FMS1000001")
-        Dim marker = IO.Path.Combine(root, "gestartet.txt")
         IO.Directory.CreateDirectory(dir)
-        ' The plan files are scripts, so starting them leaves a trace without a viewer.
         For Each f In {"Grundriss.pdf", "Schnitt.dwf"}
-            IO.File.WriteAllText(IO.Path.Combine(dir, f), "#!/bin/sh" & vbLf & "basename ""$0"" >> '" & marker & "'" & vbLf)
-            Diagnostics.Process.Start("chmod", "+x " & IO.Path.Combine(dir, f)).WaitForExit()
+            IO.File.WriteAllText(IO.Path.Combine(dir, f), "Plan")
         Next
         Dim oldRoot As String = Nothing
         Try
-            Using New MessageBoxes()
+            Using boxes As New MessageBoxes(), xdg As New XdgOpen()
                 Dim pm = OpenPMMain(100)
                 oldRoot = TORTERIO.PlugInLib.PlugInManager.Instance.PlansRoot
                 TORTERIO.PlugInLib.PlugInManager.Instance.PlansRoot = root
@@ -186,11 +183,8 @@ Public Class TreeTests
                 For Each n In {Node(tree, "Grundriss.pdf"), drawing}
                     Raise(tree, "OnNodeMouseDoubleClick", New TreeNodeMouseClickEventArgs(n, MouseButtons.Left, 2, 0, 0))
                 Next
-                For i = 1 To 50
-                    If IO.File.Exists(marker) AndAlso IO.File.ReadAllLines(marker).Length = 2 Then Exit For
-                    Threading.Thread.Sleep(100)
-                Next
-                Assert.Equal({"Grundriss.pdf", "Schnitt.dwf"}, IO.File.ReadAllLines(marker).OrderBy(Function(t) t).ToArray())
+                Assert.Equal({IO.Path.Combine(dir, "Grundriss.pdf"), IO.Path.Combine(dir, "Schnitt.dwf")}, xdg.Opened(2).OrderBy(Function(t) t).ToArray())
+                Assert.Empty(boxes.Shown)
             End Using
         Finally
             TORTERIO.PlugInLib.PlugInManager.Instance.PlansRoot = oldRoot

@@ -126,7 +126,7 @@ Namespace TORTERIO.BLL.Documents
         Public Shared Function OpenDocument(docId As Object, ds As TORTERIODataSource) As Process
             Dim r = ds.GetFirstRow("select path, name, ext from ixdoc where id=@id", ds.GetNewParameter("@id", CInt(docId)))
             If r Is Nothing Then Return Nothing
-            Return Process.Start(Path.Combine(r("path").ToString(), r("name").ToString()))
+            Return PlugInLib.PlugInManager.StartFile(Path.Combine(r("path").ToString(), r("name").ToString()))
         End Function
     End Class
 End Namespace

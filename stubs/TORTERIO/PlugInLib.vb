@@ -78,8 +78,14 @@ Namespace TORTERIO.PlugInLib
 
         ''' <summary>The drawing viewer is not rebuilt: the file opens in the program the system has for it.</summary>
         Public Sub OpenDrawing(file As String)
-            Process.Start(file)
+            StartFile(file)
         End Sub
+
+        ''' <summary>Starts a file with the program the system has for it; Mono denies starting a file that is not executable, so there xdg-open starts it.</summary>
+        Friend Shared Function StartFile(file As String) As Process
+            If Type.GetType("Mono.Runtime") Is Nothing Then Return Process.Start(file)
+            Return Process.Start("xdg-open", """" & file & """")
+        End Function
 
         ''' <summary>A tree of the drawing files below the plans root (ids from the host's table of them) with check boxes; the callback sees each check.</summary>
         Public Sub SelectDrawingFiles(files As List(Of String), flag As Boolean, onBeforeCheck As TreeViewEventHandler)

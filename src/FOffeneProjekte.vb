@@ -228,6 +228,22 @@ Public Class FOffeneProjekte
         End If
     End Sub
 
+    ''' <summary>
+    ''' Mono commits a chosen Bearbeiter's name instead of taking its pnr, as .NET does: the pnr is
+    ''' written when the person is chosen.
+    ''' </summary>
+    Private Sub dgZusatz_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles dgZusatz.EditingControlShowing
+        Dim cb = TryCast(e.Control, ComboBox)
+        If cb Is Nothing Then Return
+        RemoveHandler cb.SelectionChangeCommitted, AddressOf BearbeiterGewaehlt
+        AddHandler cb.SelectionChangeCommitted, AddressOf BearbeiterGewaehlt
+    End Sub
+    Private Sub BearbeiterGewaehlt(sender As Object, e As EventArgs)
+        dgZusatz.CurrentCell.Value = CType(sender, ComboBox).SelectedValue
+        BindingContext(m_dt).EndCurrentEdit()
+        dgZusatz.CancelEdit()
+    End Sub
+
     Private Sub dgZusatz_CellValueChanged(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgZusatz.CellValueChanged
         ' Any cell edit marks the form unsaved. cmdClose then refuses to close.
         cmdSave.Enabled = True

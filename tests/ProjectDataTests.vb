@@ -131,10 +131,7 @@ Public Class ProjectDataTests
             Find(Of Button)(uc, "cmdAdd").PerformClick()
             Assert.Equal({"Speicherung erfolgreich"}, mb.Shown)
             Dim vogel = CInt(Ds.GetValue("select autoid from t_firmenverwaltung where firma='Sanitär Vogel KG'"))
-            grid.CurrentCell = grid.Rows(2).Cells("colFirma1")
-            grid.BeginEdit(True)
-            DirectCast(grid.EditingControl, ComboBox).SelectedValue = vogel
-            GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid.EditingControl, {EventArgs.Empty})
+            ChooseInCell(grid, "colFirma1", 2, "Sanitär Vogel KG")
             Assert.Equal("Sanitär Vogel KG", grid.Rows(2).Cells("colFirma1").FormattedValue)
             Choose("ansprechperson", "Vogel, Viktor")
             ClickCell(grid, "colImgAnspr1", 2)

@@ -155,10 +155,11 @@ Public Class ReportTests
     End Function
 
     <Fact>
-    Public Sub SavingSetsTheReminderOfOpenItemsAndAbortsItForFinishedOnes()
+    Public Sub SavingStoresTheChosenBearbeiterAndSetsTheReminderOfOpenItemsAndAbortsItForFinishedOnes()
         Using boxes As New MessageBoxes()
             WithOffeneProjekte(100, Sub(f)
                                         Dim grid = Find(Of DataGridView)(f, "dgZusatz")
+                                        ChooseInCell(grid, "colZuweisen", 0, "Admin, Anna")
                                         ' Edited as the user does: in the cell's date picker, leaving the edited row for another.
                                         For Each c In {grid.Rows(0).Cells("colErledigtAm"), grid.Rows(1).Cells("colErinnerung")}
                                             grid.CurrentCell = c
@@ -167,8 +168,10 @@ Public Class ReportTests
                                         Next
                                         grid.CurrentCell = grid.Rows(0).Cells("colBeschreibung")
                                         Find(Of Button)(f, "cmdSave").PerformClick()
+                                        Assert.Equal("Admin, Anna", grid.Rows(0).Cells("colZuweisen").FormattedValue)
                                     End Sub)
             Assert.Equal({"Update erfolgreich."}, boxes.Shown)
+            Assert.Equal("0000001", Ds.GetValue("select bearbeitetvon from t_baup_offene_projekte where beschreibung='Dachrinne prüfen'"))
             Assert.Equal({"1;2024-04-01;abgebrochen;Erinnerung an offenes Projekt Dachrinne prüfen", "2;2024-06-03;offen;Erinnerung an offenes Projekt Heizung entlüften"}, Termine())
         End Using
     End Sub

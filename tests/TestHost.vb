@@ -84,6 +84,15 @@ Public Module TestHost
         Return ok
     End Function
 
+    ''' <summary>Chooses an entry in a grid cell's list as the user does: the editing combo box's selection, committed.</summary>
+    Public Sub ChooseInCell(g As DataGridView, col As String, row As Integer, text As String)
+        g.CurrentCell = g.Rows(row).Cells(col)
+        g.BeginEdit(True)
+        Dim cb = DirectCast(g.EditingControl, ComboBox)
+        cb.SelectedIndex = cb.FindStringExact(text)
+        GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cb, {EventArgs.Empty})
+    End Sub
+
     ''' <summary>The texts of the tree's nodes, depth first, indented by level.</summary>
     Public Function TreeText(nodes As TreeNodeCollection) As List(Of String)
         Dim res As New List(Of String)

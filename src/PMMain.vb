@@ -1421,6 +1421,7 @@ Public Class PMMain
         delImgCol.Width = 30
         delImgCol.HeaderText = ""
         dg.Columns.Add(delImgCol)
+        ShowColumnImage(dg, delImgCol)
     End Sub
 
     Public Shared Sub dgAddEditColumn(dg As System.Windows.Forms.DataGridView)
@@ -1430,6 +1431,18 @@ Public Class PMMain
         delEditCol.Width = 30
         delEditCol.HeaderText = ""
         dg.Columns.Add(delEditCol)
+        ShowColumnImage(dg, delEditCol)
+    End Sub
+
+    ''' <summary>
+    ''' Mono draws its missing-image sign in an image cell without a value; .NET draws the column's
+    ''' Image there, as this does.
+    ''' </summary>
+    Private Shared Sub ShowColumnImage(dg As DataGridView, col As DataGridViewImageColumn)
+        If Type.GetType("Mono.Runtime") Is Nothing Then Return
+        AddHandler dg.CellFormatting, Sub(sender, e)
+                                          If e.ColumnIndex = col.Index AndAlso e.Value Is Nothing Then e.Value = col.Image
+                                      End Sub
     End Sub
 
     Public Shared Sub dgAddLinkColumn(dg As System.Windows.Forms.DataGridView, Spaltenname As String, Headertext As String, Datenfeldname As String, Spaltenbreite As Integer, Optional auffuellen As System.Windows.Forms.DataGridViewAutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.None, Optional onlyread As Boolean = False, Optional Visible As Boolean = True)

@@ -129,6 +129,9 @@ Public Class MasterDataTests
             Assert.Equal("3|UMB|Umbau|Umbauprojekte|Kategorie", Rows("select prioritaet, kurztext, langtext, beschreibung, lookuptyp from t_baup_kategorien where autoid=3").Single())
             Assert.Equal({3, 4}, {g.Rows.Count, prio.Value})
             Assert.Equal("Dach,Fassade", g.Rows(0).Cells("colinhalte").FormattedValue)
+            ' A category with entries shows no delete icon; the new one shows the column's icon.
+            Dim icon = DirectCast(g.Columns("colDelete"), DataGridViewImageColumn).Image
+            Assert.Equal({False, True}, {g.Rows(0).Cells("colDelete").FormattedValue Is icon, g.Rows(2).Cells("colDelete").FormattedValue Is icon})
             EditCell(g, "colLangtext", 1, "Neubauten")
             Click(uc, "cmdSave")
             Assert.Equal("Neubauten", Rows("select langtext from t_baup_kategorien where autoid=2").Single())

@@ -25,6 +25,8 @@ Public Class FOffeneProjekte
         ' Only the columns added in LoadStruktur are shown. The bound table's fields reach them
         ' through each column's DataPropertyName.
         dgZusatz.AutoGenerateColumns = False
+        ' A chosen Bearbeiter is written as its pnr.
+        AddHandler dgZusatz.EditingControlShowing, AddressOf dgCommitChosenValue
 
         ' The permission is read once, here. Whether the delete column appears is decided from
         ' this policy when the grid structure is built.
@@ -226,22 +228,6 @@ Public Class FOffeneProjekte
             Dim entry = DirectCast(cmb.DataSource, DataTable).Rows.Cast(Of DataRow).FirstOrDefault(Function(r) r("pnr").Equals(e.Value))
             If entry IsNot Nothing Then e.Value = entry("ident") : e.FormattingApplied = True
         End If
-    End Sub
-
-    ''' <summary>
-    ''' Mono commits a chosen Bearbeiter's name instead of taking its pnr, as .NET does: the pnr is
-    ''' written when the person is chosen.
-    ''' </summary>
-    Private Sub dgZusatz_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles dgZusatz.EditingControlShowing
-        Dim cb = TryCast(e.Control, ComboBox)
-        If cb Is Nothing Then Return
-        RemoveHandler cb.SelectionChangeCommitted, AddressOf BearbeiterGewaehlt
-        AddHandler cb.SelectionChangeCommitted, AddressOf BearbeiterGewaehlt
-    End Sub
-    Private Sub BearbeiterGewaehlt(sender As Object, e As EventArgs)
-        dgZusatz.CurrentCell.Value = CType(sender, ComboBox).SelectedValue
-        BindingContext(m_dt).EndCurrentEdit()
-        dgZusatz.CancelEdit()
     End Sub
 
     Private Sub dgZusatz_CellValueChanged(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgZusatz.CellValueChanged

@@ -1435,6 +1435,23 @@ Public Class PMMain
     End Sub
 
     ''' <summary>
+    ''' For a grid's EditingControlShowing: Mono commits a combo box cell's displayed text instead of
+    ''' its value, as .NET does, so the value is written when it is chosen.
+    ''' </summary>
+    Public Shared Sub dgCommitChosenValue(sender As Object, e As DataGridViewEditingControlShowingEventArgs)
+        Dim cb = TryCast(e.Control, ComboBox)
+        If cb Is Nothing Then Return
+        RemoveHandler cb.SelectionChangeCommitted, AddressOf ValueChosen
+        AddHandler cb.SelectionChangeCommitted, AddressOf ValueChosen
+    End Sub
+    Private Shared Sub ValueChosen(sender As Object, e As EventArgs)
+        Dim dg = DirectCast(sender, DataGridViewComboBoxEditingControl).EditingControlDataGridView
+        dg.CurrentCell.Value = DirectCast(sender, ComboBox).SelectedValue
+        dg.BindingContext(dg.DataSource).EndCurrentEdit()
+        dg.CancelEdit()
+    End Sub
+
+    ''' <summary>
     ''' Mono draws its missing-image sign in an image cell without a value; .NET draws the column's
     ''' Image there, as this does.
     ''' </summary>

@@ -26,6 +26,8 @@ Public Class ucProjektstammdaten
         ' Columns are created by hand in LoadStruktur and bound through their DataPropertyName.
         ' Without this line, every column of m_dt would also show up as an extra grid column.
         dgStammdaten.AutoGenerateColumns = False
+        ' A chosen company is written as its id.
+        AddHandler dgStammdaten.EditingControlShowing, AddressOf PMMain.dgCommitChosenValue
         m_ds = ds
         m_secPolProjektstammdaten = SecPolicy
         m_FromStammdaten = FromStammdaten
@@ -762,22 +764,6 @@ Public Class ucProjektstammdaten
         End Try
     End Sub
 
-
-    ''' <summary>
-    ''' Mono parses a chosen company's name instead of taking its id, as .NET does: the id is written
-    ''' when the company is chosen.
-    ''' </summary>
-    Private Sub dgStammdaten_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles dgStammdaten.EditingControlShowing
-        Dim cb = TryCast(e.Control, ComboBox)
-        If cb Is Nothing Then Return
-        RemoveHandler cb.SelectionChangeCommitted, AddressOf FirmaGewaehlt
-        AddHandler cb.SelectionChangeCommitted, AddressOf FirmaGewaehlt
-    End Sub
-    Private Sub FirmaGewaehlt(sender As Object, e As EventArgs)
-        dgStammdaten.CurrentCell.Value = CType(sender, ComboBox).SelectedValue
-        BindingContext(m_dt).EndCurrentEdit()
-        dgStammdaten.CancelEdit()
-    End Sub
 
     ''' <summary>
     ''' Cancelling suppresses the default DataGridView error dialog. An example is a stored company

@@ -1421,7 +1421,7 @@ Public Class PMMain
         delImgCol.Width = 30
         delImgCol.HeaderText = ""
         dg.Columns.Add(delImgCol)
-        ShowColumnImage(dg, delImgCol)
+        ShowColumnImages(dg)
     End Sub
 
     Public Shared Sub dgAddEditColumn(dg As System.Windows.Forms.DataGridView)
@@ -1431,7 +1431,7 @@ Public Class PMMain
         delEditCol.Width = 30
         delEditCol.HeaderText = ""
         dg.Columns.Add(delEditCol)
-        ShowColumnImage(dg, delEditCol)
+        ShowColumnImages(dg)
     End Sub
 
     ''' <summary>
@@ -1453,13 +1453,16 @@ Public Class PMMain
 
     ''' <summary>
     ''' Mono draws its missing-image sign in an image cell without a value; .NET draws the column's
-    ''' Image there, as this does.
+    ''' Image there, as the grid does with this handler (once per grid, after the grid's own).
     ''' </summary>
-    Private Shared Sub ShowColumnImage(dg As DataGridView, col As DataGridViewImageColumn)
+    Private Shared Sub ShowColumnImages(dg As DataGridView)
         If Type.GetType("Mono.Runtime") Is Nothing Then Return
-        AddHandler dg.CellFormatting, Sub(sender, e)
-                                          If e.ColumnIndex = col.Index AndAlso e.Value Is Nothing Then e.Value = col.Image
-                                      End Sub
+        RemoveHandler dg.CellFormatting, AddressOf ColumnImage
+        AddHandler dg.CellFormatting, AddressOf ColumnImage
+    End Sub
+    Private Shared Sub ColumnImage(sender As Object, e As DataGridViewCellFormattingEventArgs)
+        Dim col = TryCast(DirectCast(sender, DataGridView).Columns(e.ColumnIndex), DataGridViewImageColumn)
+        If col IsNot Nothing AndAlso e.Value Is Nothing Then e.Value = col.Image
     End Sub
 
     Public Shared Sub dgAddLinkColumn(dg As System.Windows.Forms.DataGridView, Spaltenname As String, Headertext As String, Datenfeldname As String, Spaltenbreite As Integer, Optional auffuellen As System.Windows.Forms.DataGridViewAutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.None, Optional onlyread As Boolean = False, Optional Visible As Boolean = True)

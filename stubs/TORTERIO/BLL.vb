@@ -27,16 +27,11 @@ Namespace TORTERIO.BLL
         End Sub
 
         Public Shared Sub AddDeleteColumnToDG(dg As DataGridView)
-            AddImageColumnToDG(dg, "colDelete", SystemIcons.Error.ToBitmap(), 25)
+            dg.Columns.Add(New DataGridViewImageColumn With {.Name = "colDelete", .HeaderText = "", .Width = 25, .Image = SystemIcons.Error.ToBitmap()})
         End Sub
 
-        ''' <summary>An image column whose cells show image (Mono draws its missing-image sign in a cell without a value, so the image is given to such cells).</summary>
         Public Shared Sub AddImageColumnToDG(dg As DataGridView, name As String, image As Image, width As Integer)
-            Dim c As New DataGridViewImageColumn With {.Name = name, .HeaderText = "", .Width = width, .Image = image}
-            dg.Columns.Add(c)
-            AddHandler dg.CellFormatting, Sub(s, e)
-                                              If e.ColumnIndex = c.Index AndAlso e.Value Is Nothing Then e.Value = image
-                                          End Sub
+            dg.Columns.Add(New DataGridViewImageColumn With {.Name = name, .HeaderText = "", .Width = width, .Image = image})
         End Sub
 
         Public Shared Function GetIdentFromPNR(ds As TORTERIODataSource, pnr As String) As String

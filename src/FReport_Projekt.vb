@@ -479,7 +479,7 @@ Friend Class FReport_Projekt
             If m_SecPolicy.GroupLevel = 500 Then
                 ' Rows are collected first and removed after the loop, because removing rows
                 ' inside For Each over the same collection throws. A failing permission lookup
-                ' keeps the row.
+                ' removes the row as well, as no read right is known for it.
                 Dim entfernen As New ArrayList
                 For Each nodeRow As DataRow In dtProjekte.Rows
                     Try
@@ -487,6 +487,7 @@ Friend Class FReport_Projekt
                             entfernen.Add(nodeRow)
                         End If
                     Catch exRow As Exception
+                        entfernen.Add(nodeRow)
                     End Try
                 Next
                 For Each delRow As DataRow In entfernen
@@ -598,6 +599,7 @@ Friend Class FReport_Projekt
                             entfernen.Add(nodeRow)
                         End If
                     Catch exRow As Exception
+                        entfernen.Add(nodeRow)
                     End Try
                 Next
                 For Each delRow As DataRow In entfernen

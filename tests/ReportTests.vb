@@ -97,6 +97,20 @@ Public Class ReportTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub OpenDataExportsAtLevel500LeaveOutProjectsWhoseReadRightCannotBeLookedUp()
+        Using boxes As New MessageBoxes()
+            For Each b In {"cmdOffenDaten", "cmdOffeneDatenBauleiter"}
+                Dim rep = OpenReport(500)
+                TORTERIO.HostSettings.Values("Security.Projektmanagement.Read") = "unbekannt"
+                Find(Of Button)(rep, b).PerformClick()
+                Dim cells = DirectCast(Find(Of DataGridView)(OpenForm("ExcelWindow"), "dgCells").DataSource, DataTable)
+                Assert.Equal({"Projektnummer"}, cells.Rows.Cast(Of DataRow).Select(Function(r) r(0)))
+            Next
+            Assert.Equal({"Report erfolgreich. ", "Report erfolgreich. "}, boxes.Shown)
+        End Using
+    End Sub
+
     ''' <summary>Opens Offene Projekte from PMMain at this level and runs act on the dialog while it is shown.</summary>
     Private Shared Sub WithOffeneProjekte(level As Integer, act As Action(Of Form), Optional write As Boolean = True)
         Dim pm = OpenPMMain(level)

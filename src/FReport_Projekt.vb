@@ -448,11 +448,10 @@ Friend Class FReport_Projekt
             Dim werte As Array
             Dim zeile As Integer
             For Each blRow As DataRow In dtBauleiter.Rows
-                If blRow("veranw_pnr").ToString().Length <= 7 Then
+                If blRow("veranw_pnr").ToString().Length > 0 AndAlso blRow("veranw_pnr").ToString().Length <= 7 Then
                     ' The last character of veranw_pnr is dropped and the rest is left-padded with
                     ' zeros to 7 digits. For example 123456X becomes 0123456; before the lookup.
-                    ' An empty value makes Substring throw, and the outer Catch then ends the
-                    ' export.
+                    ' An empty or null value names no leader and is skipped.
                     Dim pnr As String = blRow("veranw_pnr").ToString().Substring(0, blRow("veranw_pnr").ToString().Length - 1)
                     Dim nullen As String = New String("0"c, 7 - pnr.ToString().Length)
                     Dim bauleiterName As String = TORTERIO.BLL.FMPerson.PNRs2Names(m_datasource, nullen & pnr & ";", ";")
@@ -573,7 +572,7 @@ Friend Class FReport_Projekt
             Dim werte As Array
             Dim zeile As Integer
             For Each blRow As DataRow In dtBauleiter.Rows
-                If blRow("veranw_pnr").ToString().Length <= 7 Then
+                If blRow("veranw_pnr").ToString().Length > 0 AndAlso blRow("veranw_pnr").ToString().Length <= 7 Then
                     Dim pnr As String = blRow("veranw_pnr").ToString().Substring(0, blRow("veranw_pnr").ToString().Length - 1)
                     Dim nullen As String = New String("0"c, 7 - pnr.ToString().Length)
                     Dim bauleiterName As String = TORTERIO.BLL.FMPerson.PNRs2Names(m_datasource, nullen & pnr & ";", ";")
@@ -666,7 +665,7 @@ Friend Class FReport_Projekt
             bauleiter = New Dictionary(Of Integer, String)
             dtBauleiter = Dblayer.GetBauleiter(m_datasource)
             For Each blRow As DataRow In dtBauleiter.Rows
-                If blRow("veranw_pnr").ToString().Length <= 7 Then
+                If blRow("veranw_pnr").ToString().Length > 0 AndAlso blRow("veranw_pnr").ToString().Length <= 7 Then
                     Dim pnr As String = blRow("veranw_pnr").ToString().Substring(0, blRow("veranw_pnr").ToString().Length - 1)
                     Dim nullen As String = New String("0"c, 7 - pnr.ToString().Length)
                     Dim bauleiterName As String = TORTERIO.BLL.FMPerson.PNRs2Names(m_datasource, nullen & pnr & ";", ";")

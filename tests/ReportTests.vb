@@ -88,6 +88,8 @@ Public Class ReportTests
         Using boxes As New MessageBoxes()
             Dim rep = OpenReport(100)
             Ds.ExcecuteNonQuery("update t_baup_sap_projekte set veranw_pnr='71' where projektdefinition='LH.1000002'")
+            ' A project without a responsible person's number adds no leader and does not stop the export.
+            Ds.ExcecuteNonQuery("update t_baup_sap_projekte set veranw_pnr=null where projektdefinition='UH.1000001'")
             Find(Of Button)(rep, "cmdOffenDaten").PerformClick()
             Dim cells = DirectCast(Find(Of DataGridView)(OpenForm("ExcelWindow"), "dgCells").DataSource, DataTable)
             Assert.Equal({"Report erfolgreich. "}, boxes.Shown)

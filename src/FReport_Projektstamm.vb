@@ -130,10 +130,11 @@ Public Class FReport_Projektstamm
 
             Dim oExcelReport As System.Array
             oExcelReport = oSheet.UsedRange.Value2
-            ' The array is 1-based and sized to the rows of the main query plus 100, 26 columns
-            ' wide. For 50 query rows this reads A1:Z150. Row 1 holds the header, and the extra
-            ' cost-area rows must fit in the spare room, or an index error ends the report.
-            oExcelReport = oSheet.Range("A1:Z" & dt.Rows.Count + 100).Value2
+            ' The array is 1-based and sized to the header, the rows of the main query and one row
+            ' per cost area, the most the extra cost-area rows can take; 26 columns wide. For 50
+            ' query rows and 30 cost areas this reads A1:Z81.
+            Dim Zeilen As Int32 = dt.Rows.Count + 1 + CInt(m_ds.GetValue("select count(*) from T_BAUP_PROJEKTSTAMMDATEN"))
+            oExcelReport = oSheet.Range("A1:Z" & Zeilen).Value2
 
             ' RowIdx is passed by value, so the caller moves past the header row itself.
             UeberschriftReportAuftragsliste(oExcelReport, RowIdx, ColIdx)
@@ -156,7 +157,7 @@ Public Class FReport_Projektstamm
                         ' Single quotes are doubled so a project number containing a quote stays
                         ' inside the SQL string literal.
                         Query_bereiche = Query_bereiche & " where T_BAUP_PROJEKTSTAMMDATEN.projektnr  = '" & oldprojektnr.Replace("'", "''") & "' and Symbol not in " & vbCrLf
-                        Query_bereiche = Query_bereiche & " (select distinct bereich from T_RV_RECHNUNGEN where Bereich is not null)" & vbCrLf
+                        Query_bereiche = Query_bereiche & " (select distinct bereich from T_RV_RECHNUNGEN where Bereich is not null and T_RV_RECHNUNGEN.Projektnr = T_BAUP_PROJEKTSTAMMDATEN.projektnr)" & vbCrLf
 
                         Dim dt_bereich As DataTable = m_ds.RunQuery(Query_bereiche)
                         For Each row As DataRow In dt_bereich.Rows
@@ -227,7 +228,7 @@ Public Class FReport_Projektstamm
             Dim _Query_bereiche As String = "select T_BAUP_PROJEKTSTAMMDATEN.*,projektname from T_BAUP_PROJEKTSTAMMDATEN " & vbCrLf
             _Query_bereiche = _Query_bereiche & "left join t_baup_projektdaten daten on t_baup_projektstammdaten.projektnr= daten.projektnr" & vbCrLf
             _Query_bereiche = _Query_bereiche & " where T_BAUP_PROJEKTSTAMMDATEN.projektnr  = '" & oldprojektnr.Replace("'", "''") & "' and Symbol not in " & vbCrLf
-            _Query_bereiche = _Query_bereiche & " (select distinct bereich from T_RV_RECHNUNGEN where Bereich is not null)" & vbCrLf
+            _Query_bereiche = _Query_bereiche & " (select distinct bereich from T_RV_RECHNUNGEN where Bereich is not null and T_RV_RECHNUNGEN.Projektnr = T_BAUP_PROJEKTSTAMMDATEN.projektnr)" & vbCrLf
 
             ' The loop writes a project's unused areas only when the next project starts, so the
             ' last project is handled here. With an empty result, oldprojektnr is still empty and
@@ -257,7 +258,7 @@ Public Class FReport_Projektstamm
 
 
             ' The whole block is written back in one COM call instead of one call per cell.
-            oSheet.Range("A1:Z" & dt.Rows.Count + 100).Value2 = oExcelReport
+            oSheet.Range("A1:Z" & Zeilen).Value2 = oExcelReport
 
             oSheet.Columns("A:Z").EntireColumn.AutoFit
             oSheet.Columns("H:H").NumberFormat = "@"

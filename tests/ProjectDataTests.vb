@@ -212,6 +212,31 @@ Public Class ProjectDataTests
     End Sub
 
     <Fact>
+    Public Sub OrderListKeepsManyUnbilledAreasAndAreasBilledOnlyOnAnotherProject()
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "garlaren_h1_auftrag")
+        IO.Directory.CreateDirectory(dir)
+        TORTERIO.HostSettings.Values("RKVView.Projektmanagement.CreatePathAuftrag") = dir & "/"
+        TORTERIO.HostSettings.Values("RKVView.Projektmanagement.ProjektAuftragFilename") = dir & "/Auftragsdaten.xlsx"
+        IO.File.WriteAllText(dir & "/Auftragsdaten.xlsx", "")
+        Using boxes As New MessageBoxes()
+            ResetData(100)
+            ' 60 areas without invoices on each of two projects, and area A02 of 1000001 billed on 1000002 only.
+            Ds.ExcecuteNonQuery("insert into t_baup_projektstammdaten (projektnr, symbol, beschreibung) select p, 'Z' || n, 'Zusatz' from generate_series(1, 60) n, (values ('1000001'), ('1000002')) v(p);" &
+                                "update t_rv_rechnungen set bereich = 'A02' where rechnungsnr = 'R-201'")
+            Dim f As New FReport_Projektstamm(Ds)
+            f.Show()
+            Find(Of Button)(f, "cmdReportAuftrag").PerformClick()
+            For Each w In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Name = "ExcelWindow" OrElse x Is f).ToList()
+                w.Close()
+            Next
+            Assert.Empty(boxes.Shown)
+        End Using
+        Dim rows = IO.File.ReadAllLines(dir & "/Auftragsdaten.xlsx").Select(Function(r) r.Split(ControlChars.Tab)).ToList()
+        Assert.Equal(1 + 4 + 1 + 120, rows.Count)
+        Assert.Contains("1000001|Sanitär", rows.Where(Function(r) r(5) = "A02").Select(Function(r) r(0) & "|" & r(6)))
+    End Sub
+
+    <Fact>
     Public Sub DefKosteneingabeShowsThePspElementsDescriptionsResponsibleAndGrouping()
         Using New MessageBoxes()
             Dim uc = OpenNode(Of ucKostenDef)("Def. Kosteneingabe")

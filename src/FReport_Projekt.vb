@@ -252,10 +252,10 @@ Friend Class FReport_Projekt
                     frmReport.Filter = TORTERIO.BLL.DRARALIO.FReports.FilterScope.Projekt
                     frmReport.SQLParameters.Add("@projects", m_projektIds.TrimEnd(","c))
                     If chkDauer.Checked Then
-                        ' With chkDauer checked, the fixed range 1950 to 2025 replaces the year
-                        ' fields.
+                        ' With chkDauer checked, the fixed range 1950 to 9999 replaces the year
+                        ' fields, so no later year is left out.
                         frmReport.SQLParameters.Add("@startyear", "1950")
-                        frmReport.SQLParameters.Add("@endyear", "2025")
+                        frmReport.SQLParameters.Add("@endyear", "9999")
                     Else
                         frmReport.SQLParameters.Add("@startyear", tbStartjahr.Value.ToString())
                         frmReport.SQLParameters.Add("@endyear", tbendjahr.Value.ToString())
@@ -271,6 +271,7 @@ Friend Class FReport_Projekt
                 MsgBox("Bitte nur ein Projekt auswählen. ", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
+            TORTERIO.LogHandler.ShowError(GetType(FReport_Projekt), "Fehler beim Report (Projektskostenbericht) " & vbCrLf & ex.Message, ex)
         End Try
     End Sub
 
@@ -414,7 +415,6 @@ Friend Class FReport_Projekt
                             frmReport.SelectReportEnabled = True
                             frmReport.Show()
                             frmReport.RunReport()
-                            frmReport.Close()
                         Else
                             MsgBox("Es befindet sich kein Projekt in diesem Zeitraum.", MsgBoxStyle.Information)
                         End If
@@ -429,6 +429,7 @@ Friend Class FReport_Projekt
             End If
             Dim gesamtDauer As TimeSpan = Now - startZeit
         Catch ex As Exception
+            TORTERIO.LogHandler.ShowError(GetType(FReport_Projekt), "Fehler beim Report (Projektskostenvergleich) " & vbCrLf & ex.Message, ex)
         End Try
     End Sub
 
@@ -750,9 +751,13 @@ Friend Class FReport_Projekt
 
     Private Sub cmdKostenreport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdKostenreport.Click
         Try
-            ' m_projektIds is not rebuilt here. It holds the constructor's projectID, or the
-            ' selection from the last click on Projektskostenbericht or Projektskostenvergleich,
-            ' which may be a single trailing-comma list.
+            ' m_projektIds is rebuilt from the current selection, as the other report buttons do.
+            m_projektIds = ""
+            If PMMain.SelectedProjekts.Count > 0 Then
+                For Each projekt As String In PMMain.SelectedProjekts
+                    m_projektIds &= projekt & ","
+                Next
+            End If
             If m_projektIds <> String.Empty Then
                 Dim kostenstellen() As String = {"000000-000-000"}
                 Dim reportsPath As String = TORTERIO.PlugInLib.PlugInManager.ReportsPath

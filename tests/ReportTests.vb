@@ -16,7 +16,13 @@ Public Class ReportTests
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()
         Next
-        Dim pm = OpenPMMain(level)
+        ResetData(level)
+        Return ShowReport(nrs)
+    End Function
+
+    ''' <summary>As OpenReport, on the data as it is.</summary>
+    Private Shared Function ShowReport(ParamArray nrs As String()) As Form
+        Dim pm = ShowPMMain()
         PMMain.SelectedProjekts.Clear()
         For Each n In Nodes(Find(Of TreeView)(pm, "trv1").Nodes).OfType(Of ProjektNode).Where(Function(p) nrs.Contains(p.ProjektNr))
             n.Checked = True
@@ -50,6 +56,12 @@ Public Class ReportTests
             Dim text = ReportText()
             Assert.Contains("Bericht: Projektkostenreport", text)
             Assert.Contains("@projects = 1000001,1000002", text)
+            ' A project unchecked in the tree while the window is open is left out of the next report.
+            For Each n In Nodes(Find(Of TreeView)(Application.OpenForms.OfType(Of Host.HostWindow)().Last(), "trv1").Nodes).OfType(Of ProjektNode).Where(Function(p) p.ProjektNr = "1000002")
+                n.Checked = False
+            Next
+            Find(Of Button)(rep, "cmdKostenreport").PerformClick()
+            Assert.EndsWith("@projects = 1000001", ReportText())
             Find(Of Button)(rep, "cmdBaukostenindex").PerformClick()
             Assert.Contains("Bericht: Baukostenindex" & Environment.NewLine & "Gruppe: PRO" & Environment.NewLine & "Filter: Projekt" & Environment.NewLine & "Objekte: 000000-000-000" & Environment.NewLine & "@startyear = 2005" & Environment.NewLine & "@endyear = " & Now.Year, ReportText())
             Click(grid, 0, "colDelete")
@@ -70,9 +82,12 @@ Public Class ReportTests
             rep = OpenReport(500, "1000001")
             Find(Of Button)(rep, "cmdKostenbericht").PerformClick()
             rep = OpenReport(500, "1000002")
+            Ds.ExcecuteNonQuery("insert into t_baup_sap_projekte (projektdefinition, jahr, systemstatus) values ('LH.1000002', 2030, ' TABG')")
             Find(Of Button)(rep, "cmdBaukostenreporting").PerformClick()
             Find(Of Button)(rep, "cmdKostenbericht").PerformClick()
             Assert.Contains("@projects = 1000002", ReportText())
+            ' The whole duration reaches the project's costs of 2030.
+            Assert.InRange(CInt(Text.RegularExpressions.Regex.Match(ReportText(), "@endyear = (\d+)").Groups(1).Value), 2030, 9999)
             Assert.Equal({"Bitte nur ein Projekt auswählen. ", "Ein Projekt wurde noch nicht technisch abgeschlossen bzw. haben Sie keine entsprechende Berechtigung.",
                           "Technisch noch nicht abgeschlossen. ", "Bezugsgrößen oder Baubeschreibung wurden noch nicht abgeschlossen."}, boxes.Shown)
             rep = OpenReport(100, "1000001")
@@ -80,6 +95,20 @@ Public Class ReportTests
             Find(Of NumericUpDown)(rep, "tbendjahr").Value = 2010
             Find(Of Button)(rep, "cmdBaukostenreporting").PerformClick()
             Assert.Equal("Es befindet sich kein Projekt in diesem Zeitraum.", boxes.Shown.Last())
+            ' Without the year filter the comparison opens and stays open.
+            Find(Of CheckBox)(rep, "chkJahre").Checked = False
+            Find(Of Button)(rep, "cmdBaukostenreporting").PerformClick()
+            Assert.Contains("Bericht: Projektskostenvergleich", ReportText())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CostComparisonShowsTheErrorForANonNumericProjectNumber()
+        Using boxes As New MessageBoxes()
+            ResetData(500)
+            Ds.ExcecuteNonQuery("insert into t_baup_projektdaten (projektnr, projektname, rkv_id) values ('P-100', 'Vordach Rathaus', '100001')")
+            Find(Of Button)(ShowReport("P-100"), "cmdBaukostenreporting").PerformClick()
+            Assert.StartsWith("Fehler beim Report (Projektskostenvergleich)", Assert.Single(boxes.Shown))
         End Using
     End Sub
 

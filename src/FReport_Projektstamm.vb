@@ -92,10 +92,11 @@ Public Class FReport_Projektstamm
     End Sub
 
     Private Sub ReportAuftrag(ByVal ExcelSpeicherort As String)
+        Dim oExcel As Object = Nothing
         Try
             ' This instance is separate from the one the click handler opens later, and it is
-            ' closed after saving.
-            Dim oExcel = CreateObject("Excel.Application")
+            ' closed after saving, or after a failure.
+            oExcel = CreateObject("Excel.Application")
             oExcel.Visible = True
             oExcel.Workbooks.Add()
 
@@ -271,6 +272,7 @@ Public Class FReport_Projektstamm
             oExcel = Nothing
 
         Catch ex As Exception
+            If oExcel IsNot Nothing Then oExcel.quit()
             LogHandler.ShowError(GetType(FReport_Projektstamm), "Fehler beim Report " & ex.Message, ex)
 
         End Try

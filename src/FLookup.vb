@@ -119,16 +119,19 @@ Public Class FLookup
 
     Private Sub dglookup_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dglookup.CellContentClick
         Try
-            If dglookup.Columns(e.ColumnIndex).Name = "colDelete" Then
+            ' An entry with a count above zero is in use (its delete icon is blank) and is not deleted.
+            If dglookup.Columns(e.ColumnIndex).Name = "colDelete" AndAlso dglookup.Rows(e.RowIndex).Cells("colAnzahl").Value = 0 Then
                 If MsgBox("Wollen Sie den Eintrag wirklich löschen?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Dim lookupId As Integer = CInt(dglookup.Rows(e.RowIndex).Cells("colAutoID").Value)
                     Dim strsql As String = "delete from t_baup_lookup where autoid=" & lookupId
 
                     m_ds.ExcecuteNonQuery(strsql)
+                    ' Only the deleted row leaves m_dt, so renames not yet saved stay pending.
+                    Dim dr As DataRow = CType(dglookup.Rows(e.RowIndex).DataBoundItem, DataRowView).Row
+                    dr.Delete()
+                    dr.AcceptChanges()
                 End If
             End If
-            ' Runs after every content click, whether or not an entry was deleted.
-            LoadDaten()
         Catch ex As Exception
         End Try
     End Sub

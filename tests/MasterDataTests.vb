@@ -166,6 +166,31 @@ Public Class MasterDataTests
     End Sub
 
     <Fact>
+    Public Sub FLookupKeepsEntriesInUseAndUnsavedRenames()
+        Using boxes As New MessageBoxes(DialogResult.Yes)
+            Dim g = Find(Of DataGridView)(ShowNode(OpenStammdaten(), "Kategorien"), "dgStamm")
+            Using OnDialog(Of FLookup)(Sub(f)
+                                           Dim lg = Find(Of DataGridView)(f, "dglookup")
+                                           ' "Dach" is in use by a project: its blank delete cell deletes nothing.
+                                           ClickCell(lg, "colDelete", 0)
+                                           Find(Of TextBox)(f, "TextBox1").Text = "Erker"
+                                           Click(f, "cmdAdd")
+                                           ' A rename stays pending through a click on a cell and the deletion of another entry.
+                                           EditCell(lg, "colBezeichnung", 2, "Fassaden")
+                                           ClickCell(lg, "colBezeichnung", 0)
+                                           ClickCell(lg, "colDelete", 1)
+                                           Click(f, "cmdSave")
+                                           Click(f, "cmdClose")
+                                       End Sub)
+                ClickCell(g, "colEdit", 0)
+            End Using
+            Assert.Null(m_DialogError)
+            Assert.Equal({"Wollen Sie den Eintrag wirklich löschen?"}, boxes.Shown)
+            Assert.Equal({"Dach", "Fassaden"}, Rows("select lookupeintrag from t_baup_lookup where pautoid=1 order by 1"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BezugsgroessenAddEditDelete()
         Using boxes As New MessageBoxes(DialogResult.Yes)
             Dim pm = OpenStammdaten()

@@ -703,8 +703,13 @@ Public Class Dblayer
 
 					cnt += 1
 				Next
-				sql += " and (a.projektleiter " & tin
-				sql += " or alle.veranw_pnr  " & tinRE & " )"
+				If dtin.Rows.Count = 0 Then
+					'ohne zugewiesene Bauleiter gibt es keine Projekte
+					sql += " and 1=0 "
+				Else
+					sql += " and (a.projektleiter " & tin
+					sql += " or alle.veranw_pnr  " & tinRE & " )"
+				End If
 			End If
 			sql += "group by a.autoid,a.Projektbeginn,a.Projektende, a.bauleiter_vollstaendig,a.Bezugsgroessen_vollstaendig,a.plandaten_vollstaendig,a.plandaten_bestand," & vbNewLine
 			sql += "a.projektnr,alle.pdef, tabg.cnttabg,a.Projektname,a.rkv_id,a.projektleiter,alle.veranw_pnr order by a.projektname" & vbNewLine

@@ -51,6 +51,18 @@ Public Class TreeTests
         End Using
     End Sub
 
+    <Theory>
+    <InlineData("0000005", "Dachsanierung Rathaus|Turnhalle Schule")>
+    <InlineData("0000007", "")>
+    Public Sub OverviewOfADepartmentHeadHasTheProjectsOfTheirSiteManagers(pnr As String, projects As String)
+        Using boxes As New MessageBoxes()
+            ResetData(900, pnr)
+            Dim dt = Dblayer.GetKnotenuebersichtLevel0(Ds, "", 900, pnr)
+            Assert.Empty(boxes.Shown)
+            Assert.Equal(projects, String.Join("|", dt.Rows.Cast(Of DataRow).Select(Function(r) r("projektname"))))
+        End Using
+    End Sub
+
     ''' <summary>Drags a node of the unassigned list over the target node and drops it there, as the mouse does.</summary>
     Private Shared Sub Drop(pm As PMMain, dragged As String, target As TreeNode)
         Dim tree = Find(Of TreeView)(pm, "trv1")

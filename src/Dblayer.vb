@@ -989,8 +989,8 @@ Public Class Dblayer
 	End Sub
 	Public Shared Sub UpdateLookup(ds As TORTERIO.XMLStructure.TORTERIODataSource, dr As DataRow, lookupeintragAlt As String)
 		Try
-			Dim sql As String = "update t_baup_lookup set lookupEintrag=@neu where lookupeintrag=@alt"
-			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@neu", dr.Item("short")), ds.GetNewParameter("@alt", lookupeintragAlt))
+			Dim sql As String = "update t_baup_lookup set lookupEintrag=@neu where autoid=@id and lookupeintrag=@alt"
+			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@neu", dr.Item("short")), ds.GetNewParameter("@id", dr.Item("autoid")), ds.GetNewParameter("@alt", lookupeintragAlt))
 		Catch ex As Exception
 			MsgBox("Fehler beim Einfügen. " + ex.Message, MsgBoxStyle.Critical)
 		End Try

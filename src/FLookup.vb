@@ -88,7 +88,7 @@ Public Class FLookup
             cmdSave.Enabled = False
             cmdVerwerfen.Enabled = False
         Catch ex As Exception
-
+            MsgBox("Fehler beim Speichern. " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 

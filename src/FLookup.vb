@@ -59,6 +59,7 @@ Public Class FLookup
             m_dt = Dblayer.GetLookupdaten(m_ds, m_ParentID, m_Lookuptyp)
             dglookup.DataSource = m_dt
         Catch ex As Exception
+            MsgBox("Fehler beim Laden. " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 

@@ -1482,6 +1482,7 @@ Public Class Dblayer
 		Try
 			Dim sql As String = "update t_baup_sap_projekte set systemstatus=@status where projektdefinition like '%' + @projnr"
 			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@status", StatusText), ds.GetNewParameter("@projnr", ProjektNR))
+			Return True
 		Catch ex As Exception
 			MsgBox("Fehler beim Update der Daten. " & ex.Message, vbCritical)
 			Return False
@@ -1507,6 +1508,7 @@ Public Class Dblayer
 			End If
 			sql += "where projektdefinition  like '%' + @projdef"
 			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@bez", Bez), ds.GetNewParameter("@pnr", BauleiterPNR.ToString.Replace(";", "") & "1"), ds.GetNewParameter("@gruppierung", Gruppierung), ds.GetNewParameter("@projdef", Projektdef))
+			Return True
 		Catch ex As Exception
 			MsgBox("Fehler beim Update der Daten. " & ex.Message, vbCritical)
 			Return False
@@ -1521,6 +1523,7 @@ Public Class Dblayer
 		Try
 			Dim sql As String = "delete from T_BAUP_PROJEKTGRUPPEN_ZUW where autoid=" & ZuwId
 			ds.ExcecuteNonQuery(sql)
+			Return True
 		Catch ex As Exception
 			MsgBox("Fehler beim Löschen der Zuweisung. " + ex.Message, MsgBoxStyle.Critical)
 			Return False

@@ -183,6 +183,9 @@ Public Class ProjectNodeTests
             Assert.Equal("Turnhalle Neubau|G9|00000051|FREI|20230501", Value("select string_agg(distinct projektbezeichnung || '|' || gruppierung || '|' || veranw_pnr || '|' || systemstatus || '|' || beginn, ',') from t_baup_sap_projekte where projektdefinition like '%1000003'"))
             Assert.Equal("Referent, Rolf", Find(Of TextBox)(uc, "tbBauleiter").Text)
             Assert.Equal("Status auf TABG ändern", Find(Of Button)(uc, "cmdStatus").Text)
+            ' A successful write reports True.
+            Assert.True(Dblayer.UpdateProjektStatus(Ds, "1000003", "FREI"))
+            Assert.True(Dblayer.UpdateProjektdatenSAP_Projekte(Ds, "Turnhalle Neubau", "0000005", "G9", False, "", False, "", "1000003", False))
         End Using
     End Sub
 

@@ -83,6 +83,8 @@ Public Class SearchGroupTests
             Assert.Equal("3", Assigned(2))
             Assert.Contains("Fenster Rathaus", TreeText(Find(Of TreeView)(f, "trv1").Nodes).Select(Function(t) t.Trim()))
             f.Close()
+            Assert.True(Dblayer.DeleteGruppenZuweisung(Ds, CInt(Ds.GetValue("select autoid from t_baup_projektgruppen_zuw where projektgruppenid=2"))))
+            Assert.Equal("", Assigned(2))
         End Using
     End Sub
 

@@ -357,7 +357,8 @@ Public Class Dblayer
 	End Function
 	Public Shared Function UpdateBezugsgroesse(ds As TORTERIO.XMLStructure.TORTERIODataSource, lookupwert As String, lookupid As Integer, ProjektAutoID As Integer, prioritaet As Integer) As Integer
 		Try
-			lookupwert = lookupwert.Replace(",", ".")
+			'nur der Wert eines Projekts bekommt den Dezimalpunkt, in den Stammdaten ist es der Name
+			If ProjektAutoID <> 0 Then lookupwert = lookupwert.Replace(",", ".")
 			Dim sql As String
 			Dim Params As New List(Of DbParameter)
 			Params.Add(ds.GetNewParameter("@lookupid", lookupid))

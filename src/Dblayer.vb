@@ -347,7 +347,7 @@ Public Class Dblayer
 		Try
 			Dim sql As String = "insert into t_baup_lookup(lookuptyp,lookupeintrag,prioritaet) values('Bezug',@name," & prioritaet & ")"
 			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@name", lookupname))
-			sql = "select autoid from t_baup_lookup where lookuptyp='Bezug' and lookupeintrag=@name"
+			sql = "select autoid from t_baup_lookup where lookuptyp='Bezug' and lookupeintrag=@name order by autoid desc"
 			Dim tLookupID As Integer = ds.RunQuery(sql, ds.GetNewParameter("@name", lookupname)).Rows(0).Item("autoid")
 			sql = "insert into t_baup_bezugsgroessen_lookup(lookupid,projektautoid,wert) values(" & tLookupID & "," & projektID & ",@lookupwert)"
 			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@lookupwert", lookupwert))

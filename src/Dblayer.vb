@@ -347,7 +347,7 @@ Public Class Dblayer
 		Try
 			Dim sql As String = "insert into t_baup_lookup(lookuptyp,lookupeintrag,prioritaet) values('Bezug',@name," & prioritaet & ")"
 			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@name", lookupname))
-			sql = "select autoid from t_baup_lookup where lookuptyp='Bezug' and lookupeintrag=@name"
+			sql = "select autoid from t_baup_lookup where lookuptyp='Bezug' and lookupeintrag=@name order by autoid desc"
 			Dim tLookupID As Integer = ds.RunQuery(sql, ds.GetNewParameter("@name", lookupname)).Rows(0).Item("autoid")
 			sql = "insert into t_baup_bezugsgroessen_lookup(lookupid,projektautoid,wert) values(" & tLookupID & "," & projektID & ",@lookupwert)"
 			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@lookupwert", lookupwert))
@@ -357,7 +357,8 @@ Public Class Dblayer
 	End Function
 	Public Shared Function UpdateBezugsgroesse(ds As TORTERIO.XMLStructure.TORTERIODataSource, lookupwert As String, lookupid As Integer, ProjektAutoID As Integer, prioritaet As Integer) As Integer
 		Try
-			lookupwert = lookupwert.Replace(",", ".")
+			'nur der Wert eines Projekts bekommt den Dezimalpunkt, in den Stammdaten ist es der Name
+			If ProjektAutoID <> 0 Then lookupwert = lookupwert.Replace(",", ".")
 			Dim sql As String
 			Dim Params As New List(Of DbParameter)
 			Params.Add(ds.GetNewParameter("@lookupid", lookupid))
@@ -703,8 +704,13 @@ Public Class Dblayer
 
 					cnt += 1
 				Next
-				sql += " and (a.projektleiter " & tin
-				sql += " or alle.veranw_pnr  " & tinRE & " )"
+				If dtin.Rows.Count = 0 Then
+					'ohne zugewiesene Bauleiter gibt es keine Projekte
+					sql += " and 1=0 "
+				Else
+					sql += " and (a.projektleiter " & tin
+					sql += " or alle.veranw_pnr  " & tinRE & " )"
+				End If
 			End If
 			sql += "group by a.autoid,a.Projektbeginn,a.Projektende, a.bauleiter_vollstaendig,a.Bezugsgroessen_vollstaendig,a.plandaten_vollstaendig,a.plandaten_bestand," & vbNewLine
 			sql += "a.projektnr,alle.pdef, tabg.cnttabg,a.Projektname,a.rkv_id,a.projektleiter,alle.veranw_pnr order by a.projektname" & vbNewLine
@@ -984,8 +990,8 @@ Public Class Dblayer
 	End Sub
 	Public Shared Sub UpdateLookup(ds As TORTERIO.XMLStructure.TORTERIODataSource, dr As DataRow, lookupeintragAlt As String)
 		Try
-			Dim sql As String = "update t_baup_lookup set lookupEintrag=@neu where lookupeintrag=@alt"
-			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@neu", dr.Item("short")), ds.GetNewParameter("@alt", lookupeintragAlt))
+			Dim sql As String = "update t_baup_lookup set lookupEintrag=@neu where autoid=@id and lookupeintrag=@alt"
+			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@neu", dr.Item("short")), ds.GetNewParameter("@id", dr.Item("autoid")), ds.GetNewParameter("@alt", lookupeintragAlt))
 		Catch ex As Exception
 			MsgBox("Fehler beim Einfügen. " + ex.Message, MsgBoxStyle.Critical)
 		End Try
@@ -1477,6 +1483,7 @@ Public Class Dblayer
 		Try
 			Dim sql As String = "update t_baup_sap_projekte set systemstatus=@status where projektdefinition like '%' + @projnr"
 			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@status", StatusText), ds.GetNewParameter("@projnr", ProjektNR))
+			Return True
 		Catch ex As Exception
 			MsgBox("Fehler beim Update der Daten. " & ex.Message, vbCritical)
 			Return False
@@ -1502,6 +1509,7 @@ Public Class Dblayer
 			End If
 			sql += "where projektdefinition  like '%' + @projdef"
 			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@bez", Bez), ds.GetNewParameter("@pnr", BauleiterPNR.ToString.Replace(";", "") & "1"), ds.GetNewParameter("@gruppierung", Gruppierung), ds.GetNewParameter("@projdef", Projektdef))
+			Return True
 		Catch ex As Exception
 			MsgBox("Fehler beim Update der Daten. " & ex.Message, vbCritical)
 			Return False
@@ -1516,6 +1524,7 @@ Public Class Dblayer
 		Try
 			Dim sql As String = "delete from T_BAUP_PROJEKTGRUPPEN_ZUW where autoid=" & ZuwId
 			ds.ExcecuteNonQuery(sql)
+			Return True
 		Catch ex As Exception
 			MsgBox("Fehler beim Löschen der Zuweisung. " + ex.Message, MsgBoxStyle.Critical)
 			Return False

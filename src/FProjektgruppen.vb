@@ -125,6 +125,7 @@ Public Class FProjektgruppen
       trvZuw.Nodes.Clear()
 
       Dim rstNode As TreeNode = trvZuw.Nodes.Add(cmbProjektgruppen.Text, cmbProjektgruppen.Text, 32, 32)
+      rstNode.Tag = cmbProjektgruppen.SelectedValue
 
       Dim sql$ = "select daten.projektname,zuw.autoid,zuw.projektid from T_BAUP_PROJEKTGRUPPEN_ZUW as zuw " & vbNewLine
 
@@ -146,9 +147,12 @@ Public Class FProjektgruppen
   End Sub
   Private Sub cmbProjektgruppen_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbProjektgruppen.SelectedIndexChanged
     ' Reloading here would lose unsaved drops, so with pending changes both trees are left as they
-    ' are.
+    ' are and the combo goes back to the group the assignment tree shows (its root's Tag).
     If cmdSave.Enabled = True Then
-      MsgBox("Daten wurden noch nicht gespeichert.", MsgBoxStyle.Information)
+      If cmbProjektgruppen.SelectedValue <> trvZuw.Nodes(0).Tag Then
+        MsgBox("Daten wurden noch nicht gespeichert.", MsgBoxStyle.Information)
+        cmbProjektgruppen.SelectedValue = trvZuw.Nodes(0).Tag
+      End If
       Exit Sub
     End If
     LoadTree()

@@ -86,6 +86,28 @@ Public Class SearchGroupTests
         End Using
     End Sub
 
+    ''' <summary>With unsaved drops another group cannot be chosen: the combo stays on the dropped-on group, which is the one saved.</summary>
+    <Fact>
+    Public Sub UnsavedDropsStayWithTheirGroupWhenAnotherIsChosen()
+        Using boxes As New MessageBoxes()
+            Dim pm = OpenPMMain(100)
+            pm.ContainerForm.MainMenuStrip.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Projektgruppen").PerformClick()
+            Dim f = Application.OpenForms.OfType(Of FProjektgruppen).Single()
+            Dim cmb = Find(Of ComboBox)(f, "cmbProjektgruppen")
+            cmb.SelectedValue = 2
+            Application.DoEvents()
+            Drop(f, "Fenster Rathaus")
+            cmb.SelectedValue = 1
+            Application.DoEvents()
+            Assert.Equal({"Daten wurden noch nicht gespeichert."}, boxes.Shown)
+            Assert.Equal(2, cmb.SelectedValue)
+            Find(Of Button)(f, "cmdSave").PerformClick()
+            Assert.Equal("2", Assigned(2))
+            Assert.Equal("1", Assigned(1))
+            f.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub GroupNamesAreAddedRenamedAndDeletedOnlyWhenUnassigned()
         Using boxes As New MessageBoxes(DialogResult.OK, DialogResult.Yes, DialogResult.OK, DialogResult.Yes)

@@ -286,13 +286,13 @@ Public Class FProjektgruppen
     If cmdSave.Enabled = True Then
       If MsgBox("Daten wurden noch nicht gespeichert." & vbNewLine & "Wollen Sie die Daten vor dem Öffnen speichern?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
         cmdSave_Click(Me, Nothing)
-        Dim frmEdit As New FProjektgruppenEdit(m_ds)
-        frmEdit.StartPosition = FormStartPosition.CenterParent
-        frmEdit.ShowDialog()
-        ' Reloads the groups so that changes made in the management dialog appear in the combo.
-        LoadCombo()
-
       End If
+      Dim frmEdit As New FProjektgruppenEdit(m_ds)
+      frmEdit.StartPosition = FormStartPosition.CenterParent
+      frmEdit.ShowDialog()
+      ' Reloads the groups so that changes made in the management dialog appear in the combo.
+      LoadCombo()
+
     Else
       Dim frmEdit As New FProjektgruppenEdit(m_ds)
       frmEdit.StartPosition = FormStartPosition.CenterParent

@@ -167,7 +167,7 @@ Public Class FProjektgruppen
       Dim rstNode As TreeNode = trv1.GetNodeAt(e.X, e.Y)
       ' Root nodes are not remembered as the position to restore.
       If Not rstNode.Parent Is Nothing Then
-        m_ParentNodeSuche = rstNode.Name
+        m_ParentNodeSuche = rstNode.Text
       End If
 
     Catch ex As Exception

@@ -261,17 +261,15 @@ Public Class FOffeneProjekte
     End Sub
 
     Private Sub cmdSave_Click(sender As System.Object, e As System.EventArgs) Handles cmdSave.Click
-        Speichern()
-        ' Speichern catches its own exceptions, so the button is disabled after every call, even
-        ' when the update fails.
-        cmdSave.Enabled = False
+        ' The button stays enabled when an update fails, so cmdClose still refuses to close.
+        If Speichern() Then cmdSave.Enabled = False
     End Sub
 
     ''' <summary>
     ''' Speichern
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub Speichern()
+    Private Function Speichern() As Boolean
         Try
             ' Only Modified rows are sent. Rows are never added in the grid, and deletes go
             ' straight to the database. RowState is not reset here, so rows stay Modified until
@@ -292,17 +290,20 @@ Public Class FOffeneProjekte
 
 
                         ' m_UserID is passed with every updated row.
-                        Dblayer.UpdateOffenesProjekt(m_ds, r("autoid"), datrMeldeDatum, r("gemeldetVon").ToString, r("bearbeitetVon").ToString, r("datenpfad").ToString, datrErinnerung, datrErledigtAm,
-                                                     r("erledigtvon").ToString, r("anmerkung").ToString, m_UserID, r("beschreibung").ToString, r("LIEGID").ToString)
+                        ' A failed update has shown its message; saving stops there.
+                        If Not Dblayer.UpdateOffenesProjekt(m_ds, r("autoid"), datrMeldeDatum, r("gemeldetVon").ToString, r("bearbeitetVon").ToString, r("datenpfad").ToString, datrErinnerung, datrErledigtAm,
+                                                     r("erledigtvon").ToString, r("anmerkung").ToString, m_UserID, r("beschreibung").ToString, r("LIEGID").ToString) Then Return False
 
                 End Select
 
             Next
             MsgBox("Update erfolgreich.", MsgBoxStyle.Information)
+            Return True
         Catch ex As Exception
-            LogHandler.LogError(GetType(FOffeneProjekte), "Fehler beim Speichern", ex)
+            LogHandler.ShowError(GetType(FOffeneProjekte), "Fehler beim Speichern", ex)
         End Try
-    End Sub
+        Return False
+    End Function
 
     ''' <summary>
     ''' Also fires when LoadLiegenschaften sets the DataSource, so the grid is loaded once during

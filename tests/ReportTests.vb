@@ -176,6 +176,28 @@ Public Class ReportTests
         End Using
     End Sub
 
+    ''' <summary>An update the database refuses is no success: Save stays enabled and Schließen refuses to drop the edit.</summary>
+    <Fact>
+    Public Sub AFailedUpdateKeepsTheEditUnsaved()
+        Using boxes As New MessageBoxes()
+            Try
+                WithOffeneProjekte(100, Sub(f)
+                                            Ds.ExcecuteNonQuery("alter table t_baup_offene_projekte add constraint anmerkung_kurz check (length(anmerkung) < 20)")
+                                            Dim save = Find(Of Button)(f, "cmdSave")
+                                            EditCell(Find(Of DataGridView)(f, "dgZusatz"), "colAnmerkung", 0, "Rinne an der Nordseite undicht")
+                                            save.PerformClick()
+                                            Assert.True(save.Enabled)
+                                            Find(Of Button)(f, "cmdClose").PerformClick()
+                                            Assert.True(f.Visible)
+                                        End Sub)
+            Finally
+                Ds.ExcecuteNonQuery("alter table t_baup_offene_projekte drop constraint if exists anmerkung_kurz")
+            End Try
+            Assert.DoesNotContain("Update erfolgreich.", boxes.Shown)
+            Assert.Contains("Daten wurden noch nicht gespeichert!", boxes.Shown)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AddNeedsDescriptionAndPropertyAndDeleteNeedsWriteRight()
         Using boxes As New MessageBoxes()

@@ -247,6 +247,7 @@ Public Class FOffeneProjekte
                 MsgBox("Beschreibung muss ausgefüllt sein bzw. eine Liegenschaft ausgwewählt.", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
+            LogHandler.ShowError(GetType(FOffeneProjekte), "Fehler beim Einfügen eines Eintrages", ex)
         End Try
     End Sub
 

@@ -524,7 +524,9 @@ Public Class ucBaubeschreibung
                 cmdStatus.Tag = " TABG"
             End If
 
-            cmdSave.Enabled = True
+            If m_SecPolicy.AllowWrite Then
+                ButtonsEinausschalten(True)
+            End If
         Catch ex As Exception
             TORTERIO.LogHandler.ShowError(GetType(ucBaubeschreibung), "Fehler beim Ändern des Status " & ex.Message, ex)
         End Try

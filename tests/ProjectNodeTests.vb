@@ -217,6 +217,24 @@ Public Class ProjectNodeTests
         End Using
     End Sub
 
+    ''' <summary>A site manager who is not the manual project's Bauleiter sees its status button but cannot save a status change.</summary>
+    <Fact>
+    Public Sub LockedUserCannotSaveTheStatusOfAManualProject()
+        Using New MessageBoxes()
+            ResetData(700, "0000006")
+            Dim uc As New ucBaubeschreibung(Ds, "100002", 3)
+            Using f As New Form()
+                f.Controls.Add(uc)
+                f.Show()
+                Application.DoEvents()
+                Press(uc, "cmdStatus")
+                Assert.False(Find(Of Button)(uc, "cmdSave").Enabled)
+                Press(uc, "cmdSave")
+                Assert.Equal(" TABG", Value("select string_agg(distinct systemstatus, ',') from t_baup_sap_projekte where projektdefinition like '%1000003'"))
+            End Using
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BezugsgroessenShowComputedAreasSaveValuesCompleteAndUndo()
         Using New MessageBoxes()

@@ -444,7 +444,7 @@ Public Class ucBaubeschreibung
                 MsgBox("Daten bereits abgeschlossen.", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
-
+            TORTERIO.LogHandler.ShowError(GetType(ucBaubeschreibung), "Fehler beim Speichern " & ex.Message, ex)
         End Try
     End Sub
 

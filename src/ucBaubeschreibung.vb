@@ -781,7 +781,7 @@ Public Class ucBaubeschreibung
                 MsgBox("Eingabe bereits abgeschlossen.", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
-
+            TORTERIO.LogHandler.ShowError(GetType(ucBaubeschreibung), "Fehler beim Hinzufügen der Kategorie " & ex.Message, ex)
         End Try
     End Sub
 

@@ -66,9 +66,9 @@ Public Class UserAuswahl
                     ElseIf IsNumeric(Filter) AndAlso dtCol.DataType IsNot GetType(Date) Then
                         ' A comma decimal is accepted as a dot, so "3,5" becomes "3.5".
                         Dim FilterNum As String = Filter.Replace(",", ".").TrimEnd(".").TrimStart(".")
-                        ' Numeric columns are compared only when exactly one dot remains after
-                        ' trimming.
-                        If CharCount(FilterNum, ".") = 1 Then strQry &= dtCol.ColumnName & "=" & FilterNum & " OR "
+                        ' Numeric columns are compared when at most one dot remains after
+                        ' trimming, so a whole number such as an ID is compared too.
+                        If CharCount(FilterNum, ".") <= 1 Then strQry &= dtCol.ColumnName & "=" & FilterNum & " OR "
                     End If
                 Next
                 ' Cuts the trailing "OR " left by the last clause.

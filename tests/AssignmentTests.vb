@@ -218,6 +218,10 @@ Public Class AssignmentTests
                 Assert.Equal("", box.Text)
                 box.Text = "Huber"
                 Assert.Equal(If(TypeOf f Is UserAuswahl, 0, 1), grid.Rows.Count)
+                If TypeOf f Is UserAuswahl Then
+                    box.Text = "7"
+                    Assert.Equal({"Bauleiter, Berta"}, Column(grid, "colName"))
+                End If
                 box.Text = ""
                 grid.Focus()
                 Application.DoEvents()

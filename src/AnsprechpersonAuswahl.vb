@@ -82,11 +82,10 @@ Public Class AnsprechpersonAuswahl
                         If IsNumeric(Filter) = True Then
                             If dc.DataType IsNot GetType(Date) Then
                                 Dim strSuche As String
-                                ' A numeric clause is added only when exactly one decimal point
-                                ' remains, e.g. "1,5" gives "AutoID=1.5", while "12" has no point
-                                ' and adds none.
+                                ' A numeric clause is added when at most one decimal point
+                                ' remains, e.g. "1,5" gives "AutoID=1.5" and "12" gives "AutoID=12".
                                 strSuche = Filter.Replace(",", ".").TrimEnd(".").TrimStart(".")
-                                If CharCount(strSuche, ".") = 1 Then
+                                If CharCount(strSuche, ".") <= 1 Then
                                     Suchfilter = Suchfilter & dc.ColumnName & "=" & strSuche & " OR "
                                 End If
                             End If

@@ -44,8 +44,8 @@ Public Class FProjektNew
 
 
         Catch ex As Exception
-            ' A failure is only logged and the dialog stays open.
-            TORTERIO.LogHandler.LogError(GetType(FProjektNew), "Fehler beim Anlegen", ex)
+            ' A failure is shown and the dialog stays open.
+            TORTERIO.LogHandler.ShowError(GetType(FProjektNew), "Fehler beim Anlegen " & ex.Message, ex)
         End Try
     End Sub
 

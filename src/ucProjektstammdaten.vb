@@ -330,7 +330,7 @@ Public Class ucProjektstammdaten
                 MsgBox("Symbol muss ausgefüllt werden.", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
-
+            LogHandler.ShowError(GetType(ucProjektstammdaten), "Fehler beim Hinzufügen " & vbNewLine & ex.Message, ex)
         End Try
 
     End Sub

@@ -60,7 +60,7 @@ Public Class ucProjektstammdaten
             cmbProjektnr.ValueMember = "projektnr"
             cmbProjektnr.DataSource = m_ds.RunQuery(Sql)
         Catch ex As Exception
-
+            LogHandler.LogError(GetType(ucProjektstammdaten), "Fehler beim Laden der Projektnummern", ex)
         End Try
     End Sub
 

@@ -71,7 +71,7 @@ Public Class ucProjektstammdaten
             ' The placeholder row uses liegID -1. Selecting -1 below shows it by default, and
             ' cmdSave_Click refuses to save while it is selected.
             rowNew("liegID") = -1
-            rowNew("wirtschaftskoerper") = "Bitte auswählen"
+            rowNew("Adresse") = "Bitte auswählen"
             LiegenschaftTable.Rows.InsertAt(rowNew, 0)
             cmbLiegenschaft.DisplayMember = "Adresse"
             cmbLiegenschaft.ValueMember = "liegid"

@@ -180,7 +180,7 @@ Public Class ucProjektstammdaten
                         Ansprechpartnernamen &= row2("ansprechperson").ToString & ", "
                     End If
                 Next
-                row("Ansprechpartner") = Ansprechpartnernamen.TrimEnd(",")
+                row("Ansprechpartner") = Ansprechpartnernamen.TrimEnd(","c, " "c)
 
                 Dim Ansprechpartnernamen2 As String = ""
                 Dim ansprechpartnerid2 As String() = row("ansprechpartnerID2").ToString.Split(";")
@@ -190,7 +190,7 @@ Public Class ucProjektstammdaten
                         Ansprechpartnernamen2 &= row2("ansprechperson").ToString & ", "
                     End If
                 Next
-                row("Ansprechpartner2") = Ansprechpartnernamen2.TrimEnd(",")
+                row("Ansprechpartner2") = Ansprechpartnernamen2.TrimEnd(","c, " "c)
             Next
             ' Bound only after the contact names are filled in, so the display columns already
             ' hold their text.

@@ -125,6 +125,7 @@ Public Class FProjektgruppen
       trvZuw.Nodes.Clear()
 
       Dim rstNode As TreeNode = trvZuw.Nodes.Add(cmbProjektgruppen.Text, cmbProjektgruppen.Text, 32, 32)
+      rstNode.Tag = cmbProjektgruppen.SelectedValue
 
       Dim sql$ = "select daten.projektname,zuw.autoid,zuw.projektid from T_BAUP_PROJEKTGRUPPEN_ZUW as zuw " & vbNewLine
 
@@ -146,9 +147,12 @@ Public Class FProjektgruppen
   End Sub
   Private Sub cmbProjektgruppen_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbProjektgruppen.SelectedIndexChanged
     ' Reloading here would lose unsaved drops, so with pending changes both trees are left as they
-    ' are.
+    ' are and the combo goes back to the group the assignment tree shows (its root's Tag).
     If cmdSave.Enabled = True Then
-      MsgBox("Daten wurden noch nicht gespeichert.", MsgBoxStyle.Information)
+      If cmbProjektgruppen.SelectedValue <> trvZuw.Nodes(0).Tag Then
+        MsgBox("Daten wurden noch nicht gespeichert.", MsgBoxStyle.Information)
+        cmbProjektgruppen.SelectedValue = trvZuw.Nodes(0).Tag
+      End If
       Exit Sub
     End If
     LoadTree()
@@ -163,7 +167,7 @@ Public Class FProjektgruppen
       Dim rstNode As TreeNode = trv1.GetNodeAt(e.X, e.Y)
       ' Root nodes are not remembered as the position to restore.
       If Not rstNode.Parent Is Nothing Then
-        m_ParentNodeSuche = rstNode.Name
+        m_ParentNodeSuche = rstNode.Text
       End If
 
     Catch ex As Exception
@@ -282,13 +286,13 @@ Public Class FProjektgruppen
     If cmdSave.Enabled = True Then
       If MsgBox("Daten wurden noch nicht gespeichert." & vbNewLine & "Wollen Sie die Daten vor dem Öffnen speichern?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
         cmdSave_Click(Me, Nothing)
-        Dim frmEdit As New FProjektgruppenEdit(m_ds)
-        frmEdit.StartPosition = FormStartPosition.CenterParent
-        frmEdit.ShowDialog()
-        ' Reloads the groups so that changes made in the management dialog appear in the combo.
-        LoadCombo()
-
       End If
+      Dim frmEdit As New FProjektgruppenEdit(m_ds)
+      frmEdit.StartPosition = FormStartPosition.CenterParent
+      frmEdit.ShowDialog()
+      ' Reloads the groups so that changes made in the management dialog appear in the combo.
+      LoadCombo()
+
     Else
       Dim frmEdit As New FProjektgruppenEdit(m_ds)
       frmEdit.StartPosition = FormStartPosition.CenterParent

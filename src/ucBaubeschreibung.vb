@@ -444,7 +444,7 @@ Public Class ucBaubeschreibung
                 MsgBox("Daten bereits abgeschlossen.", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
-
+            TORTERIO.LogHandler.ShowError(GetType(ucBaubeschreibung), "Fehler beim Speichern " & ex.Message, ex)
         End Try
     End Sub
 
@@ -524,7 +524,9 @@ Public Class ucBaubeschreibung
                 cmdStatus.Tag = " TABG"
             End If
 
-            cmdSave.Enabled = True
+            If m_SecPolicy.AllowWrite Then
+                ButtonsEinausschalten(True)
+            End If
         Catch ex As Exception
             TORTERIO.LogHandler.ShowError(GetType(ucBaubeschreibung), "Fehler beim Ändern des Status " & ex.Message, ex)
         End Try
@@ -779,7 +781,7 @@ Public Class ucBaubeschreibung
                 MsgBox("Eingabe bereits abgeschlossen.", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
-
+            TORTERIO.LogHandler.ShowError(GetType(ucBaubeschreibung), "Fehler beim Hinzufügen der Kategorie " & ex.Message, ex)
         End Try
     End Sub
 

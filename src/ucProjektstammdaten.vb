@@ -60,7 +60,7 @@ Public Class ucProjektstammdaten
             cmbProjektnr.ValueMember = "projektnr"
             cmbProjektnr.DataSource = m_ds.RunQuery(Sql)
         Catch ex As Exception
-
+            LogHandler.LogError(GetType(ucProjektstammdaten), "Fehler beim Laden der Projektnummern", ex)
         End Try
     End Sub
 
@@ -71,7 +71,7 @@ Public Class ucProjektstammdaten
             ' The placeholder row uses liegID -1. Selecting -1 below shows it by default, and
             ' cmdSave_Click refuses to save while it is selected.
             rowNew("liegID") = -1
-            rowNew("wirtschaftskoerper") = "Bitte auswählen"
+            rowNew("Adresse") = "Bitte auswählen"
             LiegenschaftTable.Rows.InsertAt(rowNew, 0)
             cmbLiegenschaft.DisplayMember = "Adresse"
             cmbLiegenschaft.ValueMember = "liegid"
@@ -180,7 +180,7 @@ Public Class ucProjektstammdaten
                         Ansprechpartnernamen &= row2("ansprechperson").ToString & ", "
                     End If
                 Next
-                row("Ansprechpartner") = Ansprechpartnernamen.TrimEnd(",")
+                row("Ansprechpartner") = Ansprechpartnernamen.TrimEnd(","c, " "c)
 
                 Dim Ansprechpartnernamen2 As String = ""
                 Dim ansprechpartnerid2 As String() = row("ansprechpartnerID2").ToString.Split(";")
@@ -190,7 +190,7 @@ Public Class ucProjektstammdaten
                         Ansprechpartnernamen2 &= row2("ansprechperson").ToString & ", "
                     End If
                 Next
-                row("Ansprechpartner2") = Ansprechpartnernamen2.TrimEnd(",")
+                row("Ansprechpartner2") = Ansprechpartnernamen2.TrimEnd(","c, " "c)
             Next
             ' Bound only after the contact names are filled in, so the display columns already
             ' hold their text.
@@ -330,7 +330,7 @@ Public Class ucProjektstammdaten
                 MsgBox("Symbol muss ausgefüllt werden.", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
-
+            LogHandler.ShowError(GetType(ucProjektstammdaten), "Fehler beim Hinzufügen " & vbNewLine & ex.Message, ex)
         End Try
 
     End Sub

@@ -39,7 +39,7 @@ Partial Public Class ucStammdaten
                     ' Raised only after the building description has replaced the grid.
                     RaiseEvent EvLoadTree(Me, Nothing)
                 Else
-                    If m_Mode = PMMain.ModeEnum.Projektdaten Then
+                    If m_Mode = PMMain.ModeEnum.Projektdaten AndAlso e.RowIndex >= 0 Then
                         Panel2.Controls.Clear()
                         Dim AutoID = dgStamm.Rows(e.RowIndex).Cells("colAutoId").Value
                         Dim RKVID As String = dgStamm.Rows(e.RowIndex).Cells("colRKVID").Value

@@ -113,7 +113,7 @@ Public Class TreeTests
 
     <Fact>
     Public Sub PropertyOnLevelThreeShowsProjectDataAndTakesDrops()
-        Using New MessageBoxes()
+        Using boxes As New MessageBoxes()
             ResetData(100)
             Ds.ExcecuteNonQuery("insert into fmsproject values (3, 2, 31, 'Bezirk Ost', '6', '000002'), (14, 3, 2, 'Bauhof Ost', '7', '100004');" &
                                 "insert into t_baup_projektdaten (projektnr, projektname, rkv_id) values ('2000001', 'Parkplatz Bauhof', '100004')")
@@ -123,6 +123,12 @@ Public Class TreeTests
             Application.DoEvents()
             Dim dg = Grid(pm)
             Assert.Equal({"Parkplatz Bauhof"}, dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colName").Value.ToString()).ToArray())
+            ' A click on the name column's header opens nothing and shows no error: .NET's grid raises CellContentClick
+            ' with row -1 for it (Mono's grid raises none), so the plug-in's handler is called as .NET calls it.
+            GetType(ucStammdaten).GetMethod("dgStamm_CellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Shown(pm), {dg, New DataGridViewCellEventArgs(dg.Columns("colName").Index, -1)})
+            Application.DoEvents()
+            Assert.Empty(boxes.Shown)
+            Assert.Same(dg, Grid(pm))
             Raise(dg, "OnCellContentClick", New DataGridViewCellEventArgs(dg.Columns("colName").Index, 0))
             Assert.Equal("Parkplatz Bauhof", tree.SelectedNode.Text)
             Drop(pm, "Heizung Schule", Node(tree, "Bauhof Ost"))

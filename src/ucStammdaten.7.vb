@@ -66,19 +66,20 @@ Partial Public Class ucStammdaten
                         ' The file path is built as path\label.ext from the row's cells.
                         Dim docstr As String = row.Cells("colPath").Value & "\" & row.Cells("colLabel").Value & "." & row.Cells("colExt").Value
                         If System.IO.File.Exists(docstr) = True Then
-                            Dim p1 As New Process
-                            p1.StartInfo = New System.Diagnostics.ProcessStartInfo(docstr)
-                            ' Mono denies starting a file that is not executable: xdg-open starts it there.
-                            If Type.GetType("Mono.Runtime") IsNot Nothing Then p1.StartInfo = New ProcessStartInfo("xdg-open", """" & docstr.Replace("\", "/") & """")
+                            Using p1 As New Process
+                                p1.StartInfo = New System.Diagnostics.ProcessStartInfo(docstr)
+                                ' Mono denies starting a file that is not executable: xdg-open starts it there.
+                                If Type.GetType("Mono.Runtime") IsNot Nothing Then p1.StartInfo = New ProcessStartInfo("xdg-open", """" & docstr.Replace("\", "/") & """")
 
-                            Try
-                                ' ProcessStartInfo uses the shell by default in .NET Framework, so
-                                ' the file opens in its associated program. A missing association
-                                ' throws here.
-                                p1.Start()
-                            Catch ex As Exception
-                                MsgBox("Dokument ist mit keinem Programm verknüpft!", vbExclamation, "Dokument öffnen...")
-                            End Try
+                                Try
+                                    ' ProcessStartInfo uses the shell by default in .NET Framework, so
+                                    ' the file opens in its associated program. A missing association
+                                    ' throws here.
+                                    p1.Start()
+                                Catch ex As Exception
+                                    MsgBox("Dokument ist mit keinem Programm verknüpft!", vbExclamation, "Dokument öffnen...")
+                                End Try
+                            End Using
                         Else
                             MsgBox("Dokument wurde nicht gefunden!" & vbCrLf & docstr, vbExclamation, "Dokument öffnen...")
                         End If
@@ -165,9 +166,9 @@ Partial Public Class ucStammdaten
                     ElseIf m_Mode = PMMain.ModeEnum.Dokumente AndAlso dgStamm.Columns(e.ColumnIndex).Name = "colBezeichnung" Then
                         Dim p As Process = TORTERIO.BLL.Documents.DocumentHelper.OpenDocument(dgStamm.Rows(e.RowIndex).Cells("colDocID").Value, m_datasource)
                         If p IsNot Nothing Then
-                            ' Blocks the UI thread until the opened program exits. p is Nothing
-                            ' when no process was started.
-                            p.WaitForExit()
+                            ' p is Nothing when no process was started. The opened program runs on
+                            ' by itself; only the process object is freed.
+                            p.Dispose()
                         End If
                     End If
 

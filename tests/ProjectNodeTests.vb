@@ -251,7 +251,7 @@ Public Class ProjectNodeTests
 
     <Fact>
     Public Sub DokumenteListsAddsAndOpensDocuments()
-        Using boxes As New MessageBoxes(), xdg As New XdgOpen()
+        Using boxes As New MessageBoxes(), xdg As New XdgOpen(5)
             Dim doc = Document()
             Dim uc = Open(100, "Dachsanierung Rathaus", "Dokumente")
             Dim g = Find(Of DataGridView)(uc, "dgStamm")
@@ -262,7 +262,10 @@ Public Class ProjectNodeTests
                               End Sub)
             Press(uc, "cmdAdd")
             Assert.Equal({"Bauvertrag", "Leistungsverzeichnis", "Abnahme"}, Rows(g, "colBezeichnung"))
+            ' The document's program stays open (five seconds here): the click returns before it closes.
+            Dim t = Now
             ClickCell(g, "colBezeichnung", 2)
+            Assert.InRange((Now - t).TotalSeconds, 0, 3)
             Assert.Equal({doc}, xdg.Opened(1))
             Assert.Empty(boxes.Shown)
             IO.Directory.Delete(IO.Path.GetDirectoryName(doc), True)

@@ -4,9 +4,10 @@ Public Class XdgOpen
     Private ReadOnly m_Dir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "garlaren-xdg-" & Guid.NewGuid().ToString("N"))).FullName
     Private ReadOnly m_Path As String = Environment.GetEnvironmentVariable("PATH")
 
-    Public Sub New()
+    ''' <param name="seconds">How long the started program stays open after recording the file (as a viewer does until it is closed).</param>
+    Public Sub New(Optional seconds As Integer = 0)
         Dim script = IO.Path.Combine(m_Dir, "xdg-open")
-        IO.File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & m_Dir & "/opened'" & vbLf)
+        IO.File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & m_Dir & "/opened'" & vbLf & "sleep " & seconds & vbLf)
         Diagnostics.Process.Start("chmod", "+x " & script).WaitForExit()
         Environment.SetEnvironmentVariable("PATH", m_Dir & ":" & m_Path)
     End Sub

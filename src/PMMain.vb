@@ -733,10 +733,10 @@ Public Class PMMain
             Dim td As DirectoryInfo
             For Each td In dirinfo.GetDirectories ' Das aktuelle verzeichnis
                 ' Only direct subfolders of a folder named PROJEKTSPLAENE are candidates.
-                ' "FMS" is removed before the substring test on the project number. Example:
-                ' projektnr 1234 matches "FMS1234" and also "X12345".
+                ' "FMS" is removed before the name is compared with the project number. Example:
+                ' projektnr 1234 matches "FMS1234", but not "FMS12345".
                 If td.Parent.Name = "PROJEKTSPLAENE" Then
-                    If (td.Name.Replace("FMS", "").Contains(m_projektnr)) Then
+                    If (td.Name.Replace("FMS", "") = CStr(m_projektnr)) Then
                         m_PlanFullname = td.FullName
                     End If
                 End If

@@ -399,12 +399,18 @@ Public Class ProjectNodeTests
         End Using
     End Sub
 
-    ''' <summary>Without a project folder (plans or GBM) the node stays empty and its control is shown.</summary>
+    ''' <summary>Without a project folder (plans or GBM) the node stays empty and its control is shown; the plan folder
+    ''' of another project whose number contains this one's is not this project's.</summary>
     <Fact>
     Public Sub MissingFoldersAttachNothing()
+        Dim root = IO.Path.Combine(IO.Path.GetTempPath(), "garlaren_plaene_" & Guid.NewGuid().ToString("N"))
+        Dim other = IO.Path.Combine(root, "100002", "PLANARCHIV", "PROJEKTSPLAENE", "FMS10000031")
+        IO.Directory.CreateDirectory(other)
+        IO.File.WriteAllText(IO.Path.Combine(other, "Fremd.pdf"), "Plan")
         Using boxes As New MessageBoxes()
             GbmRoot = IO.Path.Combine(Example, "plaene")
             Dim pm = PMOf(Open(100, "Turnhalle Schule"))
+            PlugInManager.Instance.PlansRoot = root
             For Each n In {"Plandaten", "Projektsabwicklung"}
                 Dim uc = Pick(pm, "Turnhalle Schule", n)
                 Assert.Equal(n, Find(Of Label)(uc, "lbUeberschrift").Text)
@@ -412,5 +418,6 @@ Public Class ProjectNodeTests
             Next
             Assert.Empty(boxes.Shown)
         End Using
+        IO.Directory.Delete(root, True)
     End Sub
 End Class

@@ -1593,10 +1593,9 @@ Public Class PMMain
             Dim sqlnetto As String 'wird mit union ergänzt um flaechen von Objektestrichaltigen Liegenschaften zu bekommen (Räume nicht in Qrr_raum,sondern Estrich)
             If Luftraum = True Then
                 sqlnetto = "select sum(flaeche) as summe from qrr_raum where left(rkv_id,6) = '" & Replace(tliegid, "'", "''") & "'"
-                ' UNION removes duplicate rows. If both sums are equal, only one row comes
-                ' back. Example: 100 and 100 give 100, not 200. The second select takes the
-                ' column name "summe" from the first.
-                sqlnetto += " union select sum(convert( float,flaeche)) from qrr_luftraum where left(rkv_id,6) = '" & Replace(tliegid, "'", "''") & "'"
+                ' UNION ALL keeps both rows, also when both sums are equal. Example: 100 and
+                ' 100 give 200. The second select takes the column name "summe" from the first.
+                sqlnetto += " union all select sum(convert( float,flaeche)) from qrr_luftraum where left(rkv_id,6) = '" & Replace(tliegid, "'", "''") & "'"
             Else
                 sqlnetto = "select sum(flaeche) as summe from qrr_raum where left(rkv_id,6) = '" & Replace(tliegid, "'", "''") & "'"
             End If

@@ -276,7 +276,7 @@ Partial Public Class ucStammdaten
             AddHandler tbJahr.ValueChanged, AddressOf tbJahr_ValueChanged
 
         Catch ex As Exception
-
+            MsgBox("Fehler beim Laden der Daten. " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 

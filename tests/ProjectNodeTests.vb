@@ -238,6 +238,17 @@ Public Class ProjectNodeTests
         End Using
     End Sub
 
+    ''' <summary>The node of a project deleted meanwhile (by another user) says that it could not be set up.</summary>
+    <Fact>
+    Public Sub BezugsgroessenOfADeletedProjectReportTheFailure()
+        Using boxes As New MessageBoxes()
+            Dim pm = OpenPMMain(100)
+            Ds.ExcecuteNonQuery("delete from t_baup_projektdaten where projektnr='1000003'")
+            Pick(pm, "Turnhalle Schule", "Bezugsgrößen")
+            Assert.StartsWith("Fehler beim Laden der Daten. ", boxes.Shown.Single())
+        End Using
+    End Sub
+
     ''' <summary>The Autowert areas: gross from the property's current gewerk-61 items, net from its rooms (with air spaces on request).</summary>
     <Fact>
     Public Sub AreasOfAProperty()

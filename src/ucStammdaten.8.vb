@@ -510,7 +510,7 @@ Partial Public Class ucStammdaten
     Private Sub OnTimer(sender As Object, e As System.EventArgs)
         If m_lastKeytime IsNot Nothing Then
             Dim span = Now - m_lastKeytime.Value
-            If span.Milliseconds >= 100 Then
+            If span.TotalMilliseconds >= 100 Then
                 m_lastKeytime = Nothing
 
                 If PMMain.TextboxEintrag(txtFilter.Text, "Suchfeld") Then FillList(txtFilter.Text)

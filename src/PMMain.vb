@@ -112,6 +112,8 @@ Public Class PMMain
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
+        ' A control taken out of the detail panel is not shown again, so it is freed.
+        AddHandler splMain.Panel2.ControlRemoved, Sub(s, ev) ev.Control.Dispose()
 
         ' Add any initialization after the InitializeComponent() call.
         m_SecPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicy(PMMain.ProvidedName)

@@ -38,9 +38,12 @@ Public Class TreeTests
             Application.DoEvents()
             Assert.Equal(1, dg.Rows.Count)
             Assert.Equal("Fenster", PMMain.pSuchparameter)
+            Dim before = Shown(pm)
             tree.SelectedNode = Node(tree, "Rathaus Nord")
             Application.DoEvents()
+            Assert.True(before.IsDisposed)
             dg = Grid(pm)
+            before = Shown(pm)
             Dim filter = Find(Of TextBox)(Shown(pm), "txtFilter")
             Assert.Equal("Fenster", filter.Text)
             filter.Text = ""
@@ -48,6 +51,7 @@ Public Class TreeTests
             Raise(dg, "OnCellContentClick", New DataGridViewCellEventArgs(dg.Columns("colProjektname").Index, 1))
             Assert.Equal("Fenster Rathaus", tree.SelectedNode.Text)
             Assert.IsType(Of ucBaubeschreibung)(Shown(pm))
+            Assert.True(before.IsDisposed)
         End Using
     End Sub
 

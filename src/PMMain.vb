@@ -1805,21 +1805,23 @@ Public Class PMMain
     End Sub
 
     Private Sub cmdOffeneProjekte_Click(sender As Object, e As EventArgs) Handles cmdOffeneProjekte.Click
-        Dim startpos As New FOffeneProjekte(m_datasource, m_UID)
-        startpos.StartPosition = FormStartPosition.CenterParent
-        startpos.ShowDialog()
+        Using startpos As New FOffeneProjekte(m_datasource, m_UID)
+            startpos.StartPosition = FormStartPosition.CenterParent
+            startpos.ShowDialog()
+        End Using
     End Sub
 
     Private Sub cmdProjektStammdaten_Click(sender As Object, e As EventArgs) Handles cmdProjektStammdaten.Click
         Try
-            Dim frm As New Form()
-            frm.Icon = My.Resources.PlugInIcon
-            frm.Text = "Projektstammdaten"
-            Dim ctrl As New ucProjektstammdaten(m_datasource, m_SecPolicyProjektstammdaten, False)
-            ctrl.Dock = DockStyle.Fill
-            frm.Size = ctrl.Size
-            frm.Controls.Add(ctrl)
-            frm.ShowDialog()
+            Using frm As New Form()
+                frm.Icon = My.Resources.PlugInIcon
+                frm.Text = "Projektstammdaten"
+                Dim ctrl As New ucProjektstammdaten(m_datasource, m_SecPolicyProjektstammdaten, False)
+                ctrl.Dock = DockStyle.Fill
+                frm.Size = ctrl.Size
+                frm.Controls.Add(ctrl)
+                frm.ShowDialog()
+            End Using
         Catch ex As Exception
             LogHandler.ShowError(GetType(PMMain), "Fehler beim Öffnen des Formulars " & vbCrLf & ex.Message, ex)
         End Try

@@ -177,11 +177,12 @@ Public Class ProjectDataTests
         TORTERIO.HostSettings.Values("RKVView.Projektmanagement.ProjektAuftragFilename") = dir & "/Auftragsdaten.xlsx"
         IO.File.WriteAllText(dir & "/Projektdaten.xlsx", "") : IO.File.WriteAllText(dir & "/Auftragsdaten.xlsx", "")
         Dim cells As New List(Of String())
-        Dim report = ""
+        Dim report = "", window As Form = Nothing
         Using New MessageBoxes()
             Dim pm = OpenPMMain(100)
             WhenShown(Function(f) f.Controls.OfType(Of ucProjektstammdaten)().Any(),
                 Sub(f)
+                    window = f
                     Dim uc = f.Controls.OfType(Of ucProjektstammdaten)().Single()
                     WhenShown(Function(r) TypeOf r Is FReport_Projektstamm,
                         Sub(r)
@@ -201,6 +202,8 @@ Public Class ProjectDataTests
                     Find(Of Button)(uc, "cmdClose").PerformClick()
                 End Sub)
             Find(Of Button)(pm, "cmdProjektStammdaten").PerformClick()
+            ' The closed window is freed.
+            Assert.True(window.IsDisposed)
         End Using
         Assert.Equal("Projektnr|Projektname|Bewilligte Summe|Auftragssumme|Auftragsumme 2|Symbol|Symbolbeschreibung|Rechnungsnummer|Rechnungstext|Firmenname|Nettobetrag", String.Join("|", cells(0)))
         Assert.Equal("1000001|Dachsanierung Rathaus|13.000,00|12.000,00|500,00|A01|Gerüst|R-101|Gerüst Abschlag|Gerüstbau Lang GmbH|6.000,00", String.Join("|", cells(1)))

@@ -298,7 +298,7 @@ Partial Public Class ucStammdaten
             cbKostenLhUh.DisplayMember = "ident"
             cbKostenLhUh.DataSource = dt
         Catch ex As Exception
-
+            MsgBox("Fehler beim Laden der Referatsleiter. " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 

@@ -391,6 +391,7 @@ Partial Public Class ucStammdaten
                 MsgBox("Daten wurden noch nicht gespeichert. ", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
+            MsgBox("Fehler in der Funktion Abschließen " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -426,6 +427,7 @@ Partial Public Class ucStammdaten
             End If
             LoadComboReferatsleiter()
         Catch ex As Exception
+            MsgBox("Fehler beim Anlegen des Referatsleiters. " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -437,6 +439,7 @@ Partial Public Class ucStammdaten
             ' The list is reloaded whether the question was answered Yes or No.
             LoadComboReferatsleiter()
         Catch ex As Exception
+            MsgBox("Fehler beim Löschen des Referatsleiters. " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 

@@ -156,6 +156,7 @@ Partial Public Class ucStammdaten
 
 
         Catch ex As Exception
+            MsgBox("Fehler beim Öffnen der Schnellen Übersicht. " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 

@@ -112,6 +112,8 @@ Public Class PMMain
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
+        ' A control taken out of the detail panel is not shown again, so it is freed.
+        AddHandler splMain.Panel2.ControlRemoved, Sub(s, ev) ev.Control.Dispose()
 
         ' Add any initialization after the InitializeComponent() call.
         m_SecPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicy(PMMain.ProvidedName)
@@ -733,10 +735,10 @@ Public Class PMMain
             Dim td As DirectoryInfo
             For Each td In dirinfo.GetDirectories ' Das aktuelle verzeichnis
                 ' Only direct subfolders of a folder named PROJEKTSPLAENE are candidates.
-                ' "FMS" is removed before the substring test on the project number. Example:
-                ' projektnr 1234 matches "FMS1234" and also "X12345".
+                ' "FMS" is removed before the name is compared with the project number. Example:
+                ' projektnr 1234 matches "FMS1234", but not "FMS12345".
                 If td.Parent.Name = "PROJEKTSPLAENE" Then
-                    If (td.Name.Replace("FMS", "").Contains(m_projektnr)) Then
+                    If (td.Name.Replace("FMS", "") = CStr(m_projektnr)) Then
                         m_PlanFullname = td.FullName
                     End If
                 End If
@@ -1593,10 +1595,9 @@ Public Class PMMain
             Dim sqlnetto As String 'wird mit union ergänzt um flaechen von Objektestrichaltigen Liegenschaften zu bekommen (Räume nicht in Qrr_raum,sondern Estrich)
             If Luftraum = True Then
                 sqlnetto = "select sum(flaeche) as summe from qrr_raum where left(rkv_id,6) = '" & Replace(tliegid, "'", "''") & "'"
-                ' UNION removes duplicate rows. If both sums are equal, only one row comes
-                ' back. Example: 100 and 100 give 100, not 200. The second select takes the
-                ' column name "summe" from the first.
-                sqlnetto += " union select sum(convert( float,flaeche)) from qrr_luftraum where left(rkv_id,6) = '" & Replace(tliegid, "'", "''") & "'"
+                ' UNION ALL keeps both rows, also when both sums are equal. Example: 100 and
+                ' 100 give 200. The second select takes the column name "summe" from the first.
+                sqlnetto += " union all select sum(convert( float,flaeche)) from qrr_luftraum where left(rkv_id,6) = '" & Replace(tliegid, "'", "''") & "'"
             Else
                 sqlnetto = "select sum(flaeche) as summe from qrr_raum where left(rkv_id,6) = '" & Replace(tliegid, "'", "''") & "'"
             End If
@@ -1804,21 +1805,23 @@ Public Class PMMain
     End Sub
 
     Private Sub cmdOffeneProjekte_Click(sender As Object, e As EventArgs) Handles cmdOffeneProjekte.Click
-        Dim startpos As New FOffeneProjekte(m_datasource, m_UID)
-        startpos.StartPosition = FormStartPosition.CenterParent
-        startpos.ShowDialog()
+        Using startpos As New FOffeneProjekte(m_datasource, m_UID)
+            startpos.StartPosition = FormStartPosition.CenterParent
+            startpos.ShowDialog()
+        End Using
     End Sub
 
     Private Sub cmdProjektStammdaten_Click(sender As Object, e As EventArgs) Handles cmdProjektStammdaten.Click
         Try
-            Dim frm As New Form()
-            frm.Icon = My.Resources.PlugInIcon
-            frm.Text = "Projektstammdaten"
-            Dim ctrl As New ucProjektstammdaten(m_datasource, m_SecPolicyProjektstammdaten, False)
-            ctrl.Dock = DockStyle.Fill
-            frm.Size = ctrl.Size
-            frm.Controls.Add(ctrl)
-            frm.ShowDialog()
+            Using frm As New Form()
+                frm.Icon = My.Resources.PlugInIcon
+                frm.Text = "Projektstammdaten"
+                Dim ctrl As New ucProjektstammdaten(m_datasource, m_SecPolicyProjektstammdaten, False)
+                ctrl.Dock = DockStyle.Fill
+                frm.Size = ctrl.Size
+                frm.Controls.Add(ctrl)
+                frm.ShowDialog()
+            End Using
         Catch ex As Exception
             LogHandler.ShowError(GetType(PMMain), "Fehler beim Öffnen des Formulars " & vbCrLf & ex.Message, ex)
         End Try

@@ -276,7 +276,7 @@ Partial Public Class ucStammdaten
             AddHandler tbJahr.ValueChanged, AddressOf tbJahr_ValueChanged
 
         Catch ex As Exception
-
+            MsgBox("Fehler beim Laden der Daten. " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
@@ -298,7 +298,7 @@ Partial Public Class ucStammdaten
             cbKostenLhUh.DisplayMember = "ident"
             cbKostenLhUh.DataSource = dt
         Catch ex As Exception
-
+            MsgBox("Fehler beim Laden der Referatsleiter. " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 

@@ -259,6 +259,17 @@ Public Class ProjectNodeTests
         End Using
     End Sub
 
+    ''' <summary>The node of a project deleted meanwhile (by another user) says that it could not be set up.</summary>
+    <Fact>
+    Public Sub BezugsgroessenOfADeletedProjectReportTheFailure()
+        Using boxes As New MessageBoxes()
+            Dim pm = OpenPMMain(100)
+            Ds.ExcecuteNonQuery("delete from t_baup_projektdaten where projektnr='1000003'")
+            Pick(pm, "Turnhalle Schule", "Bezugsgrößen")
+            Assert.StartsWith("Fehler beim Laden der Daten. ", boxes.Shown.Single())
+        End Using
+    End Sub
+
     ''' <summary>The Autowert areas: gross from the property's current gewerk-61 items, net from its rooms (with air spaces on request).</summary>
     <Fact>
     Public Sub AreasOfAProperty()
@@ -267,12 +278,15 @@ Public Class ProjectNodeTests
         Assert.Equal(650.5, PMMain.GetNettoFlaeche(Ds, "100001", False))
         Ds.ExcecuteNonQuery("insert into qrr_luftraum (rkv_id, flaeche) values ('100001-001-0001', 49.5)")
         Assert.Equal(700.0, PMMain.GetNettoFlaeche(Ds, "100001", True))
+        ' Air spaces as large as the rooms count as well.
+        Ds.ExcecuteNonQuery("update qrr_luftraum set flaeche=650.5")
+        Assert.Equal(1301.0, PMMain.GetNettoFlaeche(Ds, "100001", True))
         Assert.Equal(0.0, PMMain.GetBruttoFlaeche(Ds, "100003"))
     End Sub
 
     <Fact>
     Public Sub DokumenteListsAddsAndOpensDocuments()
-        Using boxes As New MessageBoxes(), xdg As New XdgOpen()
+        Using boxes As New MessageBoxes(), xdg As New XdgOpen(5)
             Dim doc = Document()
             Dim uc = Open(100, "Dachsanierung Rathaus", "Dokumente")
             Dim g = Find(Of DataGridView)(uc, "dgStamm")
@@ -283,7 +297,10 @@ Public Class ProjectNodeTests
                               End Sub)
             Press(uc, "cmdAdd")
             Assert.Equal({"Bauvertrag", "Leistungsverzeichnis", "Abnahme"}, Rows(g, "colBezeichnung"))
+            ' The document's program stays open (five seconds here): the click returns before it closes.
+            Dim t = Now
             ClickCell(g, "colBezeichnung", 2)
+            Assert.InRange((Now - t).TotalSeconds, 0, 3)
             Assert.Equal({doc}, xdg.Opened(1))
             Assert.Empty(boxes.Shown)
             IO.Directory.Delete(IO.Path.GetDirectoryName(doc), True)
@@ -417,12 +434,18 @@ Public Class ProjectNodeTests
         End Using
     End Sub
 
-    ''' <summary>Without a project folder (plans or GBM) the node stays empty and its control is shown.</summary>
+    ''' <summary>Without a project folder (plans or GBM) the node stays empty and its control is shown; the plan folder
+    ''' of another project whose number contains this one's is not this project's.</summary>
     <Fact>
     Public Sub MissingFoldersAttachNothing()
+        Dim root = IO.Path.Combine(IO.Path.GetTempPath(), "garlaren_plaene_" & Guid.NewGuid().ToString("N"))
+        Dim other = IO.Path.Combine(root, "100002", "PLANARCHIV", "PROJEKTSPLAENE", "FMS10000031")
+        IO.Directory.CreateDirectory(other)
+        IO.File.WriteAllText(IO.Path.Combine(other, "Fremd.pdf"), "Plan")
         Using boxes As New MessageBoxes()
             GbmRoot = IO.Path.Combine(Example, "plaene")
             Dim pm = PMOf(Open(100, "Turnhalle Schule"))
+            PlugInManager.Instance.PlansRoot = root
             For Each n In {"Plandaten", "Projektsabwicklung"}
                 Dim uc = Pick(pm, "Turnhalle Schule", n)
                 Assert.Equal(n, Find(Of Label)(uc, "lbUeberschrift").Text)
@@ -430,5 +453,6 @@ Public Class ProjectNodeTests
             Next
             Assert.Empty(boxes.Shown)
         End Using
+        IO.Directory.Delete(root, True)
     End Sub
 End Class

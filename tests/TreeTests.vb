@@ -38,9 +38,12 @@ Public Class TreeTests
             Application.DoEvents()
             Assert.Equal(1, dg.Rows.Count)
             Assert.Equal("Fenster", PMMain.pSuchparameter)
+            Dim before = Shown(pm)
             tree.SelectedNode = Node(tree, "Rathaus Nord")
             Application.DoEvents()
+            Assert.True(before.IsDisposed)
             dg = Grid(pm)
+            before = Shown(pm)
             Dim filter = Find(Of TextBox)(Shown(pm), "txtFilter")
             Assert.Equal("Fenster", filter.Text)
             filter.Text = ""
@@ -48,6 +51,7 @@ Public Class TreeTests
             Raise(dg, "OnCellContentClick", New DataGridViewCellEventArgs(dg.Columns("colProjektname").Index, 1))
             Assert.Equal("Fenster Rathaus", tree.SelectedNode.Text)
             Assert.IsType(Of ucBaubeschreibung)(Shown(pm))
+            Assert.True(before.IsDisposed)
         End Using
     End Sub
 
@@ -125,7 +129,7 @@ Public Class TreeTests
 
     <Fact>
     Public Sub PropertyOnLevelThreeShowsProjectDataAndTakesDrops()
-        Using New MessageBoxes()
+        Using boxes As New MessageBoxes()
             ResetData(100)
             Ds.ExcecuteNonQuery("insert into fmsproject values (3, 2, 31, 'Bezirk Ost', '6', '000002'), (14, 3, 2, 'Bauhof Ost', '7', '100004');" &
                                 "insert into t_baup_projektdaten (projektnr, projektname, rkv_id) values ('2000001', 'Parkplatz Bauhof', '100004')")
@@ -135,6 +139,12 @@ Public Class TreeTests
             Application.DoEvents()
             Dim dg = Grid(pm)
             Assert.Equal({"Parkplatz Bauhof"}, dg.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("colName").Value.ToString()).ToArray())
+            ' A click on the name column's header opens nothing and shows no error: .NET's grid raises CellContentClick
+            ' with row -1 for it (Mono's grid raises none), so the plug-in's handler is called as .NET calls it.
+            GetType(ucStammdaten).GetMethod("dgStamm_CellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Shown(pm), {dg, New DataGridViewCellEventArgs(dg.Columns("colName").Index, -1)})
+            Application.DoEvents()
+            Assert.Empty(boxes.Shown)
+            Assert.Same(dg, Grid(pm))
             Raise(dg, "OnCellContentClick", New DataGridViewCellEventArgs(dg.Columns("colName").Index, 0))
             Assert.Equal("Parkplatz Bauhof", tree.SelectedNode.Text)
             Drop(pm, "Heizung Schule", Node(tree, "Bauhof Ost"))

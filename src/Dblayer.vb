@@ -1184,16 +1184,18 @@ Public Class Dblayer
 		End Try
 	End Function
 	'neuer Eintrag
-	Public Shared Sub InsertOffenesProjekt(ds As TORTERIO.XMLStructure.TORTERIODataSource, Beschreibung As String, LIEGID As String)
+	Public Shared Function InsertOffenesProjekt(ds As TORTERIO.XMLStructure.TORTERIODataSource, Beschreibung As String, LIEGID As String) As Boolean
 		Try
 			Dim im As New TORTERIO.BLL.InsertUpateManager(ds, "t_baup_offene_projekte")
 			im.AddDataParameter("beschreibung", Beschreibung)
 			im.AddDataParameter("liegid", LIEGID)
 			im.PerformInsert()
+			Return True
 		Catch ex As Exception
 			MsgBox("Fehler beim Einfügen der Daten. " & ex.Message, vbCritical)
+			Return False
 		End Try
-	End Sub
+	End Function
 	Public Shared Function UpdateOffenesProjekt(ds As TORTERIO.XMLStructure.TORTERIODataSource, Autoid As Integer, Meldedatum As Nullable(Of DateTime), GemeldetVon As String, BearbeitetVon As String, Datenpfad As String, Erinnerung As Nullable(Of DateTime), ErledigtAm As Nullable(Of DateTime), ErledigtVon As String _
 											, Anmerkung As String, UserID As Integer, Beschreibung As String, Optional ZuIDText As String = "") As Boolean
 		Try

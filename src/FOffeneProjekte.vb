@@ -239,10 +239,12 @@ Public Class FOffeneProjekte
         Try
             ' The -1 check blocks adding an entry while "Alle Liegenschaften" is selected.
             If tbBeschreibung.Text <> String.Empty AndAlso cmbLiegenschaft.SelectedValue <> -1 Then
-                Dblayer.InsertOffenesProjekt(m_ds, tbBeschreibung.Text.ToString, cmbLiegenschaft.SelectedValue)
-                MsgBox("Speichern erfolgreich", MsgBoxStyle.Information)
-                tbBeschreibung.Text = ""
-                LoadDg()
+                ' A failed insert has shown its message; the description stays for another try.
+                If Dblayer.InsertOffenesProjekt(m_ds, tbBeschreibung.Text.ToString, cmbLiegenschaft.SelectedValue) Then
+                    MsgBox("Speichern erfolgreich", MsgBoxStyle.Information)
+                    tbBeschreibung.Text = ""
+                    LoadDg()
+                End If
             Else
                 MsgBox("Beschreibung muss ausgefüllt sein bzw. eine Liegenschaft ausgwewählt.", MsgBoxStyle.Information)
             End If

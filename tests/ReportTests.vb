@@ -223,9 +223,9 @@ Public Class ReportTests
         End Using
     End Sub
 
-    ''' <summary>An update the database refuses is no success: Save stays enabled and Schließen refuses to drop the edit.</summary>
+    ''' <summary>An update or insert the database refuses is no success: Save stays enabled and Schließen refuses to drop the edit; the description to add stays.</summary>
     <Fact>
-    Public Sub AFailedUpdateKeepsTheEditUnsaved()
+    Public Sub AFailedUpdateOrAddIsNoSuccess()
         Using boxes As New MessageBoxes()
             Try
                 WithOffeneProjekte(100, Sub(f)
@@ -236,11 +236,18 @@ Public Class ReportTests
                                             Assert.True(save.Enabled)
                                             Find(Of Button)(f, "cmdClose").PerformClick()
                                             Assert.True(f.Visible)
+                                            Find(Of TextBox)(f, "tbBeschreibung").Text = "Abfluss im Keller prüfen"
+                                            Find(Of ComboBox)(f, "cmbLiegenschaft").SelectedValue = "100002"
+                                            Ds.ExcecuteNonQuery("alter table t_baup_offene_projekte add constraint beschreibung_kurz check (length(beschreibung) < 20)")
+                                            Find(Of Button)(f, "cmdAdd").PerformClick()
+                                            Assert.Equal("Abfluss im Keller prüfen", Find(Of TextBox)(f, "tbBeschreibung").Text)
                                         End Sub)
             Finally
                 Ds.ExcecuteNonQuery("alter table t_baup_offene_projekte drop constraint if exists anmerkung_kurz")
+                Ds.ExcecuteNonQuery("alter table t_baup_offene_projekte drop constraint if exists beschreibung_kurz")
             End Try
             Assert.DoesNotContain("Update erfolgreich.", boxes.Shown)
+            Assert.DoesNotContain("Speichern erfolgreich", boxes.Shown)
             Assert.Contains("Daten wurden noch nicht gespeichert!", boxes.Shown)
         End Using
     End Sub

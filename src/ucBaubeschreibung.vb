@@ -113,9 +113,9 @@ Public Class ucBaubeschreibung
                 End If
                 tbProjektleiter.Tag = dr("projektleiter").ToString
                 Dim bauleiterPnr As String = ""
-                If Not IsDBNull(dr("veranw_pnr")) Then
+                If Not IsDBNull(dr("veranw_pnr")) AndAlso dr("veranw_pnr").ToString <> String.Empty Then
                     ' The last character of veranw_pnr is dropped before padding. An empty value
-                    ' makes Substring throw, and the rest of loadDaten is skipped in the Catch.
+                    ' names no Bauleiter and is left out like a null one.
                     bauleiterPnr = dr("veranw_pnr").ToString.Substring(0, dr("veranw_pnr").ToString.Length - 1)
                 End If
                 ' Left-pads the PNR with zeros to seven characters, for example "1234567" becomes

@@ -238,6 +238,25 @@ Public Class ProjectNodeTests
         End Using
     End Sub
 
+    ''' <summary>An empty responsible person in the SAP rows still loads the status and the lock of a completed description.</summary>
+    <Fact>
+    Public Sub EmptySapResponsiblePersonStillLoadsStatusAndLock()
+        Using boxes As New MessageBoxes()
+            ResetData(100)
+            Ds.ExcecuteNonQuery("update t_baup_projektdaten set bauleiter_vollstaendig=true where autoid=1")
+            Ds.ExcecuteNonQuery("update t_baup_sap_projekte set veranw_pnr='' where projektdefinition like '%' || (select projektnr from t_baup_projektdaten where autoid=1)")
+            Dim uc As New ucBaubeschreibung(Ds, "100001", 1)
+            Using f As New Form()
+                f.Controls.Add(uc)
+                f.Show()
+                Application.DoEvents()
+                Assert.True(Find(Of TextBox)(uc, "tbBemerkung").ReadOnly)
+                Assert.NotEqual("", Find(Of Label)(uc, "lbStatus").Text)
+            End Using
+            Assert.Empty(boxes.Shown)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BezugsgroessenShowComputedAreasSaveValuesCompleteAndUndo()
         Using New MessageBoxes()

@@ -988,14 +988,16 @@ Public Class Dblayer
 			MsgBox("Fehler beim Einfügen. " + ex.Message, MsgBoxStyle.Critical)
 		End Try
 	End Sub
-	Public Shared Sub UpdateLookup(ds As TORTERIO.XMLStructure.TORTERIODataSource, dr As DataRow, lookupeintragAlt As String)
+	Public Shared Function UpdateLookup(ds As TORTERIO.XMLStructure.TORTERIODataSource, dr As DataRow, lookupeintragAlt As String) As Boolean
 		Try
 			Dim sql As String = "update t_baup_lookup set lookupEintrag=@neu where autoid=@id and lookupeintrag=@alt"
 			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@neu", dr.Item("short")), ds.GetNewParameter("@id", dr.Item("autoid")), ds.GetNewParameter("@alt", lookupeintragAlt))
+			Return True
 		Catch ex As Exception
 			MsgBox("Fehler beim Einfügen. " + ex.Message, MsgBoxStyle.Critical)
+			Return False
 		End Try
-	End Sub
+	End Function
 	Public Shared Function GetLookupdaten(ds As TORTERIO.XMLStructure.TORTERIODataSource, pautoid As Integer, lookuptyp As String) As DataTable
 		Try
 			Dim sql As String = "select lookupeintrag as short,lookuptyp,autoid,pautoid,(select COUNT(autoid) from T_BAUP_KategorieProjekt b where b.LookupID = T_BAUP_LOOKUP.AutoID) as cnt" & vbNewLine

@@ -79,8 +79,9 @@ Public Class FLookup
                 Select Case r.RowState
                     Case DataRowState.Modified
                         ' The original value of "short" is passed along with the row, so the
-                        ' update receives both the old and the new name.
-                        Dblayer.UpdateLookup(m_ds, r, CStr(r("short", DataRowVersion.Original)))
+                        ' update receives both the old and the new name. A failed update has
+                        ' shown its message; the changes stay pending.
+                        If Not Dblayer.UpdateLookup(m_ds, r, CStr(r("short", DataRowVersion.Original))) Then Exit Sub
                 End Select
             Next
             ' The saved names become the originals, so a later rename or discard starts from them.

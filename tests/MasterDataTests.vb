@@ -190,6 +190,31 @@ Public Class MasterDataTests
         End Using
     End Sub
 
+    ''' <summary>A rename the database refuses stays pending: Save stays enabled and Schließen refuses to close.</summary>
+    <Fact>
+    Public Sub FLookupKeepsARefusedRenamePending()
+        Using boxes As New MessageBoxes(DialogResult.Yes)
+            Dim g = Find(Of DataGridView)(ShowNode(OpenStammdaten(), "Kategorien"), "dgStamm")
+            Ds.ExcecuteNonQuery("alter table t_baup_lookup add constraint eintrag_kurz check (length(lookupeintrag) < 12) not valid")
+            Try
+                Using OnDialog(Of FLookup)(Sub(f)
+                                               EditCell(Find(Of DataGridView)(f, "dglookup"), "colBezeichnung", 0, "Dachgeschossausbau")
+                                               Click(f, "cmdSave")
+                                               Assert.True(Find(Of Button)(f, "cmdSave").Enabled)
+                                               Click(f, "cmdClose")
+                                               Assert.True(f.Visible)
+                                               f.Close()
+                                           End Sub)
+                    ClickCell(g, "colEdit", 0)
+                End Using
+            Finally
+                Ds.ExcecuteNonQuery("alter table t_baup_lookup drop constraint if exists eintrag_kurz")
+            End Try
+            Assert.Null(m_DialogError)
+            Assert.Contains("Daten wurden noch nicht gespeichert.", boxes.Shown)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BezugsgroessenAddEditDelete()
         Using boxes As New MessageBoxes(DialogResult.Yes)

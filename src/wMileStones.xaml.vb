@@ -64,6 +64,7 @@ Public Class wMileStones
 
         Try
 
+            Dim drv As DataRowView = Nothing
             Dim row As DataRow = Nothing
             Dim isSubMileStone As Boolean = False
 
@@ -72,7 +73,8 @@ Public Class wMileStones
                 ' The new row goes into the view of the children that are currently loaded and
                 ' is tied to its parent through PARENT_UID. That view must already have been
                 ' loaded, otherwise AddNew fails and the error is logged below.
-                row = m_SubMilestones.AddNew.Row
+                drv = m_SubMilestones.AddNew
+                row = drv.Row
 
                 row("PARENT_UID") = parentUid.Value
 
@@ -80,11 +82,15 @@ Public Class wMileStones
 
             Else
 
-                row = m_Milestones.AddNew.Row
+                drv = m_Milestones.AddNew
+                row = drv.Row
 
             End If
 
             NewEditMilestone(row, isSubMileStone)
+
+            ' A new row that was not saved (dialog cancelled) is dropped from the view again.
+            If drv.IsNew Then drv.CancelEdit()
 
         Catch ex As Exception
 
@@ -102,24 +108,16 @@ Public Class wMileStones
 
             If isSubMileStone Then
 
-                If TypeOf dgSubMilestones?.SelectedItem Is DataRowView Then
-
-                    drv = dgSubMilestones.SelectedItem
-
-                End If
+                drv = m_SubMilestones?.Cast(Of DataRowView).FirstOrDefault(Function(tDrv) dokuUid.Equals(tDrv("UID")))
 
             Else
 
-                If TypeOf dgMilestones?.SelectedItem Is DataRowView Then
-
-                    drv = dgMilestones.SelectedItem
-
-                End If
+                drv = m_Milestones?.Cast(Of DataRowView).FirstOrDefault(Function(tDrv) dokuUid.Equals(tDrv("UID")))
 
             End If
 
-            ' The row is taken from the selection of the matching grid; without a DataRowView
-            ' selected, no dialog opens.
+            ' The row with the passed UID is taken from the view of the matching grid; without
+            ' such a row, no dialog opens.
             If Not IsNothing(drv) Then NewEditMilestone(drv.Row, isSubMileStone)
 
         Catch ex As Exception

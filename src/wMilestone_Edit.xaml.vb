@@ -121,11 +121,11 @@ Public Class wMilestone_Edit
             m_Milestone("MAX") = tbMax.Value
             m_Milestone("DESCRIPTION") = tbDescription.Text
             BLL.FMProjektLayer.InsertUpdateMileStone(m_ds, m_Milestone)
+            DialogResult = True
+            NonModualDialogResult = True
+            Me.Close()
         Catch ex As Exception
             LogHandler.ShowError(GetType(wMileStones), "Fehler beim Speichern des Meilensteins.", ex)
         End Try
-        DialogResult = True
-        NonModualDialogResult = True
-        Me.Close()
     End Sub
 End Class

@@ -15,7 +15,7 @@ Public Class CalendarColumn
         End Get
         Set(ByVal value As DataGridViewCell)
             ' Ensure that the cell used for the template is a CalendarCell.
-            If (value IsNot Nothing) AndAlso Not value.[GetType]().IsAssignableFrom(GetType(CalendarCell)) Then
+            If (value IsNot Nothing) AndAlso Not GetType(CalendarCell).IsAssignableFrom(value.[GetType]()) Then
                 Throw New InvalidCastException("Must be a CalendarCell")
             End If
             MyBase.CellTemplate = value
@@ -51,8 +51,9 @@ Public Class CalendarCell
 
         End Try
 
-        ' OnLeave removes this handler again, so handlers do not pile up if the grid reuses
-        ' the editing control for later edits.
+        ' The handler is removed before it is added, and OnLeave removes it again, so handlers
+        ' do not pile up if the grid reuses the editing control for later edits of this cell.
+        RemoveHandler ctl.KeyDown, AddressOf CalendarEditingControl_KeyDown
         AddHandler ctl.KeyDown, AddressOf CalendarEditingControl_KeyDown
         m_EditControl = ctl
     End Sub

@@ -105,18 +105,19 @@ Public Class ucFirmenzuweisung
 
     Private Sub cmdZuweisung_Click(sender As Object, e As EventArgs) Handles cmdZuweisung.Click
         Try
-            Dim f As New TORTERIO.BLL.FDocFirmenAuswahl(m_ds)
-            f.StartPosition = FormStartPosition.CenterParent
-            f.ShowDialog()
-            ' Only an ID of zero or more counts as a choice; any lower value inserts nothing.
-            If f.pFirmenID > -1 Then
-                Dim sql As String = "insert into t_baup_firmenzuw(firmenid,projektid,chuid,chdat) values " & vbNewLine
-                ' The row records the current user and the database server's time.
-                sql = sql & " (" & CStr(f.pFirmenID) & "," & CStr(m_ProjektID) & "," & CStr(DRARALIOSecurityProvider.CurrentUser.ID) & ",getdate())"
+            Using f As New TORTERIO.BLL.FDocFirmenAuswahl(m_ds)
+                f.StartPosition = FormStartPosition.CenterParent
+                f.ShowDialog()
+                ' Only an ID of zero or more counts as a choice; any lower value inserts nothing.
+                If f.pFirmenID > -1 Then
+                    Dim sql As String = "insert into t_baup_firmenzuw(firmenid,projektid,chuid,chdat) values " & vbNewLine
+                    ' The row records the current user and the database server's time.
+                    sql = sql & " (" & CStr(f.pFirmenID) & "," & CStr(m_ProjektID) & "," & CStr(DRARALIOSecurityProvider.CurrentUser.ID) & ",getdate())"
 
-                m_ds.ExcecuteNonQuery(sql)
-                Loaddaten()
-            End If
+                    m_ds.ExcecuteNonQuery(sql)
+                    Loaddaten()
+                End If
+            End Using
         Catch ex As Exception
             TORTERIO.LogHandler.ShowError(GetType(ucFirmenzuweisung), "Fehler beim Zuweisen " & ex.Message, ex)
         End Try

@@ -47,7 +47,7 @@ Public Class ucKostenDef
             Me.cmbProjektnr.ValueMember = "PSP_Element_Identifikation"
             Me.cmbProjektnr.DataSource = dtNew
         Catch ex As Exception
-
+            LogHandler.LogError(GetType(ucKostenDef), "Fehler beim Befüllen der Combo(Projektnr)", ex)
         End Try
     End Sub
     Private Sub LoadID1Combo()
@@ -121,6 +121,8 @@ Public Class ucKostenDef
                 Else
                     Me.cmbID2.DataSource = Nothing
                 End If
+            Else
+                Me.cmbID2.DataSource = Nothing
             End If
         Catch ex As Exception
             LogHandler.LogError(GetType(ucKostenDef), "Fehler beim Befüllen der Combo(ID1)", ex)

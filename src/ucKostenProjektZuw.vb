@@ -61,7 +61,7 @@ Public Class ucKostenProjektZuw
             ' Placeholder row at index 0 with liegID -1; ValidateInputs rejects it, so a real
             ' property must be picked.
             rowb.Item("liegID") = -1
-            rowb.Item("wirtschaftskoerper") = "Bitte auswählen"
+            rowb.Item("Adresse") = "Bitte auswählen"
             dt.Rows.InsertAt(rowb, 0)
             Me.cmbLiegenschaft.DisplayMember = "Adresse"
             Me.cmbLiegenschaft.ValueMember = "liegid"

@@ -59,7 +59,7 @@ Public Class ucProjektVorlagen
             PMMain.AddTextboxColumnToDG(Me.dgVorlagen, "colAutoid", "autoid", "autoid", 10, 10, DataGridViewAutoSizeColumnsMode.None, True, False, "", DataGridViewContentAlignment.MiddleLeft)
 
         Catch ex As Exception
-            TORTERIO.LogHandler.LogError(GetType(ucKostenProjektZuw), "Fehler beim Laden der Daten. ", ex)
+            TORTERIO.LogHandler.LogError(GetType(ucProjektVorlagen), "Fehler beim Laden der Daten. ", ex)
         End Try
     End Sub
 
@@ -71,7 +71,7 @@ Public Class ucProjektVorlagen
             m_dt = m_ds.RunQuery(q)
             Me.dgVorlagen.DataSource = m_dt
         Catch ex As Exception
-            TORTERIO.LogHandler.LogError(GetType(ucKostenProjektZuw), "Fehler beim Laden der Daten. ", ex)
+            TORTERIO.LogHandler.LogError(GetType(ucProjektVorlagen), "Fehler beim Laden der Daten. ", ex)
         End Try
     End Sub
 
@@ -99,8 +99,7 @@ Public Class ucProjektVorlagen
                 Dim r As DataGridViewRow = Me.dgVorlagen.Rows(e.RowIndex)
                 If Me.dgVorlagen.Columns(e.ColumnIndex).Name = "colDelete" Then
                     If MsgBox("Wollen Sie den Eintrag wirklich löschen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
-                        ' Any error here, such as an empty autoid cell, ends the handler with no
-                        ' message and no log entry.
+                        ' Any error here, such as an empty autoid cell, is shown and logged below.
                         If Dblayer.DeleteProjektvorlagen(m_ds, CInt(r.Cells("colAutoID").Value), r.Cells("colID1").Value.ToString, r.Cells("colID2").Value.ToString) Then
                             MsgBox("Löschen erfolgreich", MsgBoxStyle.Information)
                             ' Rebinding the level-1 combo reloads the dependent combo and the grid
@@ -111,7 +110,7 @@ Public Class ucProjektVorlagen
                 End If
             End If
         Catch ex As Exception
-
+            TORTERIO.LogHandler.ShowError(GetType(ucProjektVorlagen), "Fehler beim Löschen", ex)
         End Try
     End Sub
 

@@ -276,16 +276,17 @@ Public Class ucProjektZuweisung
     Private Sub cmdZuweisung_Click(sender As Object, e As EventArgs) Handles cmdZuweisung.Click
         Try
             If SelectedGroupUid.HasValue Then
-                Dim auswahl As New BLL.FDocFirmenAuswahl(m_ds)
-                auswahl.StartPosition = FormStartPosition.CenterParent
-                auswahl.ShowDialog()
+                Using auswahl As New BLL.FDocFirmenAuswahl(m_ds)
+                    auswahl.StartPosition = FormStartPosition.CenterParent
+                    auswahl.ShowDialog()
 
-                ' A value of -1 or less means nothing was chosen, and then nothing is written.
-                If auswahl.pFirmenID > -1 Then
-                    SetAssignValue(BLL.FMProjektDigitaleBaustelle.ProjektMgmtAssignTypes.Firmen, dgFirmen, "colFirmenID", auswahl.pFirmenID)
-                    ' The grid is reloaded from the store, so it shows the value that was saved.
-                    LoadDatenFirmen()
-                End If
+                    ' A value of -1 or less means nothing was chosen, and then nothing is written.
+                    If auswahl.pFirmenID > -1 Then
+                        SetAssignValue(BLL.FMProjektDigitaleBaustelle.ProjektMgmtAssignTypes.Firmen, dgFirmen, "colFirmenID", auswahl.pFirmenID)
+                        ' The grid is reloaded from the store, so it shows the value that was saved.
+                        LoadDatenFirmen()
+                    End If
+                End Using
             End If
         Catch ex As Exception
             LogHandler.ShowError(GetType(ucProjektZuweisung), "Fehler beim Zuweisen der Firmen!", ex)
@@ -295,14 +296,15 @@ Public Class ucProjektZuweisung
     Private Sub btnUserZuw_Click(sender As Object, e As EventArgs) Handles btnUserZuw.Click
         Try
             If SelectedGroupUid.HasValue Then
-                Dim auswahl As New UserAuswahl(m_ds)
-                auswahl.StartPosition = FormStartPosition.CenterParent
-                auswahl.ShowDialog()
+                Using auswahl As New UserAuswahl(m_ds)
+                    auswahl.StartPosition = FormStartPosition.CenterParent
+                    auswahl.ShowDialog()
 
-                If auswahl.m_UserID > -1 Then
-                    SetAssignValue(BLL.FMProjektDigitaleBaustelle.ProjektMgmtAssignTypes.User, dgUser, "colUserID", auswahl.m_UserID)
-                    LoadDatenUser()
-                End If
+                    If auswahl.m_UserID > -1 Then
+                        SetAssignValue(BLL.FMProjektDigitaleBaustelle.ProjektMgmtAssignTypes.User, dgUser, "colUserID", auswahl.m_UserID)
+                        LoadDatenUser()
+                    End If
+                End Using
             End If
         Catch ex As Exception
             LogHandler.ShowError(GetType(ucProjektZuweisung), "Fehler beim Zuweisen der User!", ex)
@@ -312,13 +314,14 @@ Public Class ucProjektZuweisung
     Private Sub btnAnspZuw_Click(sender As Object, e As EventArgs) Handles btnAnspZuw.Click
         Try
             If dgZuweisungen.SelectedRows.Count = 1 Then
-                Dim auswahl As New AnsprechpersonAuswahl(m_ds)
-                auswahl.StartPosition = FormStartPosition.CenterParent
-                auswahl.ShowDialog()
-                If auswahl.m_AnspID > -1 Then
-                    SetAssignValue(BLL.FMProjektDigitaleBaustelle.ProjektMgmtAssignTypes.Ansp, dgAnsprechpartner, "colAnspID", auswahl.m_AnspID)
-                    LoadDatenAnsp()
-                End If
+                Using auswahl As New AnsprechpersonAuswahl(m_ds)
+                    auswahl.StartPosition = FormStartPosition.CenterParent
+                    auswahl.ShowDialog()
+                    If auswahl.m_AnspID > -1 Then
+                        SetAssignValue(BLL.FMProjektDigitaleBaustelle.ProjektMgmtAssignTypes.Ansp, dgAnsprechpartner, "colAnspID", auswahl.m_AnspID)
+                        LoadDatenAnsp()
+                    End If
+                End Using
             End If
         Catch ex As Exception
             LogHandler.ShowError(GetType(ucProjektZuweisung), "Fehler beim Zuweisen der Ansprechpartner!", ex)
@@ -356,22 +359,23 @@ Public Class ucProjektZuweisung
 
     Private Sub GruppeHinzufügenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GruppeHinzufügenToolStripMenuItem.Click, btnAddGroup.Click
         Try
-            Dim frm As New FAddGroup
-            frm.StartPosition = FormStartPosition.CenterParent
-            Dim result As DialogResult = frm.ShowDialog()
+            Using frm As New FAddGroup
+                frm.StartPosition = FormStartPosition.CenterParent
+                Dim result As DialogResult = frm.ShowDialog()
 
-            If result = DialogResult.OK Then
-                ' A blank name is rejected before anything is stored.
-                If String.IsNullOrWhiteSpace(frm.m_GroupName) Then
-                    MsgBox("Der Gruppenname darf nicht leer sein!", MsgBoxStyle.Exclamation)
-                    Exit Sub
+                If result = DialogResult.OK Then
+                    ' A blank name is rejected before anything is stored.
+                    If String.IsNullOrWhiteSpace(frm.m_GroupName) Then
+                        MsgBox("Der Gruppenname darf nicht leer sein!", MsgBoxStyle.Exclamation)
+                        Exit Sub
+                    End If
+
+                    ' Guid.Empty is passed here. The rename path passes the row's GROUP_UID instead.
+                    BLL.FMProjektDigitaleBaustelle.SetOrUpdateProjectGroup(m_ds, PlugInManager.Instance.SecurityProvider.CurrentUser.ID, m_ProjektID, Guid.Empty, frm.m_GroupName)
+
+                    LoadDatenGroups()
                 End If
-
-                ' Guid.Empty is passed here. The rename path passes the row's GROUP_UID instead.
-                BLL.FMProjektDigitaleBaustelle.SetOrUpdateProjectGroup(m_ds, PlugInManager.Instance.SecurityProvider.CurrentUser.ID, m_ProjektID, Guid.Empty, frm.m_GroupName)
-
-                LoadDatenGroups()
-            End If
+            End Using
 
         Catch ex As Exception
             LogHandler.ShowError(GetType(ucProjektZuweisung), "Fehler beim Anlegen einer Gruppe!", ex)

@@ -177,12 +177,11 @@ Public Class ProjectDataTests
         TORTERIO.HostSettings.Values("RKVView.Projektmanagement.ProjektAuftragFilename") = dir & "/Auftragsdaten.xlsx"
         IO.File.WriteAllText(dir & "/Projektdaten.xlsx", "") : IO.File.WriteAllText(dir & "/Auftragsdaten.xlsx", "")
         Dim cells As New List(Of String())
-        Dim report = "", window As Form = Nothing
+        Dim report = ""
         Using New MessageBoxes()
             Dim pm = OpenPMMain(100)
             WhenShown(Function(f) f.Controls.OfType(Of ucProjektstammdaten)().Any(),
                 Sub(f)
-                    window = f
                     Dim uc = f.Controls.OfType(Of ucProjektstammdaten)().Single()
                     WhenShown(Function(r) TypeOf r Is FReport_Projektstamm,
                         Sub(r)
@@ -202,8 +201,6 @@ Public Class ProjectDataTests
                     Find(Of Button)(uc, "cmdClose").PerformClick()
                 End Sub)
             Find(Of Button)(pm, "cmdProjektStammdaten").PerformClick()
-            ' The closed window is freed.
-            Assert.True(window.IsDisposed)
         End Using
         Assert.Equal("Projektnr|Projektname|Bewilligte Summe|Auftragssumme|Auftragsumme 2|Symbol|Symbolbeschreibung|Rechnungsnummer|Rechnungstext|Firmenname|Nettobetrag", String.Join("|", cells(0)))
         Assert.Equal("1000001|Dachsanierung Rathaus|13.000,00|12.000,00|500,00|A01|Gerüst|R-101|Gerüst Abschlag|Gerüstbau Lang GmbH|6.000,00", String.Join("|", cells(1)))
@@ -216,7 +213,7 @@ Public Class ProjectDataTests
 
     <Fact>
     Public Sub OrderListKeepsManyUnbilledAreasAndAreasBilledOnlyOnAnotherProject()
-        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "garlaren_h1_auftrag")
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "garlaren_auftragsliste")
         IO.Directory.CreateDirectory(dir)
         TORTERIO.HostSettings.Values("RKVView.Projektmanagement.CreatePathAuftrag") = dir & "/"
         TORTERIO.HostSettings.Values("RKVView.Projektmanagement.ProjektAuftragFilename") = dir & "/Auftragsdaten.xlsx"

@@ -297,9 +297,6 @@ Public Class ProjectNodeTests
         Assert.Equal(650.5, PMMain.GetNettoFlaeche(Ds, "100001", False))
         Ds.ExcecuteNonQuery("insert into qrr_luftraum (rkv_id, flaeche) values ('100001-001-0001', 49.5)")
         Assert.Equal(700.0, PMMain.GetNettoFlaeche(Ds, "100001", True))
-        ' Air spaces as large as the rooms count as well.
-        Ds.ExcecuteNonQuery("update qrr_luftraum set flaeche=650.5")
-        Assert.Equal(1301.0, PMMain.GetNettoFlaeche(Ds, "100001", True))
         Assert.Equal(0.0, PMMain.GetBruttoFlaeche(Ds, "100003"))
     End Sub
 

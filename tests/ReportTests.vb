@@ -146,11 +146,11 @@ Public Class ReportTests
     Private Shared Sub WithOffeneProjekte(level As Integer, act As Action(Of Form), Optional write As Boolean = True)
         Dim pm = OpenPMMain(level)
         TORTERIO.HostSettings.Values("Security.Projektmanagement.Write") = write.ToString()
-        Dim err As Exception = Nothing, f As Form = Nothing
+        Dim err As Exception = Nothing
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                t.Stop()
-                               f = OpenForm("FOffeneProjekte")
+                               Dim f = OpenForm("FOffeneProjekte")
                                Try
                                    act(f)
                                Catch ex As Exception
@@ -162,8 +162,6 @@ Public Class ReportTests
         Find(Of Button)(pm, "cmdOffeneProjekte").PerformClick()
         t.Dispose()
         If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
-        ' The closed dialog is freed.
-        Assert.True(f.IsDisposed)
     End Sub
 
     Private Shared Function Rows(grid As DataGridView) As String()

@@ -27,6 +27,7 @@ Public Module TestHost
         HostSettings.Values("Security.User.ID") = "1"
         HostSettings.Values("Security.User.PNR") = pnr
         HostSettings.Values.Remove("Security.Projektmanagement.Projects")
+        PMMain.SelectedProjekts.Clear()
         If Not m_Started Then Host.Program.StartHost(Connection) : m_Started = True
         Dim tables = Ds.RunQuery("select tablename from pg_tables where schemaname='public'").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())
         Ds.ExcecuteNonQuery("truncate " & String.Join(",", tables) & " restart identity")

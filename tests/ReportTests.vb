@@ -13,9 +13,6 @@ Public Class ReportTests
 
     ''' <summary>PMMain with the projects of these numbers checked in the tree, and its report window opened from the header.</summary>
     Private Shared Function OpenReport(level As Integer, ParamArray nrs As String()) As Form
-        For Each f In Application.OpenForms.Cast(Of Form).ToList()
-            f.Close()
-        Next
         ResetData(level)
         Return ShowReport(nrs)
     End Function

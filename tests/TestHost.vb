@@ -19,6 +19,9 @@ Public Module TestHost
     End Property
 
     Public Sub ResetData(level As Integer, Optional pnr As String = "0000001")
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            f.Close()
+        Next
         For Each policy In {"Projektmanagement", "Rechnungsverwaltung", "ProjektmanagementProjektStammdaten"}
             HostSettings.Values("Security." & policy & ".Level") = level.ToString()
             HostSettings.Values("Security." & policy & ".Read") = "True"

@@ -3,10 +3,13 @@ Imports TORTERIO.PlugInLib
 
 ''' <summary>J30 the host's search through the registered project search; J31 the project groups windows.</summary>
 Public Class SearchGroupTests
-    ''' <summary>Opens the host's search, fills the named parameters as the user types them and returns the rows found (number:lead:CAD carer).</summary>
+    ''' <summary>Opens the host's search, empties the values a former search left, fills the named parameters as the user types them and returns the rows found (number:lead:CAD carer).</summary>
     Private Shared Function Search(ParamArray values As String()) As String
         Using w As New Host.SearchWindow(PlugInManager.Instance)
             w.Show()
+            For Each r As DataGridViewRow In w.Parameters.Rows
+                r.Cells(1).Value = ""
+            Next
             For i = 0 To values.Length - 1 Step 2
                 Dim caption = values(i)
                 w.Parameters.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(0).Value) = caption).Cells(1).Value = values(i + 1)

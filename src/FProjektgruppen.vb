@@ -287,18 +287,12 @@ Public Class FProjektgruppen
       If MsgBox("Daten wurden noch nicht gespeichert." & vbNewLine & "Wollen Sie die Daten vor dem Öffnen speichern?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
         cmdSave_Click(Me, Nothing)
       End If
-      Dim frmEdit As New FProjektgruppenEdit(m_ds)
-      frmEdit.StartPosition = FormStartPosition.CenterParent
-      frmEdit.ShowDialog()
-      ' Reloads the groups so that changes made in the management dialog appear in the combo.
-      LoadCombo()
-
-    Else
-      Dim frmEdit As New FProjektgruppenEdit(m_ds)
-      frmEdit.StartPosition = FormStartPosition.CenterParent
-      frmEdit.ShowDialog()
-      LoadCombo()
     End If
+    Dim frmEdit As New FProjektgruppenEdit(m_ds)
+    frmEdit.StartPosition = FormStartPosition.CenterParent
+    frmEdit.ShowDialog()
+    ' Reloads the groups so that changes made in the management dialog appear in the combo.
+    LoadCombo()
   End Sub
 
   Private Sub cmdClose_Click(sender As Object, e As EventArgs) Handles cmdClose.Click

@@ -399,14 +399,16 @@ Public Class Dblayer
 			MsgBox("Fehler beim Löschen. " + ex.Message, MsgBoxStyle.Critical)
 		End Try
 	End Sub
-	Public Shared Sub UpdateBezugsgroessenAbschliessen(ds As TORTERIO.XMLStructure.TORTERIODataSource, projektid As Integer)
+	Public Shared Function UpdateBezugsgroessenAbschliessen(ds As TORTERIO.XMLStructure.TORTERIODataSource, projektid As Integer) As Boolean
 		Try
 			Dim sql As String = "Update t_baup_projektdaten set bezugsgroessen_vollstaendig =1 where autoid =" & projektid
 			ds.ExcecuteNonQuery(sql)
+			Return True
 		Catch ex As Exception
 			MsgBox("Fehler beim Löschen. " + ex.Message, MsgBoxStyle.Critical)
+			Return False
 		End Try
-	End Sub
+	End Function
 #End Region
 
 #Region "Kostenübersicht"
@@ -619,14 +621,16 @@ Public Class Dblayer
 			MsgBox("Fehler beim Löschen. " + ex.Message, MsgBoxStyle.Critical)
 		End Try
 	End Sub
-	Public Shared Sub UpdateProjektplandatenAbschliessen(ds As TORTERIO.XMLStructure.TORTERIODataSource, projektid As Integer)
+	Public Shared Function UpdateProjektplandatenAbschliessen(ds As TORTERIO.XMLStructure.TORTERIODataSource, projektid As Integer) As Boolean
 		Try
 			Dim sql As String = "Update t_baup_projektdaten set plandaten_vollstaendig =1 where autoid =" & projektid
 			ds.ExcecuteNonQuery(sql)
+			Return True
 		Catch ex As Exception
 			MsgBox("Fehler beim Löschen. " + ex.Message, MsgBoxStyle.Critical)
+			Return False
 		End Try
-	End Sub
+	End Function
 	Public Shared Function UpdatePlandaten(ds As TORTERIO.XMLStructure.TORTERIODataSource, datum As String, bezeichnung As String, Bemerkung As String, autoid As Integer) As Integer
 		Try
 			Dim sql As String = "update t_baup_plandaten set datum=@datum,bezeichnung=@bez,bemerkung=@bem where  autoid=" & autoid

@@ -372,12 +372,13 @@ Partial Public Class ucStammdaten
             ' Signing off requires that no edits are pending, which is signalled by a disabled
             ' save button.
             If cmdSave.Enabled = False Then
+                ' A refused write has shown its message; the data stay open.
                 If m_Mode = PMMain.ModeEnum.Plandaten Then
-                    Dblayer.UpdateProjektplandatenAbschliessen(Me.m_datasource, Me.m_projektID)
+                    If Not Dblayer.UpdateProjektplandatenAbschliessen(Me.m_datasource, Me.m_projektID) Then Exit Sub
                     cmdAbschliessen.Enabled = False
                     cmdQuittierungAufheben.Enabled = True
                 ElseIf m_Mode = PMMain.ModeEnum.Bezugsgroessen Then
-                    Dblayer.UpdateBezugsgroessenAbschliessen(Me.m_datasource, Me.m_projektID)
+                    If Not Dblayer.UpdateBezugsgroessenAbschliessen(Me.m_datasource, Me.m_projektID) Then Exit Sub
                     cmdAbschliessen.Enabled = False
                     cmdQuittierungAufheben.Enabled = True
                     dgStamm.Columns("colEingabewert").ReadOnly = True 'hier nur lesbar

@@ -56,7 +56,11 @@ Public Class FLookup
 
     Private Sub LoadDaten()
         Try
-            m_dt = Dblayer.GetLookupdaten(m_ds, m_ParentID, m_Lookuptyp)
+            ' A failed load has shown its message and returns Nothing; the entries shown so far
+            ' stay, with their pending renames.
+            Dim dt As DataTable = Dblayer.GetLookupdaten(m_ds, m_ParentID, m_Lookuptyp)
+            If dt Is Nothing Then Exit Sub
+            m_dt = dt
             dglookup.DataSource = m_dt
         Catch ex As Exception
             MsgBox("Fehler beim Laden. " & ex.Message, MsgBoxStyle.Critical)

@@ -6,7 +6,6 @@ Imports System.Data.Common
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.BLL.DRARALIO
 Imports TORTERIO.BLL.Persons
-Imports Secure.Interface
 
 ''' <summary>
 ''' User control for one project's master data and its symbol rows. It works on the given data

@@ -2,7 +2,6 @@ Imports System.Data.OleDb
 Imports System.Data
 Imports GarlaRen.Dblayer
 Imports Microsoft.VisualBasic.Logging
-Imports XMLStructure
 Imports Microsoft.VisualBasic
 
 Partial Public Class ucStammdaten

@@ -2,10 +2,8 @@ Imports TORTERIO.BLL
 Imports TORTERIO.BLL.DRARALIO
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.XMLStructure
-Imports CaLiMain
 Imports TORTERIO.Wpf
 Imports TORTERIO.BLL.Persons
-Imports Secure.Interface
 
 Partial Public Class ucStammdaten
     Inherits System.Windows.Forms.UserControl

@@ -2,7 +2,6 @@ Imports TORTERIO.XMLStructure
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.RKVView.CommonUIControls
 Imports TORTERIO.BLL.DRARALIO
-Imports DRARALIOSecure
 Imports TORTERIO.ObjectLibrary.DRARALIO
 Imports TORTERIO.ObjectLibrary
 Imports GarlaRen.DBLayer

@@ -1,16 +1,12 @@
-Imports GarlaRen.Base
 Imports TORTERIO.XMLStructure
 Imports TORTERIO.Forms
 Imports TORTERIO.Wpf
 Imports System.Windows
 Imports TORTERIO.Wpf.Controls.Controls
-Imports GarlaRen.ucMdIeEingabe
 Imports System.Windows.Controls.Primitives
 Imports TORTERIO.Plugin.Common
 Imports TORTERIO.Widgets
 Imports TORTERIO.Localization
-Imports GarlaRen.Base.Helper
-Imports GarlaRen.DokumenteView
 
 Partial Public Class ucStammdaten
     Inherits System.Windows.Forms.UserControl

@@ -1260,7 +1260,7 @@ Public Class Dblayer
 #End Region
 
 #Region "Projektstammdaten"
-	Public Shared Function GetProjektstammdatenByAutoID(ds As TORTERIO.XMLStructure.TORTERIODataSource, Projektnr As String) As DataTable
+	Public Shared Function GetProjektstammdatenByProjektnr(ds As TORTERIO.XMLStructure.TORTERIODataSource, Projektnr As String) As DataTable
 		Try
 			Dim sql As String = "select baup.*,firma1.firma as Firmenname1,baup.firma as firmenid,firma2.firma as Firmenname2 " & vbCrLf
 			sql += ",Ansprechpartner as ansprechpartnerID1, Ansprechpartner2 as ansprechpartnerid2" & vbCrLf

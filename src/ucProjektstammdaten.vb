@@ -167,7 +167,7 @@ Public Class ucProjektstammdaten
 
     Private Sub LoadDG()
         Try
-            m_dt = Dblayer.GetProjektstammdatenByAutoID(m_ds, cmbProjektnr.SelectedValue)
+            m_dt = Dblayer.GetProjektstammdatenByProjektnr(m_ds, cmbProjektnr.SelectedValue)
             For Each row As DataRow In m_dt.Rows
                 Dim Ansprechpartnernamen As String = ""
                 ' Contact IDs are stored as one string separated by ";". Empty pieces are skipped,

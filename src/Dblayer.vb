@@ -613,9 +613,9 @@ Public Class Dblayer
 		End Try
 	End Function
 
-	Public Shared Sub DeletePlandaten(ds As TORTERIO.XMLStructure.TORTERIODataSource, projektAutoID As Integer)
+	Public Shared Sub DeletePlandaten(ds As TORTERIO.XMLStructure.TORTERIODataSource, plandatenAutoID As Integer)
 		Try
-			Dim sql As String = "delete from t_baup_plandaten where autoid=" & projektAutoID
+			Dim sql As String = "delete from t_baup_plandaten where autoid=" & plandatenAutoID
 			ds.ExcecuteNonQuery(sql)
 		Catch ex As Exception
 			MsgBox("Fehler beim Löschen. " + ex.Message, MsgBoxStyle.Critical)
@@ -825,7 +825,7 @@ Public Class Dblayer
 		End Try
 	End Function
 
-	Public Shared Function GetKnotenuebersichtByProjIds(ds As TORTERIO.XMLStructure.TORTERIODataSource, ProejktIds As List(Of String)) As DataTable
+	Public Shared Function GetKnotenuebersichtByProjIds(ds As TORTERIO.XMLStructure.TORTERIODataSource, ProjektIds As List(Of String)) As DataTable
 		Try
 			Dim sql As String = ""
 			'Hole sie Projekte und die Projektleiter ein
@@ -873,9 +873,9 @@ Public Class Dblayer
 			sql += "left join T_BAUP_PROJEKTDATEN  a on alle.pdef = a.Projektnr " & vbNewLine
 			Dim idParams As New List(Of DbParameter)
 			Dim idNames As New List(Of String)
-			For i As Integer = 0 To ProejktIds.Count - 1
+			For i As Integer = 0 To ProjektIds.Count - 1
 				idNames.Add("@pid" & i)
-				idParams.Add(ds.GetNewParameter("@pid" & i, ProejktIds(i)))
+				idParams.Add(ds.GetNewParameter("@pid" & i, ProjektIds(i)))
 			Next
 			If idNames.Count = 0 Then
 				idNames.Add("@pid0")
@@ -1142,10 +1142,10 @@ Public Class Dblayer
 			MsgBox("Fehler beim Löschen. " + ex.Message, MsgBoxStyle.Critical)
 		End Try
 	End Sub
-	Public Shared Sub InsertReferatsleiter(ds As TORTERIO.XMLStructure.TORTERIODataSource, ReferatsleiterID As String)
+	Public Shared Sub InsertReferatsleiter(ds As TORTERIO.XMLStructure.TORTERIODataSource, ReferatsleiterPNR As String)
 		Try
 			Dim sql As String = "insert into  T_BAUP_REFERATSLEITER  ( referatsleiterpnr) values (@pnr  )"
-			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@pnr", ReferatsleiterID))
+			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@pnr", ReferatsleiterPNR))
 		Catch ex As Exception
 			MsgBox("Fehler beim Löschen. " + ex.Message, MsgBoxStyle.Critical)
 		End Try

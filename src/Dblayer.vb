@@ -28,7 +28,7 @@ Public Class Dblayer
 				End If
 
 			End If
-			If sql.ToString.Length > 0 Then
+			If sql.Length > 0 Then
 				ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@bkidx", baukostenindex))
 			End If
 		Catch ex As Exception
@@ -86,7 +86,7 @@ Public Class Dblayer
 				End If
 
 			End If
-			If sql.ToString.Length > 0 Then
+			If sql.Length > 0 Then
 				ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@faktor", Faktor), ds.GetNewParameter("@bez", Bezeichnung))
 			End If
 		Catch ex As Exception
@@ -276,7 +276,7 @@ Public Class Dblayer
 				sql += ",projektende=NULL" & vbNewLine
 			End If
 			sql += "where autoid = " & tAutoID
-			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@bem", bemerkung), ds.GetNewParameter("@bet", beteiligte), ds.GetNewParameter("@name", Projektbez.ToString))
+			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@bem", bemerkung), ds.GetNewParameter("@bet", beteiligte), ds.GetNewParameter("@name", Projektbez))
 		Catch ex As Exception
 			MsgBox("Fehler beim Einfügen. " + ex.Message, MsgBoxStyle.Critical)
 		End Try
@@ -576,7 +576,6 @@ Public Class Dblayer
 			sql += "group by a.autoid,a.Projektbeginn,a.Projektende, a.bauleiter_vollstaendig,a.Bezugsgroessen_vollstaendig,a.Bezugsgroessen_vollstaendig," & vbNewLine
 			sql += "a.projektnr,alle.pdef, tabg.cnttabg,a.Projektname,a.rkv_id,CAFM_BETR" & vbNewLine
 			Dim dtt As DataTable = ds.RunQuery(sql, ds.GetNewParameter("@rkvid", rkv_id), ds.GetNewParameter("@pnr", pnr))
-			Dim recs As Integer = dtt.Rows.Count
 			Return dtt
 		Catch ex As Exception
 			MsgBox("Fehler beim Auslesen. " + ex.Message, MsgBoxStyle.Critical)
@@ -1516,7 +1515,7 @@ Public Class Dblayer
 				End If
 			End If
 			sql += "where projektdefinition  like '%' + @projdef"
-			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@bez", Bez), ds.GetNewParameter("@pnr", BauleiterPNR.ToString.Replace(";", "") & "1"), ds.GetNewParameter("@gruppierung", Gruppierung), ds.GetNewParameter("@projdef", Projektdef))
+			ds.ExcecuteNonQuery(sql, ds.GetNewParameter("@bez", Bez), ds.GetNewParameter("@pnr", BauleiterPNR.Replace(";", "") & "1"), ds.GetNewParameter("@gruppierung", Gruppierung), ds.GetNewParameter("@projdef", Projektdef))
 			Return True
 		Catch ex As Exception
 			MsgBox("Fehler beim Update der Daten. " & ex.Message, vbCritical)

@@ -15,14 +15,14 @@ Public Class FProjektNew
 
     Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles cmdAdd.Click
         Try
-            If tbProjektnr.Text.ToString <> String.Empty Then
+            If tbProjektnr.Text <> String.Empty Then
                 'prüfen, ob projekt bereits angelegt wurde
-                Dim sql As String = "select projektnr from t_baup_projektdaten where projektnr='" + tbProjektnr.Text.ToString.Replace("'", "''") + "'"
+                Dim sql As String = "select projektnr from t_baup_projektdaten where projektnr='" + tbProjektnr.Text.Replace("'", "''") + "'"
                 ' Insert only when no row has this number. Otherwise the user can enter another.
                 If m_ds.RunQuery(sql).Rows.Count = 0 Then
                     ' Doubling single quotes keeps a quote typed in the number from ending the SQL
                     ' literal.
-                    sql = "insert into t_baup_projektdaten(projektnr) values('" + tbProjektnr.Text.ToString.Replace("'", "''") + "')"
+                    sql = "insert into t_baup_projektdaten(projektnr) values('" + tbProjektnr.Text.Replace("'", "''") + "')"
                     m_ds.ExcecuteNonQuery(sql)
                     'SAP Projektdefinition eintragen
                     For Each sVal As String In {"LH", "UH"}

@@ -392,7 +392,7 @@ Public Class ucBaubeschreibung
         End Try
     End Sub
 
-    Private Sub dgBasis_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgKagegorie.CellValueChanged
+    Private Sub dgKagegorie_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgKagegorie.CellValueChanged
         cmdClose.Enabled = True
         cmdSave.Enabled = True
 
@@ -561,7 +561,7 @@ Public Class ucBaubeschreibung
     ''' Any text change enables Save for users with write access, including changes made by
     ''' loadDaten and by the person selectors.
     ''' </summary>
-    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles tbBauleiter.TextChanged, tbBemerkung.TextChanged, tbProjektleiter.TextChanged, tbBeteiligte.TextChanged, tbBezeichnung.TextChanged, tbGruppierung.TextChanged
+    Private Sub tb_TextChanged(sender As Object, e As EventArgs) Handles tbBauleiter.TextChanged, tbBemerkung.TextChanged, tbProjektleiter.TextChanged, tbBeteiligte.TextChanged, tbBezeichnung.TextChanged, tbGruppierung.TextChanged
         If m_SecPolicy.AllowWrite Then
             ButtonsEinausschalten(True)
         End If

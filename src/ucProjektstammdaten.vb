@@ -410,9 +410,9 @@ Public Class ucProjektstammdaten
     End Sub
 
     ''' <summary>
-    ''' The handler name differs, but it handles clicks in dgStammdaten.
+    ''' Handles clicks in dgStammdaten.
     ''' </summary>
-    Private Sub dgVorlagen_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgStammdaten.CellContentClick
+    Private Sub dgStammdaten_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgStammdaten.CellContentClick
         Try
             ' Make sure that neither a row header nor the column header is clicked
             If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
@@ -498,7 +498,7 @@ Public Class ucProjektstammdaten
         End Try
     End Sub
 
-    Private Sub dgVorlagen_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgStammdaten.CellValueChanged
+    Private Sub dgStammdaten_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgStammdaten.CellValueChanged
         Try
             ' Any cell change enables Save. Changing a company also clears that company's
             ' contacts. Clearing those cells raises this event again, but those columns are not

@@ -111,7 +111,7 @@ Public Class ucProjektstammdaten
             Dim cmbFirmaColumn As New DataGridViewComboBoxColumn()
             ' Each company column gets its own table from LoadComboFirma. The column stores
             ' firmenid in the row's firma field.
-            Dim tblManHistory As DataTable = LoadComboFirma()
+            Dim tblFirma1 As DataTable = LoadComboFirma()
 
             cmbFirmaColumn.Name = "colFirma1"
             cmbFirmaColumn.HeaderText = "Firma 1"
@@ -121,7 +121,7 @@ Public Class ucProjektstammdaten
             cmbFirmaColumn.DataPropertyName = "firma"
             cmbFirmaColumn.Width = "180"
 
-            cmbFirmaColumn.DataSource = tblManHistory
+            cmbFirmaColumn.DataSource = tblFirma1
             cmbFirmaColumn.SortMode = DataGridViewColumnSortMode.Automatic
             dgStammdaten.Columns.Add(cmbFirmaColumn)
 
@@ -135,7 +135,7 @@ Public Class ucProjektstammdaten
 
             ' Add Column Firma 2
             Dim cmbFirmaColumn2 As New DataGridViewComboBoxColumn()
-            Dim tblFirmaHistory2 As DataTable = LoadComboFirma()
+            Dim tblFirma2 As DataTable = LoadComboFirma()
 
             cmbFirmaColumn2.Name = "colFirma2"
             cmbFirmaColumn2.HeaderText = "Firma 2"
@@ -144,7 +144,7 @@ Public Class ucProjektstammdaten
             cmbFirmaColumn2.DataPropertyName = "firma2"
             cmbFirmaColumn2.Width = "180"
 
-            cmbFirmaColumn2.DataSource = tblFirmaHistory2
+            cmbFirmaColumn2.DataSource = tblFirma2
             cmbFirmaColumn2.SortMode = DataGridViewColumnSortMode.Automatic
             dgStammdaten.Columns.Add(cmbFirmaColumn2)
 
@@ -525,7 +525,7 @@ Public Class ucProjektstammdaten
 
     Private Sub dgStammdaten_CellValidating(ByVal sender As Object, ByVal e As DataGridViewCellValidatingEventArgs) Handles dgStammdaten.CellValidating
         Try
-            Dim strPoolVerantwortlicherColumn As String = dgStammdaten.Columns(e.ColumnIndex).Name
+            Dim strColumn As String = dgStammdaten.Columns(e.ColumnIndex).Name
             ' A positive number passes in every column. Empty input also passes. Non-empty input
             ' that is not a positive number is cancelled only in the six sum columns. For example,
             ' "0" or "-5" in Auftragssumme is rejected with the "must be a number" message, while
@@ -539,27 +539,27 @@ Public Class ucProjektstammdaten
                         AndAlso dgStammdaten.Columns(e.ColumnIndex).Name <> "colDelete" Then
                     If wert <> String.Empty Then
 
-                        If strPoolVerantwortlicherColumn = "colAuftragssumme" Then
+                        If strColumn = "colAuftragssumme" Then
                             e.Cancel = True
                             MsgBox("Auftragssumme muss eine Zahl sein.")
 
-                        ElseIf strPoolVerantwortlicherColumn = "colAuftragssumme2" Then
+                        ElseIf strColumn = "colAuftragssumme2" Then
                             e.Cancel = True
                             MsgBox("Auftragssumme2 muss eine Zahl sein.")
 
-                        ElseIf strPoolVerantwortlicherColumn = "colAuftragssumme3" Then
+                        ElseIf strColumn = "colAuftragssumme3" Then
                             e.Cancel = True
                             MsgBox("Auftragssumme 3 muss eine Zahl sein.")
 
-                        ElseIf strPoolVerantwortlicherColumn = "colBewilligtesumme" Then
+                        ElseIf strColumn = "colBewilligtesumme" Then
                             e.Cancel = True
                             MsgBox("Bewilligte Summe muss eine Zahl sein.")
 
-                        ElseIf strPoolVerantwortlicherColumn = "colBewilligtesumme2" Then
+                        ElseIf strColumn = "colBewilligtesumme2" Then
                             e.Cancel = True
                             MsgBox("Bewilligte Summe 2 muss eine Zahl sein.")
 
-                        ElseIf strPoolVerantwortlicherColumn = "colBewilligtesumme3" Then
+                        ElseIf strColumn = "colBewilligtesumme3" Then
                             e.Cancel = True
                             MsgBox("Bewilligte Summe 3 muss eine Zahl sein.")
 
@@ -569,8 +569,8 @@ Public Class ucProjektstammdaten
 
             End If
 
-            If strPoolVerantwortlicherColumn = "colFirma1" Then
-            ElseIf strPoolVerantwortlicherColumn = "colFirma2" Then
+            If strColumn = "colFirma1" Then
+            ElseIf strColumn = "colFirma2" Then
 
             End If
 

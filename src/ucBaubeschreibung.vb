@@ -421,7 +421,7 @@ Public Class ucBaubeschreibung
 
                     ' SAP project data and status are written only for manually created projects.
                     If m_ManuelleAnalge Then
-                        Dblayer.UpdateProjektdatenSAP_Projekte(m_ds, tbBezeichnung.Text.ToString, tbBauleiter.Tag, tbGruppierung.Text, dtpProjektbeginn.Checked, dtpProjektbeginn.Value, dtpProjektende.Checked, dtpProjektende.Value, lbProjektnr.Text, ManuelleAnlage)
+                        Dblayer.UpdateProjektdatenSAP_Projekte(m_ds, tbBezeichnung.Text, tbBauleiter.Tag, tbGruppierung.Text, dtpProjektbeginn.Checked, dtpProjektbeginn.Value, dtpProjektende.Checked, dtpProjektende.Value, lbProjektnr.Text, ManuelleAnlage)
 
                         ' A non-Nothing Tag marks a status change requested through cmdStatus. The
                         ' value written is the opposite of the loaded status in m_Status_bo, not
@@ -772,8 +772,7 @@ Public Class ucBaubeschreibung
                 ' A content entry must be selected and the category must not be the -1
                 ' placeholder. The reload below runs even when nothing was inserted.
                 If Not cmbInhalte.SelectedValue Is Nothing AndAlso cmbLangtext.SelectedValue <> -1 Then
-                    Dim kategorie As String = cmbInhalte.SelectedValue
-                    Dblayer.InsertProjektBasisdatenKategorie(m_ds, kategorie, m_ProjektID, cmbLangtext.SelectedValue)
+                    Dblayer.InsertProjektBasisdatenKategorie(m_ds, cmbInhalte.SelectedValue, m_ProjektID, cmbLangtext.SelectedValue)
                 End If
                 LoadDgKategorie()
                 LoadComboLang()
@@ -789,7 +788,7 @@ Public Class ucBaubeschreibung
         Try
             ' The only rule checked is a non-empty Bezeichnung; a value of only spaces passes.
             Dim count As Boolean = True 'je fehler ein false
-            If tbBezeichnung.Text.ToString = String.Empty Then
+            If tbBezeichnung.Text = String.Empty Then
                 ErrorProvider1.SetError(tbBezeichnung, "Bezeichnung muss ausgefüllt werden")
 
 

@@ -316,7 +316,7 @@ Public Class ucProjektstammdaten
         Try
             ' An empty symbol is rejected before anything is written.
             If tbSymbol.Text <> String.Empty Then
-                If Dblayer.InsertProjektstammdaten(m_ds, cmbProjektnr.SelectedValue, tbSymbol.Text.ToString) Then
+                If Dblayer.InsertProjektstammdaten(m_ds, cmbProjektnr.SelectedValue, tbSymbol.Text) Then
                     MsgBox("Speicherung erfolgreich", MsgBoxStyle.Information)
                     LoadDG()
                 End If
@@ -372,7 +372,7 @@ Public Class ucProjektstammdaten
                 Dblayer.InsUpdSchaetzkosten(m_ds, CDbl(tbSchaetzkosten.Text), cmbProjektnr.SelectedValue)
                 ' update Projektdaten
                 Dim iumProjekt As New InsertUpateManager(m_ds, "T_BAUP_PROJEKTDATEN")
-                iumProjekt.AddDataParameter("projektname", tbProjektbezeichnung.Text.ToString)
+                iumProjekt.AddDataParameter("projektname", tbProjektbezeichnung.Text)
                 iumProjekt.AddDataParameter("projektleiter", tbProjektleiter.Tag)
                 iumProjekt.AddDataParameter("rkv_id", cmbLiegenschaft.SelectedValue)
                 iumProjekt.AddDataParameter("projektbeginn", FMCommon.ToX14Date(dtpDatVon.Value))
@@ -402,7 +402,7 @@ Public Class ucProjektstammdaten
 
             ' Semicolons are removed from PNRs, so Tag holds the bare value that cmdSave_Click
             ' writes as projektleiter.
-            tbProjektleiter.Tag = selector.PNRs.ToString.Replace(";", "")
+            tbProjektleiter.Tag = selector.PNRs.Replace(";", "")
             tbProjektleiter.Text = selector.Names
         Catch ex As Exception
             MsgBox("Fehler " & ex.Message)
@@ -445,7 +445,7 @@ Public Class ucProjektstammdaten
                                 Dim apAnzeige As String = ""
                                 .Cells("colAnsprechpartnerID").Value = objSelectAnsprechpartner.p_AnsprechpartnerIDs
 
-                                Dim anspr As String() = objSelectAnsprechpartner.p_AnsprechpartnerIDs.ToString.Split(";")
+                                Dim anspr As String() = objSelectAnsprechpartner.p_AnsprechpartnerIDs.Split(";")
                                 For Each ap As String In anspr
                                     If ap <> String.Empty Then
                                         Dim row As DataRow = FMFirmen.GetAnsprechpartnerByAnsprechpartnerID(m_ds, ap)
@@ -473,7 +473,7 @@ Public Class ucProjektstammdaten
                                 Dim apAnzeige As String = ""
                                 .Cells("colAnsprechpartnerID2").Value = objSelectAnsprechpartner2.p_AnsprechpartnerIDs
 
-                                Dim anspr As String() = objSelectAnsprechpartner2.p_AnsprechpartnerIDs.ToString.Split(";")
+                                Dim anspr As String() = objSelectAnsprechpartner2.p_AnsprechpartnerIDs.Split(";")
                                 For Each ap As String In anspr
                                     If ap <> String.Empty Then
                                         Dim row As DataRow = FMFirmen.GetAnsprechpartnerByAnsprechpartnerID(m_ds, ap)
@@ -609,7 +609,7 @@ Public Class ucProjektstammdaten
 
             ' After the combo is reloaded, selecting the new number fires SelectedIndexChanged,
             ' which loads that project.
-            If pNew.tbProjektnr.Text.ToString <> String.Empty Then
+            If pNew.tbProjektnr.Text <> String.Empty Then
                 LoadCombo()
                 cmbProjektnr.SelectedValue = pNew.tbProjektnr.Text
             End If

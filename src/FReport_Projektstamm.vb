@@ -40,14 +40,13 @@ Public Class FReport_Projektstamm
                 FMProjektLayer.ExcelReportAusgabe(m_ds, m_Speicherort)
 
                 Dim ExcelApp
-                Dim ExcelDoc
 
                 ExcelApp = CreateObject("Excel.Application")
 
                 ExcelApp.Visible = True
                 ' The evaluation workbook is opened, not the file just written. This Excel
                 ' instance stays open and visible for the user.
-                ExcelDoc = ExcelApp.Workbooks.Open(m_AuswertungProjekt)
+                ExcelApp.Workbooks.Open(m_AuswertungProjekt)
 
             Else
                 MsgBox("File nicht vorhanden. " & m_AuswertungProjekt, MsgBoxStyle.Information)
@@ -71,12 +70,11 @@ Public Class FReport_Projektstamm
                 ReportAuftrag(m_SpeicherortAuftragsliste)
 
                 Dim ExcelApp
-                Dim ExcelDoc
 
                 ExcelApp = CreateObject("Excel.Application")
 
                 ExcelApp.Visible = True
-                ExcelDoc = ExcelApp.Workbooks.Open(m_AuswertungAuftrag)
+                ExcelApp.Workbooks.Open(m_AuswertungAuftrag)
 
             Else
                 MsgBox("File nicht vorhanden. " & m_AuswertungAuftrag, MsgBoxStyle.Information)
@@ -104,12 +102,10 @@ Public Class FReport_Projektstamm
             Dim oSheet = oExcel.Worksheets(1)
             oSheet.Select()
 
-            Dim oRange = oSheet.Range("A1")
 
             Dim RowIdx As Int32 = 1
             Dim ColIdx As Int32 = 1
 
-            Dim AktRowIdx As Int32 = RowIdx
             Dim AktColIdx As Int32 = ColIdx
 
 

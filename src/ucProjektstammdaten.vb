@@ -1,8 +1,6 @@
-Imports TORTERIO.PM.Runtime.ClientInterface
 Imports TORTERIO
 Imports TORTERIO.XMLStructure
 Imports TORTERIO.BLL
-Imports System.Data.Common
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.BLL.DRARALIO
 Imports TORTERIO.BLL.Persons

@@ -1,8 +1,6 @@
-Imports TORTERIO.PM.Runtime.ClientInterface
 Imports TORTERIO
 Imports TORTERIO.XMLStructure
 Imports TORTERIO.BLL
-Imports System.Data.Common
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.BLL.DRARALIO
 Imports TORTERIO.BLL.Persons
@@ -111,7 +109,7 @@ Public Class ucProjektstammdaten
             Dim cmbFirmaColumn As New DataGridViewComboBoxColumn()
             ' Each company column gets its own table from LoadComboFirma. The column stores
             ' firmenid in the row's firma field.
-            Dim tblManHistory As DataTable = LoadComboFirma()
+            Dim tblFirma1 As DataTable = LoadComboFirma()
 
             cmbFirmaColumn.Name = "colFirma1"
             cmbFirmaColumn.HeaderText = "Firma 1"
@@ -121,7 +119,7 @@ Public Class ucProjektstammdaten
             cmbFirmaColumn.DataPropertyName = "firma"
             cmbFirmaColumn.Width = "180"
 
-            cmbFirmaColumn.DataSource = tblManHistory
+            cmbFirmaColumn.DataSource = tblFirma1
             cmbFirmaColumn.SortMode = DataGridViewColumnSortMode.Automatic
             dgStammdaten.Columns.Add(cmbFirmaColumn)
 
@@ -135,7 +133,7 @@ Public Class ucProjektstammdaten
 
             ' Add Column Firma 2
             Dim cmbFirmaColumn2 As New DataGridViewComboBoxColumn()
-            Dim tblFirmaHistory2 As DataTable = LoadComboFirma()
+            Dim tblFirma2 As DataTable = LoadComboFirma()
 
             cmbFirmaColumn2.Name = "colFirma2"
             cmbFirmaColumn2.HeaderText = "Firma 2"
@@ -144,7 +142,7 @@ Public Class ucProjektstammdaten
             cmbFirmaColumn2.DataPropertyName = "firma2"
             cmbFirmaColumn2.Width = "180"
 
-            cmbFirmaColumn2.DataSource = tblFirmaHistory2
+            cmbFirmaColumn2.DataSource = tblFirma2
             cmbFirmaColumn2.SortMode = DataGridViewColumnSortMode.Automatic
             dgStammdaten.Columns.Add(cmbFirmaColumn2)
 
@@ -316,7 +314,7 @@ Public Class ucProjektstammdaten
         Try
             ' An empty symbol is rejected before anything is written.
             If tbSymbol.Text <> String.Empty Then
-                If Dblayer.InsertProjektstammdaten(m_ds, cmbProjektnr.SelectedValue, tbSymbol.Text.ToString) Then
+                If Dblayer.InsertProjektstammdaten(m_ds, cmbProjektnr.SelectedValue, tbSymbol.Text) Then
                     MsgBox("Speicherung erfolgreich", MsgBoxStyle.Information)
                     LoadDG()
                 End If
@@ -372,7 +370,7 @@ Public Class ucProjektstammdaten
                 Dblayer.InsUpdSchaetzkosten(m_ds, CDbl(tbSchaetzkosten.Text), cmbProjektnr.SelectedValue)
                 ' update Projektdaten
                 Dim iumProjekt As New InsertUpateManager(m_ds, "T_BAUP_PROJEKTDATEN")
-                iumProjekt.AddDataParameter("projektname", tbProjektbezeichnung.Text.ToString)
+                iumProjekt.AddDataParameter("projektname", tbProjektbezeichnung.Text)
                 iumProjekt.AddDataParameter("projektleiter", tbProjektleiter.Tag)
                 iumProjekt.AddDataParameter("rkv_id", cmbLiegenschaft.SelectedValue)
                 iumProjekt.AddDataParameter("projektbeginn", FMCommon.ToX14Date(dtpDatVon.Value))
@@ -402,7 +400,7 @@ Public Class ucProjektstammdaten
 
             ' Semicolons are removed from PNRs, so Tag holds the bare value that cmdSave_Click
             ' writes as projektleiter.
-            tbProjektleiter.Tag = selector.PNRs.ToString.Replace(";", "")
+            tbProjektleiter.Tag = selector.PNRs.Replace(";", "")
             tbProjektleiter.Text = selector.Names
         Catch ex As Exception
             MsgBox("Fehler " & ex.Message)
@@ -410,9 +408,9 @@ Public Class ucProjektstammdaten
     End Sub
 
     ''' <summary>
-    ''' The handler name differs, but it handles clicks in dgStammdaten.
+    ''' Handles clicks in dgStammdaten.
     ''' </summary>
-    Private Sub dgVorlagen_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgStammdaten.CellContentClick
+    Private Sub dgStammdaten_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgStammdaten.CellContentClick
         Try
             ' Make sure that neither a row header nor the column header is clicked
             If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
@@ -445,7 +443,7 @@ Public Class ucProjektstammdaten
                                 Dim apAnzeige As String = ""
                                 .Cells("colAnsprechpartnerID").Value = objSelectAnsprechpartner.p_AnsprechpartnerIDs
 
-                                Dim anspr As String() = objSelectAnsprechpartner.p_AnsprechpartnerIDs.ToString.Split(";")
+                                Dim anspr As String() = objSelectAnsprechpartner.p_AnsprechpartnerIDs.Split(";")
                                 For Each ap As String In anspr
                                     If ap <> String.Empty Then
                                         Dim row As DataRow = FMFirmen.GetAnsprechpartnerByAnsprechpartnerID(m_ds, ap)
@@ -473,7 +471,7 @@ Public Class ucProjektstammdaten
                                 Dim apAnzeige As String = ""
                                 .Cells("colAnsprechpartnerID2").Value = objSelectAnsprechpartner2.p_AnsprechpartnerIDs
 
-                                Dim anspr As String() = objSelectAnsprechpartner2.p_AnsprechpartnerIDs.ToString.Split(";")
+                                Dim anspr As String() = objSelectAnsprechpartner2.p_AnsprechpartnerIDs.Split(";")
                                 For Each ap As String In anspr
                                     If ap <> String.Empty Then
                                         Dim row As DataRow = FMFirmen.GetAnsprechpartnerByAnsprechpartnerID(m_ds, ap)
@@ -498,7 +496,7 @@ Public Class ucProjektstammdaten
         End Try
     End Sub
 
-    Private Sub dgVorlagen_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgStammdaten.CellValueChanged
+    Private Sub dgStammdaten_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgStammdaten.CellValueChanged
         Try
             ' Any cell change enables Save. Changing a company also clears that company's
             ' contacts. Clearing those cells raises this event again, but those columns are not
@@ -525,7 +523,7 @@ Public Class ucProjektstammdaten
 
     Private Sub dgStammdaten_CellValidating(ByVal sender As Object, ByVal e As DataGridViewCellValidatingEventArgs) Handles dgStammdaten.CellValidating
         Try
-            Dim strPoolVerantwortlicherColumn As String = dgStammdaten.Columns(e.ColumnIndex).Name
+            Dim strColumn As String = dgStammdaten.Columns(e.ColumnIndex).Name
             ' A positive number passes in every column. Empty input also passes. Non-empty input
             ' that is not a positive number is cancelled only in the six sum columns. For example,
             ' "0" or "-5" in Auftragssumme is rejected with the "must be a number" message, while
@@ -539,27 +537,27 @@ Public Class ucProjektstammdaten
                         AndAlso dgStammdaten.Columns(e.ColumnIndex).Name <> "colDelete" Then
                     If wert <> String.Empty Then
 
-                        If strPoolVerantwortlicherColumn = "colAuftragssumme" Then
+                        If strColumn = "colAuftragssumme" Then
                             e.Cancel = True
                             MsgBox("Auftragssumme muss eine Zahl sein.")
 
-                        ElseIf strPoolVerantwortlicherColumn = "colAuftragssumme2" Then
+                        ElseIf strColumn = "colAuftragssumme2" Then
                             e.Cancel = True
                             MsgBox("Auftragssumme2 muss eine Zahl sein.")
 
-                        ElseIf strPoolVerantwortlicherColumn = "colAuftragssumme3" Then
+                        ElseIf strColumn = "colAuftragssumme3" Then
                             e.Cancel = True
                             MsgBox("Auftragssumme 3 muss eine Zahl sein.")
 
-                        ElseIf strPoolVerantwortlicherColumn = "colBewilligtesumme" Then
+                        ElseIf strColumn = "colBewilligtesumme" Then
                             e.Cancel = True
                             MsgBox("Bewilligte Summe muss eine Zahl sein.")
 
-                        ElseIf strPoolVerantwortlicherColumn = "colBewilligtesumme2" Then
+                        ElseIf strColumn = "colBewilligtesumme2" Then
                             e.Cancel = True
                             MsgBox("Bewilligte Summe 2 muss eine Zahl sein.")
 
-                        ElseIf strPoolVerantwortlicherColumn = "colBewilligtesumme3" Then
+                        ElseIf strColumn = "colBewilligtesumme3" Then
                             e.Cancel = True
                             MsgBox("Bewilligte Summe 3 muss eine Zahl sein.")
 
@@ -569,8 +567,8 @@ Public Class ucProjektstammdaten
 
             End If
 
-            If strPoolVerantwortlicherColumn = "colFirma1" Then
-            ElseIf strPoolVerantwortlicherColumn = "colFirma2" Then
+            If strColumn = "colFirma1" Then
+            ElseIf strColumn = "colFirma2" Then
 
             End If
 
@@ -609,7 +607,7 @@ Public Class ucProjektstammdaten
 
             ' After the combo is reloaded, selecting the new number fires SelectedIndexChanged,
             ' which loads that project.
-            If pNew.tbProjektnr.Text.ToString <> String.Empty Then
+            If pNew.tbProjektnr.Text <> String.Empty Then
                 LoadCombo()
                 cmbProjektnr.SelectedValue = pNew.tbProjektnr.Text
             End If

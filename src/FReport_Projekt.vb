@@ -69,7 +69,7 @@ Friend Class FReport_Projekt
         tbendjahr.Value = Now.Year
     End Sub
 
-    Private Sub FReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FReport_Projekt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' The columns are added here because Load runs once per instance. They must exist
             ' before cmdAdd binds the table.
@@ -557,7 +557,7 @@ Friend Class FReport_Projekt
         End Try
     End Sub
 
-    Private Sub cmdOffenDatenBauleiter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOffeneDatenBauleiter.Click
+    Private Sub cmdOffeneDatenBauleiter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOffeneDatenBauleiter.Click
         Try
             Dim xlApp As Object = CreateObject("Excel.Application")
             xlApp.Visible = True

@@ -176,7 +176,7 @@ Public Class FProjektgruppen
   End Sub
 
 
-  Private Sub trvZuw_ItemDrag(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles trv1.ItemDrag
+  Private Sub trv1_ItemDrag(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles trv1.ItemDrag
 
     ' Only exact TreeNode instances start a drag; FmsNode property nodes fail this name test, so
     ' only the project nodes created in LoadTree can be moved.
@@ -184,7 +184,7 @@ Public Class FProjektgruppen
       DoDragDrop(e.Item, DragDropEffects.Move)
     End If
   End Sub
-  Private Sub trv1_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles trvZuw.DragEnter
+  Private Sub trvZuw_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles trvZuw.DragEnter
     If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) Then
       e.Effect = DragDropEffects.Move
     Else

@@ -103,7 +103,7 @@ Public Class UserAuswahl
     End Sub
 
 
-    Private Sub dgFirma_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgUser.CellContentClick
+    Private Sub dgUser_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgUser.CellContentClick
         Try
             ' Header clicks have index -1 and are ignored; only the link column selects.
             If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso dgUser.Columns(e.ColumnIndex).Name = "colAuswahl" Then

@@ -124,7 +124,7 @@ Public Class AnsprechpersonAuswahl
         Me.Close()
     End Sub
 
-    Private Sub dgFirma_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgAnsp.CellContentClick
+    Private Sub dgAnsp_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgAnsp.CellContentClick
         Try
             If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
                 ' Only the link column selects a person. Clicks in other cells do nothing.

@@ -198,7 +198,6 @@ Friend Class FReport_Projekt
     Private Sub cmdBaukostenindex_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBaukostenindex.Click
         Try
             Dim kostenstellen() As String = {"000000-000-000"}
-            Dim strProjekte As String = ""
             Dim reportsPath As String = TORTERIO.PlugInLib.PlugInManager.ReportsPath
             Dim frmReport As New TORTERIO.BLL.DRARALIO.FReports(reportsPath, "PRO", kostenstellen, m_datasource.Connection, "", DRARALIOSecurityProvider.CurrentUser.Name, TORTERIO.BLL.DRARALIO.ReportWindowStyle.Normal, TORTERIO.BLL.DRARALIO.EnumReportAusgabe.Bildschirm)
             frmReport.Filter = TORTERIO.BLL.DRARALIO.FReports.FilterScope.Projekt
@@ -206,7 +205,6 @@ Friend Class FReport_Projekt
             ' This report gets only the year range, not the selected projects.
             frmReport.SQLParameters.Add("@startyear", tbStartjahr.Value.ToString())
             frmReport.SQLParameters.Add("@endyear", tbendjahr.Value.ToString())
-            strProjekte.TrimEnd(","c)
             frmReport.SelectedReport = "Baukostenindex"
             frmReport.SelectReportEnabled = False
             frmReport.Show()
@@ -224,7 +222,6 @@ Friend Class FReport_Projekt
                     m_projektIds &= projekt & ","
                 Next
             End If
-            Dim status As String = ""
             Dim abgeschlossen As Boolean = True
             Dim projekte() As String = m_projektIds.ToString().TrimEnd(","c).Split(","c)
             ' An empty m_projektIds still splits into one empty element, so the String.Empty test
@@ -233,7 +230,6 @@ Friend Class FReport_Projekt
                 Dim dtBasisdaten As DataTable = Dblayer.GetProjektBasisdatenByProjektnr(m_datasource, m_projektIds.TrimEnd(","c))
                 If dtBasisdaten.Rows.Count > 0 Then
                     For Each row As DataRow In dtBasisdaten.Rows
-                        status = status & row("systemstatus").ToString() & " ,"
                         ' Only a non-null systemstatus of exactly " TABG", leading space included,
                         ' counts as complete. If no base-data rows come back, abgeschlossen stays
                         ' True and the project counts as complete.
@@ -277,7 +273,6 @@ Friend Class FReport_Projekt
 
     Private Sub cmdBaukostenreporting_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBaukostenreporting.Click
         Try
-            Dim startZeit As DateTime = Now
             m_projektIds = ""
             Dim projektDefinitionen As String = ""
             Dim vollstaendig As Boolean = True
@@ -292,7 +287,6 @@ Friend Class FReport_Projekt
             projektDefinitionen = projektDefinitionen.TrimEnd(","c)
             Dim reportProjekte As String = ""
             If m_projektIds <> String.Empty Then
-                Dim status As String = ""
                 Dim abgeschlossen As Boolean = True
                 Dim projekte() As String = m_projektIds.ToString().TrimEnd(","c).Split(","c)
                 Dim sql As String = ""
@@ -320,7 +314,6 @@ Friend Class FReport_Projekt
                         Dim dtTechnAbg As DataTable = Dblayer.GetTechnAbgByProjektnr(m_datasource, CInt(projekte(i)))
                         If dtTechnAbg.Rows.Count > 0 Then
                             For Each statusRow As DataRow In dtTechnAbg.Rows
-                                status = status & statusRow("systemstatus").ToString() & " ,"
                                 If IsDBNull(statusRow("systemstatus")) OrElse statusRow("systemstatus") <> " TABG" Then
                                     abgeschlossen = False
                                 End If
@@ -340,9 +333,6 @@ Friend Class FReport_Projekt
                     Dim frmReport As New TORTERIO.BLL.DRARALIO.FReports(reportsPath, "PRO", kostenstellen, m_datasource.Connection, "", DRARALIOSecurityProvider.CurrentUser.Name, TORTERIO.BLL.DRARALIO.ReportWindowStyle.Normal, TORTERIO.BLL.DRARALIO.EnumReportAusgabe.Bildschirm)
                     Dim templatePfad As String = System.IO.Path.Combine(TORTERIO.PlugInLib.PlugInManager.AppDataPath, "Templates")
                     frmReport.Filter = TORTERIO.BLL.DRARALIO.FReports.FilterScope.Projekt
-                    Dim abfrageStart As DateTime = Now
-                    Dim anzahl As Integer = 0
-                    Dim projdefs As String = ""
                     If chkJahre.Checked Then
                         ' SUBSTRING from position 4 skips the first three characters of
                         ' projektdefinition before comparing it with the project numbers. For
@@ -356,15 +346,12 @@ Friend Class FReport_Projekt
                         Dim dtJahre As DataTable = m_datasource.RunQuery(sqlJahre)
                         If dtJahre.Rows.Count > 0 Then
                             For Each jahrRow As DataRow In dtJahre.Rows
-                                projdefs &= jahrRow("projdef") & ","
                                 reportProjekte &= jahrRow("projdef") & ","
-                                anzahl += 1
                             Next
                         End If
                     Else
                         reportProjekte = m_projektIds
                     End If
-                    Dim abfrageDauer As TimeSpan = Now - abfrageStart
                     ' Level 100 with write access skips both completeness checks. Every other
                     ' user, including level 600, needs both flags true for every selected project.
                     ' A missing row or a null counts as incomplete.
@@ -427,7 +414,6 @@ Friend Class FReport_Projekt
             Else
                 MsgBox("Es wurde kein Projekt ausgewählt. ", MsgBoxStyle.Information)
             End If
-            Dim gesamtDauer As TimeSpan = Now - startZeit
         Catch ex As Exception
             TORTERIO.LogHandler.ShowError(GetType(FReport_Projekt), "Fehler beim Report (Projektskostenvergleich) " & vbCrLf & ex.Message, ex)
         End Try
@@ -438,7 +424,6 @@ Friend Class FReport_Projekt
             Dim xlApp As Object = CreateObject("Excel.Application")
             xlApp.Visible = True
             xlApp.Workbooks.Add()
-            Dim xlBook As Object = xlApp.Workbooks(1)
             Dim xlSheet As Object = xlApp.Worksheets(1)
             Dim bauleiter As New Dictionary(Of Integer, String)
             Dim dtBauleiter As DataTable = Dblayer.GetBauleiter(m_datasource)
@@ -562,7 +547,6 @@ Friend Class FReport_Projekt
             Dim xlApp As Object = CreateObject("Excel.Application")
             xlApp.Visible = True
             xlApp.Workbooks.Add()
-            Dim xlBook As Object = xlApp.Workbooks(1)
             Dim xlSheet As Object = xlApp.Worksheets(1)
             Dim bauleiter As New Dictionary(Of Integer, String)
             Dim dtBauleiter As DataTable = Dblayer.GetBauleiter(m_datasource)
@@ -661,7 +645,6 @@ Friend Class FReport_Projekt
             xlApp = CreateObject("Excel.Application")
             xlApp.Visible = True
             xlApp.Workbooks.Add()
-            Dim xlBook As Object = xlApp.Workbooks(1)
             xlSheet = xlApp.Worksheets(1)
             bauleiter = New Dictionary(Of Integer, String)
             dtBauleiter = Dblayer.GetBauleiter(m_datasource)

@@ -210,7 +210,7 @@ Friend Class FReport_Projekt
             frmReport.Show()
             frmReport.RunReport()
         Catch ex As Exception
-            MsgBox("Fehler beim Anzeigen des Formulars. " & ex.Message.ToString(), MsgBoxStyle.OkOnly)
+            MsgBox("Fehler beim Anzeigen des Formulars. " & ex.Message, MsgBoxStyle.OkOnly)
         End Try
     End Sub
 
@@ -223,7 +223,7 @@ Friend Class FReport_Projekt
                 Next
             End If
             Dim abgeschlossen As Boolean = True
-            Dim projekte() As String = m_projektIds.ToString().TrimEnd(","c).Split(","c)
+            Dim projekte() As String = m_projektIds.TrimEnd(","c).Split(","c)
             ' An empty m_projektIds still splits into one empty element, so the String.Empty test
             ' is what rejects an empty selection. "4711," trims to "4711", which gives Length 1.
             If m_projektIds <> String.Empty AndAlso projekte.Length = 1 Then
@@ -288,7 +288,7 @@ Friend Class FReport_Projekt
             Dim reportProjekte As String = ""
             If m_projektIds <> String.Empty Then
                 Dim abgeschlossen As Boolean = True
-                Dim projekte() As String = m_projektIds.ToString().TrimEnd(","c).Split(","c)
+                Dim projekte() As String = m_projektIds.TrimEnd(","c).Split(","c)
                 Dim sql As String = ""
                 Dim katIds As String = ""
                 If m_ListKatAutoID.Count > 0 Then
@@ -298,7 +298,7 @@ Friend Class FReport_Projekt
                     Next
                     ' The category ids are integers from m_ListKatAutoID and are joined without
                     ' quotes.
-                    sql = "select Projektnr from T_BAUP_PROJEKTDATEN where AutoID in (select projektid from T_BAUP_KategorieProjekt where LookupID in (" & katIds.ToString().TrimEnd(","c) & "))"
+                    sql = "select Projektnr from T_BAUP_PROJEKTDATEN where AutoID in (select projektid from T_BAUP_KategorieProjekt where LookupID in (" & katIds.TrimEnd(","c) & "))"
                     sql = sql & " and Projektnr in (" & projektDefinitionen & ")"
                     Dim dtKategorieProjekte As DataTable = m_datasource.RunQuery(sql)
                     For Each katRow As DataRow In dtKategorieProjekte.Rows
@@ -307,7 +307,7 @@ Friend Class FReport_Projekt
                     ' From here on, projekte holds the numbers of the selected projects that carry
                     ' one of the chosen categories. If none does, the list becomes one empty
                     ' element and the check below fails.
-                    projekte = projektIdListe.ToString().TrimEnd(","c).Split(","c)
+                    projekte = projektIdListe.TrimEnd(","c).Split(","c)
                 End If
                 For i As Integer = 0 To projekte.Length - 1
                     If projekte(i) <> String.Empty Then
@@ -358,7 +358,7 @@ Friend Class FReport_Projekt
                     If m_SecPolicy.GroupLevel <> 100 OrElse Not m_SecPolicy.AllowWrite Then
                         ' These checks run over all selected projects, even when categories have
                         ' narrowed the project list above.
-                        Dim projektNummern() As String = m_projektIds.ToString().TrimEnd(","c).Split(","c)
+                        Dim projektNummern() As String = m_projektIds.TrimEnd(","c).Split(","c)
                         For j As Integer = 0 To projektNummern.Length - 1
                             Dim sqlBezug As String = "select Bezugsgroessen_vollstaendig from t_baup_projektdaten where projektnr='" & Replace(projektNummern(j), "'", "''") & "'"
                             Dim dtBezug As DataTable = m_datasource.RunQuery(sqlBezug)
@@ -375,7 +375,7 @@ Friend Class FReport_Projekt
                         Next
                     End If
                     If vollstaendig Then
-                        reportProjekte = reportProjekte.ToString().TrimEnd(","c)
+                        reportProjekte = reportProjekte.TrimEnd(","c)
                         ' With chkJahre set and no project in the year range, reportProjekte is
                         ' empty and no report opens.
                         If reportProjekte <> String.Empty Then
@@ -439,7 +439,7 @@ Friend Class FReport_Projekt
                     ' zeros to 7 digits. For example 123456X becomes 0123456; before the lookup.
                     ' An empty or null value names no leader and is skipped.
                     Dim pnr As String = blRow("veranw_pnr").ToString().Substring(0, blRow("veranw_pnr").ToString().Length - 1)
-                    Dim nullen As String = New String("0"c, 7 - pnr.ToString().Length)
+                    Dim nullen As String = New String("0"c, 7 - pnr.Length)
                     Dim bauleiterName As String = TORTERIO.BLL.FMPerson.PNRs2Names(m_datasource, nullen & pnr & ";", ";")
                     ' Only numeric project numbers are stored. When a project appears more than
                     ' once, the first leader found wins.
@@ -559,7 +559,7 @@ Friend Class FReport_Projekt
             For Each blRow As DataRow In dtBauleiter.Rows
                 If blRow("veranw_pnr").ToString().Length > 0 AndAlso blRow("veranw_pnr").ToString().Length <= 7 Then
                     Dim pnr As String = blRow("veranw_pnr").ToString().Substring(0, blRow("veranw_pnr").ToString().Length - 1)
-                    Dim nullen As String = New String("0"c, 7 - pnr.ToString().Length)
+                    Dim nullen As String = New String("0"c, 7 - pnr.Length)
                     Dim bauleiterName As String = TORTERIO.BLL.FMPerson.PNRs2Names(m_datasource, nullen & pnr & ";", ";")
                     If IsNumeric(blRow("projektnr")) AndAlso Not bauleiter.ContainsKey(CInt(blRow("projektnr"))) Then
                         bauleiter.Add(CInt(blRow("projektnr")), bauleiterName)
@@ -651,7 +651,7 @@ Friend Class FReport_Projekt
             For Each blRow As DataRow In dtBauleiter.Rows
                 If blRow("veranw_pnr").ToString().Length > 0 AndAlso blRow("veranw_pnr").ToString().Length <= 7 Then
                     Dim pnr As String = blRow("veranw_pnr").ToString().Substring(0, blRow("veranw_pnr").ToString().Length - 1)
-                    Dim nullen As String = New String("0"c, 7 - pnr.ToString().Length)
+                    Dim nullen As String = New String("0"c, 7 - pnr.Length)
                     Dim bauleiterName As String = TORTERIO.BLL.FMPerson.PNRs2Names(m_datasource, nullen & pnr & ";", ";")
                     If IsNumeric(blRow("projektnr")) AndAlso Not bauleiter.ContainsKey(CInt(blRow("projektnr"))) Then
                         bauleiter.Add(CInt(blRow("projektnr")), bauleiterName)

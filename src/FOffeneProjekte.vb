@@ -240,7 +240,7 @@ Public Class FOffeneProjekte
             ' The -1 check blocks adding an entry while "Alle Liegenschaften" is selected.
             If tbBeschreibung.Text <> String.Empty AndAlso cmbLiegenschaft.SelectedValue <> -1 Then
                 ' A failed insert has shown its message; the description stays for another try.
-                If Dblayer.InsertOffenesProjekt(m_ds, tbBeschreibung.Text.ToString, cmbLiegenschaft.SelectedValue) Then
+                If Dblayer.InsertOffenesProjekt(m_ds, tbBeschreibung.Text, cmbLiegenschaft.SelectedValue) Then
                     MsgBox("Speichern erfolgreich", MsgBoxStyle.Information)
                     tbBeschreibung.Text = ""
                     LoadDg()

@@ -127,9 +127,9 @@ Public Class FProjektgruppenEdit
     Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles cmdAdd.Click
         Try
             ' Only an empty box is skipped; a name made only of spaces is still inserted.
-            If tbKurz.Text.ToString <> String.Empty Then
+            If tbKurz.Text <> String.Empty Then
 
-                Dim sql As String = "insert into T_BAUP_PROJEKTGRUPPEN(projektgruppenname) values('" & tbKurz.Text.ToString.Replace("'", "''") & "')"
+                Dim sql As String = "insert into T_BAUP_PROJEKTGRUPPEN(projektgruppenname) values('" & tbKurz.Text.Replace("'", "''") & "')"
                 m_ds.ExcecuteNonQuery(sql)
                 tbKurz.Text = ""
                 ' Reload to show the new group with its database autoid, sorted by name.

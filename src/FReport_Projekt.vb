@@ -233,7 +233,7 @@ Friend Class FReport_Projekt
                         ' Only a non-null systemstatus of exactly " TABG", leading space included,
                         ' counts as complete. If no base-data rows come back, abgeschlossen stays
                         ' True and the project counts as complete.
-                        If IsDBNull(row("systemstatus")) OrElse row("systemstatus") <> " TABG" Then
+                        If IsDBNull(row("systemstatus")) OrElse row("systemstatus") <> PMMain.TechnischAbgeschlossen Then
                             abgeschlossen = False
                         End If
                     Next
@@ -314,7 +314,7 @@ Friend Class FReport_Projekt
                         Dim dtTechnAbg As DataTable = Dblayer.GetTechnAbgByProjektnr(m_datasource, CInt(projekte(i)))
                         If dtTechnAbg.Rows.Count > 0 Then
                             For Each statusRow As DataRow In dtTechnAbg.Rows
-                                If IsDBNull(statusRow("systemstatus")) OrElse statusRow("systemstatus") <> " TABG" Then
+                                If IsDBNull(statusRow("systemstatus")) OrElse statusRow("systemstatus") <> PMMain.TechnischAbgeschlossen Then
                                     abgeschlossen = False
                                 End If
                             Next

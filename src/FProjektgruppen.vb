@@ -67,7 +67,7 @@ Public Class FProjektgruppen
         sqL2 = "select * from t_baup_projektdaten where autoid not in (select projektid from T_BAUP_PROJEKTGRUPPEN_ZUW where projektgruppenid=" & CInt(cmbProjektgruppen.SelectedValue) & ")"
       End If
 
-      Dim _dt2 As DataTable = m_ds.RunQuery(sqL2)
+      Dim dtProjekte As DataTable = m_ds.RunQuery(sqL2)
 
 
       ' Each node is attached to its parent. A node with PID 0 becomes the root, and if several
@@ -79,19 +79,19 @@ Public Class FProjektgruppen
           m_fmsNodes(neuerknoten.PID).Nodes.Add(neuerknoten)
 
           If neuerknoten.Row("Classid") = 2 Then
-            Dim rkv_Scans$ = neuerknoten.Row("RKV_KEY")
-            Dim AnzahlScans%
+            Dim rkv_Key$ = neuerknoten.Row("RKV_KEY")
+            Dim AnzahlProjekte%
 
             ' Single quotes are doubled because the key is embedded in a DataTable.Select filter
             ' literal.
-            AnzahlScans = _dt2.Select("rkv_ID='" & Replace(rkv_Scans, "'", "''") & "'").Length
+            AnzahlProjekte = dtProjekte.Select("rkv_ID='" & Replace(rkv_Key, "'", "''") & "'").Length
 
 
-            If AnzahlScans > 0 Then
+            If AnzahlProjekte > 0 Then
 
-              Dim ProjektDaten() As System.Data.DataRow = _dt2.Select("rkv_ID='" & Replace(rkv_Scans, "'", "''") & "'")
+              Dim ProjektDaten() As System.Data.DataRow = dtProjekte.Select("rkv_ID='" & Replace(rkv_Key, "'", "''") & "'")
 
-              For i As Integer = 0 To AnzahlScans - 1
+              For i As Integer = 0 To AnzahlProjekte - 1
 
                 Dim newNode As New TreeNode(ProjektDaten(i)("Projektname").ToString, 2, 2)
                 newNode.Tag = ProjektDaten(i)("autoid")

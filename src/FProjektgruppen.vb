@@ -43,9 +43,8 @@ Public Class FProjektgruppen
       Dim sql$
 
       sql = "select *,'' as pnr from fmsproject where classid in (31,30,2) order by nameSort"
-      Dim _dt As DataTable = m_ds.RunQuery(sql)
 
-      m_dt = _dt
+      m_dt = m_ds.RunQuery(sql)
       m_fmsNodes.Clear()
       trv1.Nodes.Clear()
 
@@ -371,8 +370,7 @@ Public Class FProjektgruppen
     Try
       ' A right click does not select by itself, so the node is selected here so that the context
       ' menu acts on the clicked node.
-      Dim rstNode As TreeNode = trvZuw.GetNodeAt(e.X, e.Y)
-      trvZuw.SelectedNode = rstNode
+      trvZuw.SelectedNode = trvZuw.GetNodeAt(e.X, e.Y)
     Catch
 
 

@@ -194,7 +194,7 @@ Public Class FProjektgruppen
     If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) Then
       Dim myTreeView As TreeView = CType(sender, TreeView)
       ' Drag coordinates are in screen pixels and must be converted before hit-testing.
-      Dim pt As Point = CType(sender, TreeView).PointToClient(New Point(e.X, e.Y))
+      Dim pt As Point = myTreeView.PointToClient(New Point(e.X, e.Y))
       Dim NewNode As TreeNode = myTreeView.GetNodeAt(pt)
       If myTreeView.SelectedNode IsNot NewNode Then
         myTreeView.SelectedNode = NewNode

@@ -43,9 +43,8 @@ Public Class FProjektgruppen
       Dim sql$
 
       sql = "select *,'' as pnr from fmsproject where classid in (31,30,2) order by nameSort"
-      Dim _dt As DataTable = m_ds.RunQuery(sql)
 
-      m_dt = _dt
+      m_dt = m_ds.RunQuery(sql)
       m_fmsNodes.Clear()
       trv1.Nodes.Clear()
 
@@ -67,7 +66,7 @@ Public Class FProjektgruppen
         sqL2 = "select * from t_baup_projektdaten where autoid not in (select projektid from T_BAUP_PROJEKTGRUPPEN_ZUW where projektgruppenid=" & CInt(cmbProjektgruppen.SelectedValue) & ")"
       End If
 
-      Dim _dt2 As DataTable = m_ds.RunQuery(sqL2)
+      Dim dtProjekte As DataTable = m_ds.RunQuery(sqL2)
 
 
       ' Each node is attached to its parent. A node with PID 0 becomes the root, and if several
@@ -79,19 +78,19 @@ Public Class FProjektgruppen
           m_fmsNodes(neuerknoten.PID).Nodes.Add(neuerknoten)
 
           If neuerknoten.Row("Classid") = 2 Then
-            Dim rkv_Scans$ = neuerknoten.Row("RKV_KEY")
-            Dim AnzahlScans%
+            Dim rkv_Key$ = neuerknoten.Row("RKV_KEY")
+            Dim AnzahlProjekte%
 
             ' Single quotes are doubled because the key is embedded in a DataTable.Select filter
             ' literal.
-            AnzahlScans = _dt2.Select("rkv_ID='" & Replace(rkv_Scans, "'", "''") & "'").Length
+            AnzahlProjekte = dtProjekte.Select("rkv_ID='" & Replace(rkv_Key, "'", "''") & "'").Length
 
 
-            If AnzahlScans > 0 Then
+            If AnzahlProjekte > 0 Then
 
-              Dim ProjektDaten() As System.Data.DataRow = _dt2.Select("rkv_ID='" & Replace(rkv_Scans, "'", "''") & "'")
+              Dim ProjektDaten() As System.Data.DataRow = dtProjekte.Select("rkv_ID='" & Replace(rkv_Key, "'", "''") & "'")
 
-              For i As Integer = 0 To AnzahlScans - 1
+              For i As Integer = 0 To AnzahlProjekte - 1
 
                 Dim newNode As New TreeNode(ProjektDaten(i)("Projektname").ToString, 2, 2)
                 newNode.Tag = ProjektDaten(i)("autoid")
@@ -176,7 +175,7 @@ Public Class FProjektgruppen
   End Sub
 
 
-  Private Sub trvZuw_ItemDrag(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles trv1.ItemDrag
+  Private Sub trv1_ItemDrag(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles trv1.ItemDrag
 
     ' Only exact TreeNode instances start a drag; FmsNode property nodes fail this name test, so
     ' only the project nodes created in LoadTree can be moved.
@@ -184,7 +183,7 @@ Public Class FProjektgruppen
       DoDragDrop(e.Item, DragDropEffects.Move)
     End If
   End Sub
-  Private Sub trv1_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles trvZuw.DragEnter
+  Private Sub trvZuw_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles trvZuw.DragEnter
     If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) Then
       e.Effect = DragDropEffects.Move
     Else
@@ -195,7 +194,7 @@ Public Class FProjektgruppen
     If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) Then
       Dim myTreeView As TreeView = CType(sender, TreeView)
       ' Drag coordinates are in screen pixels and must be converted before hit-testing.
-      Dim pt As Point = CType(sender, TreeView).PointToClient(New Point(e.X, e.Y))
+      Dim pt As Point = myTreeView.PointToClient(New Point(e.X, e.Y))
       Dim NewNode As TreeNode = myTreeView.GetNodeAt(pt)
       If myTreeView.SelectedNode IsNot NewNode Then
         myTreeView.SelectedNode = NewNode
@@ -371,8 +370,7 @@ Public Class FProjektgruppen
     Try
       ' A right click does not select by itself, so the node is selected here so that the context
       ' menu acts on the clicked node.
-      Dim rstNode As TreeNode = trvZuw.GetNodeAt(e.X, e.Y)
-      trvZuw.SelectedNode = rstNode
+      trvZuw.SelectedNode = trvZuw.GetNodeAt(e.X, e.Y)
     Catch
 
 

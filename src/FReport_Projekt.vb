@@ -69,7 +69,7 @@ Friend Class FReport_Projekt
         tbendjahr.Value = Now.Year
     End Sub
 
-    Private Sub FReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FReport_Projekt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' The columns are added here because Load runs once per instance. They must exist
             ' before cmdAdd binds the table.
@@ -198,7 +198,6 @@ Friend Class FReport_Projekt
     Private Sub cmdBaukostenindex_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBaukostenindex.Click
         Try
             Dim kostenstellen() As String = {"000000-000-000"}
-            Dim strProjekte As String = ""
             Dim reportsPath As String = TORTERIO.PlugInLib.PlugInManager.ReportsPath
             Dim frmReport As New TORTERIO.BLL.DRARALIO.FReports(reportsPath, "PRO", kostenstellen, m_datasource.Connection, "", DRARALIOSecurityProvider.CurrentUser.Name, TORTERIO.BLL.DRARALIO.ReportWindowStyle.Normal, TORTERIO.BLL.DRARALIO.EnumReportAusgabe.Bildschirm)
             frmReport.Filter = TORTERIO.BLL.DRARALIO.FReports.FilterScope.Projekt
@@ -206,13 +205,12 @@ Friend Class FReport_Projekt
             ' This report gets only the year range, not the selected projects.
             frmReport.SQLParameters.Add("@startyear", tbStartjahr.Value.ToString())
             frmReport.SQLParameters.Add("@endyear", tbendjahr.Value.ToString())
-            strProjekte.TrimEnd(","c)
             frmReport.SelectedReport = "Baukostenindex"
             frmReport.SelectReportEnabled = False
             frmReport.Show()
             frmReport.RunReport()
         Catch ex As Exception
-            MsgBox("Fehler beim Anzeigen des Formulars. " & ex.Message.ToString(), MsgBoxStyle.OkOnly)
+            MsgBox("Fehler beim Anzeigen des Formulars. " & ex.Message, MsgBoxStyle.OkOnly)
         End Try
     End Sub
 
@@ -224,20 +222,18 @@ Friend Class FReport_Projekt
                     m_projektIds &= projekt & ","
                 Next
             End If
-            Dim status As String = ""
             Dim abgeschlossen As Boolean = True
-            Dim projekte() As String = m_projektIds.ToString().TrimEnd(","c).Split(","c)
+            Dim projekte() As String = m_projektIds.TrimEnd(","c).Split(","c)
             ' An empty m_projektIds still splits into one empty element, so the String.Empty test
             ' is what rejects an empty selection. "4711," trims to "4711", which gives Length 1.
             If m_projektIds <> String.Empty AndAlso projekte.Length = 1 Then
                 Dim dtBasisdaten As DataTable = Dblayer.GetProjektBasisdatenByProjektnr(m_datasource, m_projektIds.TrimEnd(","c))
                 If dtBasisdaten.Rows.Count > 0 Then
                     For Each row As DataRow In dtBasisdaten.Rows
-                        status = status & row("systemstatus").ToString() & " ,"
                         ' Only a non-null systemstatus of exactly " TABG", leading space included,
                         ' counts as complete. If no base-data rows come back, abgeschlossen stays
                         ' True and the project counts as complete.
-                        If IsDBNull(row("systemstatus")) OrElse row("systemstatus") <> " TABG" Then
+                        If IsDBNull(row("systemstatus")) OrElse row("systemstatus") <> PMMain.TechnischAbgeschlossen Then
                             abgeschlossen = False
                         End If
                     Next
@@ -277,7 +273,6 @@ Friend Class FReport_Projekt
 
     Private Sub cmdBaukostenreporting_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBaukostenreporting.Click
         Try
-            Dim startZeit As DateTime = Now
             m_projektIds = ""
             Dim projektDefinitionen As String = ""
             Dim vollstaendig As Boolean = True
@@ -292,9 +287,8 @@ Friend Class FReport_Projekt
             projektDefinitionen = projektDefinitionen.TrimEnd(","c)
             Dim reportProjekte As String = ""
             If m_projektIds <> String.Empty Then
-                Dim status As String = ""
                 Dim abgeschlossen As Boolean = True
-                Dim projekte() As String = m_projektIds.ToString().TrimEnd(","c).Split(","c)
+                Dim projekte() As String = m_projektIds.TrimEnd(","c).Split(","c)
                 Dim sql As String = ""
                 Dim katIds As String = ""
                 If m_ListKatAutoID.Count > 0 Then
@@ -304,7 +298,7 @@ Friend Class FReport_Projekt
                     Next
                     ' The category ids are integers from m_ListKatAutoID and are joined without
                     ' quotes.
-                    sql = "select Projektnr from T_BAUP_PROJEKTDATEN where AutoID in (select projektid from T_BAUP_KategorieProjekt where LookupID in (" & katIds.ToString().TrimEnd(","c) & "))"
+                    sql = "select Projektnr from T_BAUP_PROJEKTDATEN where AutoID in (select projektid from T_BAUP_KategorieProjekt where LookupID in (" & katIds.TrimEnd(","c) & "))"
                     sql = sql & " and Projektnr in (" & projektDefinitionen & ")"
                     Dim dtKategorieProjekte As DataTable = m_datasource.RunQuery(sql)
                     For Each katRow As DataRow In dtKategorieProjekte.Rows
@@ -313,15 +307,14 @@ Friend Class FReport_Projekt
                     ' From here on, projekte holds the numbers of the selected projects that carry
                     ' one of the chosen categories. If none does, the list becomes one empty
                     ' element and the check below fails.
-                    projekte = projektIdListe.ToString().TrimEnd(","c).Split(","c)
+                    projekte = projektIdListe.TrimEnd(","c).Split(","c)
                 End If
                 For i As Integer = 0 To projekte.Length - 1
                     If projekte(i) <> String.Empty Then
                         Dim dtTechnAbg As DataTable = Dblayer.GetTechnAbgByProjektnr(m_datasource, CInt(projekte(i)))
                         If dtTechnAbg.Rows.Count > 0 Then
                             For Each statusRow As DataRow In dtTechnAbg.Rows
-                                status = status & statusRow("systemstatus").ToString() & " ,"
-                                If IsDBNull(statusRow("systemstatus")) OrElse statusRow("systemstatus") <> " TABG" Then
+                                If IsDBNull(statusRow("systemstatus")) OrElse statusRow("systemstatus") <> PMMain.TechnischAbgeschlossen Then
                                     abgeschlossen = False
                                 End If
                             Next
@@ -340,9 +333,6 @@ Friend Class FReport_Projekt
                     Dim frmReport As New TORTERIO.BLL.DRARALIO.FReports(reportsPath, "PRO", kostenstellen, m_datasource.Connection, "", DRARALIOSecurityProvider.CurrentUser.Name, TORTERIO.BLL.DRARALIO.ReportWindowStyle.Normal, TORTERIO.BLL.DRARALIO.EnumReportAusgabe.Bildschirm)
                     Dim templatePfad As String = System.IO.Path.Combine(TORTERIO.PlugInLib.PlugInManager.AppDataPath, "Templates")
                     frmReport.Filter = TORTERIO.BLL.DRARALIO.FReports.FilterScope.Projekt
-                    Dim abfrageStart As DateTime = Now
-                    Dim anzahl As Integer = 0
-                    Dim projdefs As String = ""
                     If chkJahre.Checked Then
                         ' SUBSTRING from position 4 skips the first three characters of
                         ' projektdefinition before comparing it with the project numbers. For
@@ -356,22 +346,19 @@ Friend Class FReport_Projekt
                         Dim dtJahre As DataTable = m_datasource.RunQuery(sqlJahre)
                         If dtJahre.Rows.Count > 0 Then
                             For Each jahrRow As DataRow In dtJahre.Rows
-                                projdefs &= jahrRow("projdef") & ","
                                 reportProjekte &= jahrRow("projdef") & ","
-                                anzahl += 1
                             Next
                         End If
                     Else
                         reportProjekte = m_projektIds
                     End If
-                    Dim abfrageDauer As TimeSpan = Now - abfrageStart
                     ' Level 100 with write access skips both completeness checks. Every other
                     ' user, including level 600, needs both flags true for every selected project.
                     ' A missing row or a null counts as incomplete.
                     If m_SecPolicy.GroupLevel <> 100 OrElse Not m_SecPolicy.AllowWrite Then
                         ' These checks run over all selected projects, even when categories have
                         ' narrowed the project list above.
-                        Dim projektNummern() As String = m_projektIds.ToString().TrimEnd(","c).Split(","c)
+                        Dim projektNummern() As String = m_projektIds.TrimEnd(","c).Split(","c)
                         For j As Integer = 0 To projektNummern.Length - 1
                             Dim sqlBezug As String = "select Bezugsgroessen_vollstaendig from t_baup_projektdaten where projektnr='" & Replace(projektNummern(j), "'", "''") & "'"
                             Dim dtBezug As DataTable = m_datasource.RunQuery(sqlBezug)
@@ -388,7 +375,7 @@ Friend Class FReport_Projekt
                         Next
                     End If
                     If vollstaendig Then
-                        reportProjekte = reportProjekte.ToString().TrimEnd(","c)
+                        reportProjekte = reportProjekte.TrimEnd(","c)
                         ' With chkJahre set and no project in the year range, reportProjekte is
                         ' empty and no report opens.
                         If reportProjekte <> String.Empty Then
@@ -427,7 +414,6 @@ Friend Class FReport_Projekt
             Else
                 MsgBox("Es wurde kein Projekt ausgewählt. ", MsgBoxStyle.Information)
             End If
-            Dim gesamtDauer As TimeSpan = Now - startZeit
         Catch ex As Exception
             TORTERIO.LogHandler.ShowError(GetType(FReport_Projekt), "Fehler beim Report (Projektskostenvergleich) " & vbCrLf & ex.Message, ex)
         End Try
@@ -438,7 +424,6 @@ Friend Class FReport_Projekt
             Dim xlApp As Object = CreateObject("Excel.Application")
             xlApp.Visible = True
             xlApp.Workbooks.Add()
-            Dim xlBook As Object = xlApp.Workbooks(1)
             Dim xlSheet As Object = xlApp.Worksheets(1)
             Dim bauleiter As New Dictionary(Of Integer, String)
             Dim dtBauleiter As DataTable = Dblayer.GetBauleiter(m_datasource)
@@ -454,7 +439,7 @@ Friend Class FReport_Projekt
                     ' zeros to 7 digits. For example 123456X becomes 0123456; before the lookup.
                     ' An empty or null value names no leader and is skipped.
                     Dim pnr As String = blRow("veranw_pnr").ToString().Substring(0, blRow("veranw_pnr").ToString().Length - 1)
-                    Dim nullen As String = New String("0"c, 7 - pnr.ToString().Length)
+                    Dim nullen As String = New String("0"c, 7 - pnr.Length)
                     Dim bauleiterName As String = TORTERIO.BLL.FMPerson.PNRs2Names(m_datasource, nullen & pnr & ";", ";")
                     ' Only numeric project numbers are stored. When a project appears more than
                     ' once, the first leader found wins.
@@ -557,12 +542,11 @@ Friend Class FReport_Projekt
         End Try
     End Sub
 
-    Private Sub cmdOffenDatenBauleiter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOffeneDatenBauleiter.Click
+    Private Sub cmdOffeneDatenBauleiter_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOffeneDatenBauleiter.Click
         Try
             Dim xlApp As Object = CreateObject("Excel.Application")
             xlApp.Visible = True
             xlApp.Workbooks.Add()
-            Dim xlBook As Object = xlApp.Workbooks(1)
             Dim xlSheet As Object = xlApp.Worksheets(1)
             Dim bauleiter As New Dictionary(Of Integer, String)
             Dim dtBauleiter As DataTable = Dblayer.GetBauleiter(m_datasource)
@@ -575,7 +559,7 @@ Friend Class FReport_Projekt
             For Each blRow As DataRow In dtBauleiter.Rows
                 If blRow("veranw_pnr").ToString().Length > 0 AndAlso blRow("veranw_pnr").ToString().Length <= 7 Then
                     Dim pnr As String = blRow("veranw_pnr").ToString().Substring(0, blRow("veranw_pnr").ToString().Length - 1)
-                    Dim nullen As String = New String("0"c, 7 - pnr.ToString().Length)
+                    Dim nullen As String = New String("0"c, 7 - pnr.Length)
                     Dim bauleiterName As String = TORTERIO.BLL.FMPerson.PNRs2Names(m_datasource, nullen & pnr & ";", ";")
                     If IsNumeric(blRow("projektnr")) AndAlso Not bauleiter.ContainsKey(CInt(blRow("projektnr"))) Then
                         bauleiter.Add(CInt(blRow("projektnr")), bauleiterName)
@@ -661,14 +645,13 @@ Friend Class FReport_Projekt
             xlApp = CreateObject("Excel.Application")
             xlApp.Visible = True
             xlApp.Workbooks.Add()
-            Dim xlBook As Object = xlApp.Workbooks(1)
             xlSheet = xlApp.Worksheets(1)
             bauleiter = New Dictionary(Of Integer, String)
             dtBauleiter = Dblayer.GetBauleiter(m_datasource)
             For Each blRow As DataRow In dtBauleiter.Rows
                 If blRow("veranw_pnr").ToString().Length > 0 AndAlso blRow("veranw_pnr").ToString().Length <= 7 Then
                     Dim pnr As String = blRow("veranw_pnr").ToString().Substring(0, blRow("veranw_pnr").ToString().Length - 1)
-                    Dim nullen As String = New String("0"c, 7 - pnr.ToString().Length)
+                    Dim nullen As String = New String("0"c, 7 - pnr.Length)
                     Dim bauleiterName As String = TORTERIO.BLL.FMPerson.PNRs2Names(m_datasource, nullen & pnr & ";", ";")
                     If IsNumeric(blRow("projektnr")) AndAlso Not bauleiter.ContainsKey(CInt(blRow("projektnr"))) Then
                         bauleiter.Add(CInt(blRow("projektnr")), bauleiterName)

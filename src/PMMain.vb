@@ -132,7 +132,7 @@ Public Class PMMain
     End Sub
 
 
-    Private Sub EMMain_Load(sender As System.Object, e As EventArgs) Handles MyBase.Load
+    Private Sub PMMain_Load(sender As System.Object, e As EventArgs) Handles MyBase.Load
         Try
             ' Loading order: header, category list, tree, unassigned projects, and rights
             ' last, so the rights settle the final button state. Any exception is swallowed.

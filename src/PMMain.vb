@@ -475,7 +475,6 @@ Public Class PMMain
                             Exit Sub
                         End If
 
-                        Dim lieg_path As String = e.Node.Parent.Parent.Text
                         Dim dtProjekt As DataRow = Dblayer.GetProjektNr(m_datasource, m_projektID)
                         m_projektnr = dtProjekt("projektnr")
 
@@ -1723,7 +1722,6 @@ Public Class PMMain
 
         Dim scr As Screen = Screen.FromHandle(frmReports.Handle)
         Dim WinWidth As Integer
-        Dim WinHeight As Integer
 
         ' The working width is split evenly. Example: 1920 pixels and 3 windows give a width
         ' of 640 at x = 0, 640 and 1280.

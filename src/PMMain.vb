@@ -669,7 +669,7 @@ Public Class PMMain
 
 
     'Bezugsgroessen/Plandaten: Dateien öffnen
-    Private Sub trvFMS_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles trv1.NodeMouseDoubleClick
+    Private Sub trv1_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles trv1.NodeMouseDoubleClick
         Try
             ' A cFMSTreeNode with an existing DWF file opens in the drawing viewer. Any other
             ' node whose Tag is an existing path is started with its default program.
@@ -1267,7 +1267,7 @@ Public Class PMMain
             Dim dt As DataTable = m_datasource.RunQuery(SQL_Nichtzugewiesene)
 
             For Each r As DataRow In dt.Rows
-                ' The node Name carries the project number. TreeView1_DragDrop writes it back
+                ' The node Name carries the project number. trv1_DragDrop writes it back
                 ' as projektnr.
                 TreeNichtzugewieseneProjekte.Nodes.Add(r("anzeige"), r("projektbezeichnung").ToString)
             Next
@@ -1297,7 +1297,7 @@ Public Class PMMain
         End If
     End Sub
 
-    Sub TreeView1_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles trv1.DragOver
+    Sub trv1_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles trv1.DragOver
 
         'See if the data should be allowed to go to this control
         If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) = True Then
@@ -1309,7 +1309,7 @@ Public Class PMMain
             Dim hoverNode As TreeNode = tree.GetNodeAt(pos)
             ' Setting SelectedNode raises AfterSelect, so detail panels load while the user
             ' hovers. The selection that remains is the drop target read in
-            ' TreeView1_DragDrop. The parent walk refuses a drop onto the dragged node itself
+            ' trv1_DragDrop. The parent walk refuses a drop onto the dragged node itself
             ' or one of its descendants.
             If tree.SelectedNode IsNot hoverNode Then
                 tree.SelectedNode = hoverNode
@@ -1327,7 +1327,7 @@ Public Class PMMain
         End If
     End Sub
 
-    Sub TreeView1_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles trv1.DragDrop
+    Sub trv1_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles trv1.DragDrop
 
         'See if the data should be allowed to go to this control
         If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) = True Then
@@ -1340,7 +1340,7 @@ Public Class PMMain
             'HACK - determine which node is the parent
             Dim hoverNode As TreeNode = CType(sender, TreeView).SelectedNode
 
-            ' The drop target is the tree's SelectedNode, which TreeView1_DragOver moves to
+            ' The drop target is the tree's SelectedNode, which trv1_DragOver moves to
             ' the hovered node. A drop is accepted only on an FmsNode at level 3, or on a
             ' level-2 node whose next visible node is a ProjektNode or which has no children.
             ' Any other target drops silently with no database change.

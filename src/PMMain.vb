@@ -533,11 +533,11 @@ Public Class PMMain
                     'Neue Controls 
 
                 ElseIf e.Node.Text = "Def. Kosteneingabe" Then
-                    Dim kostenprojektzuw As New ucKostenDef(m_datasource)
+                    Dim kostendef As New ucKostenDef(m_datasource)
                     splMain.Panel2.Controls.Clear()
-                    splMain.Panel2.Controls.Add(kostenprojektzuw)
+                    splMain.Panel2.Controls.Add(kostendef)
                     splMain.Panel2.Visible = True
-                    kostenprojektzuw.Dock = DockStyle.Fill
+                    kostendef.Dock = DockStyle.Fill
 
                 ElseIf e.Node.Text = "Projekt anlegen" Then
                     Dim ukostenprojektanlegen As New ucKostenProjektZuw(m_datasource)
@@ -1803,9 +1803,9 @@ Public Class PMMain
     End Sub
 
     Private Sub cmdOffeneProjekte_Click(sender As Object, e As EventArgs) Handles cmdOffeneProjekte.Click
-        Using startpos As New FOffeneProjekte(m_datasource, m_UID)
-            startpos.StartPosition = FormStartPosition.CenterParent
-            startpos.ShowDialog()
+        Using frm As New FOffeneProjekte(m_datasource, m_UID)
+            frm.StartPosition = FormStartPosition.CenterParent
+            frm.ShowDialog()
         End Using
     End Sub
 

@@ -485,7 +485,7 @@ Public Class PMMain
                             m_PlanFullname = "" 'aktuelles Verzeichnis
 
                             Dim directories As New List(Of String)
-                            DirSearch1(path, directories)
+                            DirSearchProjektsarchiv(path, directories)
                             ' If no folder matches, directories(0) throws and the outer catch
                             ' logs it. The archive is then not marked as read and is searched
                             ' again on the next selection.
@@ -750,7 +750,7 @@ Public Class PMMain
         End Try
     End Sub
 
-    Private Sub DirSearch1(dir As String, directories As List(Of String))
+    Private Sub DirSearchProjektsarchiv(dir As String, directories As List(Of String))
         Try
             Dim td As String
             For Each td In Directory.GetDirectories(dir) ' Das aktuelle verzeichnis
@@ -762,7 +762,7 @@ Public Class PMMain
                         directories.Add(td)
                     End If
                 End If
-                Call DirSearch1(td, directories) ' rekursiv an eine Unterfunktion übergeben
+                Call DirSearchProjektsarchiv(td, directories) ' rekursiv an eine Unterfunktion übergeben
             Next
         Catch ex As Exception
             LogHandler.LogError(GetType(PMMain), "Fehler beim Durchsuchen der Verzeichnisse", ex)

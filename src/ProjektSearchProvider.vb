@@ -69,30 +69,30 @@ Public Class ProjektSearchProvider
 
         ' The flag columns are compared through isnull(column, 0), so rows with a NULL flag
         ' count as false instead of dropping out of the comparison.
-        Dim Parameter As SearchParameter =
+        Dim BezugsgroessenParam As SearchParameter =
             New SearchParameter("Bezugsgroessen_vollstaendig", "Bezugsgrößen vorh.", GetType(System.Boolean), Nothing, ISH.SearchTypeEnum.Boolean, "isnull(Bezugsgroessen_vollstaendig, 0)")
         Dim ProjectDataParam As SearchParameter =
             New SearchParameter("Plandaten_vollstaendig", "Plandaten Projekt vorh.", GetType(System.Boolean), Nothing, ISH.SearchTypeEnum.Boolean, "isnull(Plandaten_vollstaendig, 0)")
         Dim BestandParam As SearchParameter =
             New SearchParameter("Plandaten_Bestand", "Plandaten Bestand vorh.", GetType(System.Boolean), Nothing, ISH.SearchTypeEnum.Boolean, "isnull(Plandaten_Bestand, 0)")
-        Dim bauleiter As SearchParameter =
+        Dim BauleiterParam As SearchParameter =
             New SearchParameter("bauleiter_vollstaendig", "Baubeschreibung vorh.", GetType(System.Boolean), Nothing, ISH.SearchTypeEnum.Boolean, "isnull(bauleiter_vollstaendig, 0)")
         ' The "offen" filter compares the computed SQLOpen expression rather than a stored
         ' column.
-        Dim opensm As SearchParameter =
+        Dim OffenParam As SearchParameter =
             New SearchParameter("offen", "Offen", GetType(System.Boolean), Nothing, ISH.SearchTypeEnum.Boolean, SQLOpen)
 
-        Parameter.SQLOperand = ISearchParameter.Operand.Equal
+        BezugsgroessenParam.SQLOperand = ISearchParameter.Operand.Equal
         ProjectDataParam.SQLOperand = ISearchParameter.Operand.Equal
         BestandParam.SQLOperand = ISearchParameter.Operand.Equal
-        bauleiter.SQLOperand = ISearchParameter.Operand.Equal
-        opensm.SQLOperand = ISearchParameter.Operand.Equal
+        BauleiterParam.SQLOperand = ISearchParameter.Operand.Equal
+        OffenParam.SQLOperand = ISearchParameter.Operand.Equal
 
-        m_Parameters.Add(Parameter)
+        m_Parameters.Add(BezugsgroessenParam)
         m_Parameters.Add(ProjectDataParam)
         m_Parameters.Add(BestandParam)
-        m_Parameters.Add(bauleiter)
-        m_Parameters.Add(opensm)
+        m_Parameters.Add(BauleiterParam)
+        m_Parameters.Add(OffenParam)
 
         m_Parameters.Add(New SearchParameter("fmsbearbeiter", "CAD-Projektbetreuung", GetType(System.String), ISearchParameter.Dataxs.Pnr, "Geben Sie eine PNR oder $PNR$ für die ausführende PNR ein", True))
 

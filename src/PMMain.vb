@@ -234,12 +234,12 @@ Public Class PMMain
             AddNode(1, 0, 4, "Stammdaten Projekte") 'Bug 809 Testphase 5
 
 
-            AddNode(2, 1, 4, "Indexverwaltung") 'Bug 809 Testphase 5
-            AddNode(3, 1, 4, "Index-Grunddaten") 'Bug 809 Testphase 5
-            AddNode(4, 1, 4, "Kategorien") 'Bug 809 Testphase 5
+            AddNode(ModeEnum.Indexverwaltung, 1, 4, "Indexverwaltung") 'Bug 809 Testphase 5
+            AddNode(ModeEnum.IndexGrunddaten, 1, 4, "Index-Grunddaten") 'Bug 809 Testphase 5
+            AddNode(ModeEnum.Kategorien, 1, 4, "Kategorien") 'Bug 809 Testphase 5
 
-            AddNode(6, 1, 4, "Bezugsgrößenverwaltung") 'Bug 809 Testphase 5
-            AddNode(11, 1, 4, "Referatsleitung verwalten") 'Bug 809 Testphase 5
+            AddNode(ModeEnum.Bezugsgroessen, 1, 4, "Bezugsgrößenverwaltung") 'Bug 809 Testphase 5
+            AddNode(ModeEnum.Referatsleitung, 1, 4, "Referatsleitung verwalten") 'Bug 809 Testphase 5
 
             ' The project-creation nodes depend on read access under the "Rechnungsverwaltung"
             ' policy, not on this plug-in's policy.

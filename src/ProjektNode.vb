@@ -3,13 +3,13 @@ Public Class ProjektNode
     Private m_ID As String
     Private m_ProjektNr As String
 
-    Public Sub New(ByVal Id As String, ByVal name As String, ByVal ProjektNr As String)
+    Public Sub New(ByVal Id As String, ByVal Projektname As String, ByVal ProjektNr As String)
 
         m_ID = Id
         ' The Name doubles as the key in the parent's Nodes collection, and the sub-folder keys
         ' below are built from this same Id.
         Me.Name = Id
-        Me.Text = name
+        Me.Text = Projektname
         Me.m_ProjektNr = ProjektNr
 
         ' The constructor always passes Stockwerk, so this node's image key is always "objekt".

@@ -1827,8 +1827,7 @@ Public Class PMMain
 
     Private Sub OnSessionValueChanged(sender As Object, e As TORTERIO.SessionValueChangedEventArgs)
 
-        Dim key As String = e.Key
-        If key = "Projekt_ShowProjekt" Then
+        If e.Key = "Projekt_ShowProjekt" Then
             Dim msg As String = Nothing
             Try
                 Dim OId As String = e.NewValue

@@ -132,7 +132,7 @@ Public Class PMMain
     End Sub
 
 
-    Private Sub EMMain_Load(sender As System.Object, e As EventArgs) Handles MyBase.Load
+    Private Sub PMMain_Load(sender As System.Object, e As EventArgs) Handles MyBase.Load
         Try
             ' Loading order: header, category list, tree, unassigned projects, and rights
             ' last, so the rights settle the final button state. Any exception is swallowed.
@@ -234,12 +234,12 @@ Public Class PMMain
             AddNode(1, 0, 4, "Stammdaten Projekte") 'Bug 809 Testphase 5
 
 
-            AddNode(2, 1, 4, "Indexverwaltung") 'Bug 809 Testphase 5
-            AddNode(3, 1, 4, "Index-Grunddaten") 'Bug 809 Testphase 5
-            AddNode(4, 1, 4, "Kategorien") 'Bug 809 Testphase 5
+            AddNode(ModeEnum.Indexverwaltung, 1, 4, "Indexverwaltung") 'Bug 809 Testphase 5
+            AddNode(ModeEnum.IndexGrunddaten, 1, 4, "Index-Grunddaten") 'Bug 809 Testphase 5
+            AddNode(ModeEnum.Kategorien, 1, 4, "Kategorien") 'Bug 809 Testphase 5
 
-            AddNode(6, 1, 4, "Bezugsgrößenverwaltung") 'Bug 809 Testphase 5
-            AddNode(11, 1, 4, "Referatsleitung verwalten") 'Bug 809 Testphase 5
+            AddNode(ModeEnum.Bezugsgroessen, 1, 4, "Bezugsgrößenverwaltung") 'Bug 809 Testphase 5
+            AddNode(ModeEnum.Referatsleitung, 1, 4, "Referatsleitung verwalten") 'Bug 809 Testphase 5
 
             ' The project-creation nodes depend on read access under the "Rechnungsverwaltung"
             ' policy, not on this plug-in's policy.
@@ -475,7 +475,6 @@ Public Class PMMain
                             Exit Sub
                         End If
 
-                        Dim lieg_path As String = e.Node.Parent.Parent.Text
                         Dim dtProjekt As DataRow = Dblayer.GetProjektNr(m_datasource, m_projektID)
                         m_projektnr = dtProjekt("projektnr")
 
@@ -486,7 +485,7 @@ Public Class PMMain
                             m_PlanFullname = "" 'aktuelles Verzeichnis
 
                             Dim directories As New List(Of String)
-                            DirSearch1(path, directories)
+                            DirSearchProjektsarchiv(path, directories)
                             ' If no folder matches, directories(0) throws and the outer catch
                             ' logs it. The archive is then not marked as read and is searched
                             ' again on the next selection.
@@ -534,11 +533,11 @@ Public Class PMMain
                     'Neue Controls 
 
                 ElseIf e.Node.Text = "Def. Kosteneingabe" Then
-                    Dim kostenprojektzuw As New ucKostenDef(m_datasource)
+                    Dim kostendef As New ucKostenDef(m_datasource)
                     splMain.Panel2.Controls.Clear()
-                    splMain.Panel2.Controls.Add(kostenprojektzuw)
+                    splMain.Panel2.Controls.Add(kostendef)
                     splMain.Panel2.Visible = True
-                    kostenprojektzuw.Dock = DockStyle.Fill
+                    kostendef.Dock = DockStyle.Fill
 
                 ElseIf e.Node.Text = "Projekt anlegen" Then
                     Dim ukostenprojektanlegen As New ucKostenProjektZuw(m_datasource)
@@ -670,7 +669,7 @@ Public Class PMMain
 
 
     'Bezugsgroessen/Plandaten: Dateien öffnen
-    Private Sub trvFMS_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles trv1.NodeMouseDoubleClick
+    Private Sub trv1_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles trv1.NodeMouseDoubleClick
         Try
             ' A cFMSTreeNode with an existing DWF file opens in the drawing viewer. Any other
             ' node whose Tag is an existing path is started with its default program.
@@ -751,7 +750,7 @@ Public Class PMMain
         End Try
     End Sub
 
-    Private Sub DirSearch1(dir As String, directories As List(Of String))
+    Private Sub DirSearchProjektsarchiv(dir As String, directories As List(Of String))
         Try
             Dim td As String
             For Each td In Directory.GetDirectories(dir) ' Das aktuelle verzeichnis
@@ -763,7 +762,7 @@ Public Class PMMain
                         directories.Add(td)
                     End If
                 End If
-                Call DirSearch1(td, directories) ' rekursiv an eine Unterfunktion übergeben
+                Call DirSearchProjektsarchiv(td, directories) ' rekursiv an eine Unterfunktion übergeben
             Next
         Catch ex As Exception
             LogHandler.LogError(GetType(PMMain), "Fehler beim Durchsuchen der Verzeichnisse", ex)
@@ -1268,7 +1267,7 @@ Public Class PMMain
             Dim dt As DataTable = m_datasource.RunQuery(SQL_Nichtzugewiesene)
 
             For Each r As DataRow In dt.Rows
-                ' The node Name carries the project number. TreeView1_DragDrop writes it back
+                ' The node Name carries the project number. trv1_DragDrop writes it back
                 ' as projektnr.
                 TreeNichtzugewieseneProjekte.Nodes.Add(r("anzeige"), r("projektbezeichnung").ToString)
             Next
@@ -1298,7 +1297,7 @@ Public Class PMMain
         End If
     End Sub
 
-    Sub TreeView1_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles trv1.DragOver
+    Sub trv1_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles trv1.DragOver
 
         'See if the data should be allowed to go to this control
         If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) = True Then
@@ -1310,7 +1309,7 @@ Public Class PMMain
             Dim hoverNode As TreeNode = tree.GetNodeAt(pos)
             ' Setting SelectedNode raises AfterSelect, so detail panels load while the user
             ' hovers. The selection that remains is the drop target read in
-            ' TreeView1_DragDrop. The parent walk refuses a drop onto the dragged node itself
+            ' trv1_DragDrop. The parent walk refuses a drop onto the dragged node itself
             ' or one of its descendants.
             If tree.SelectedNode IsNot hoverNode Then
                 tree.SelectedNode = hoverNode
@@ -1328,7 +1327,7 @@ Public Class PMMain
         End If
     End Sub
 
-    Sub TreeView1_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles trv1.DragDrop
+    Sub trv1_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles trv1.DragDrop
 
         'See if the data should be allowed to go to this control
         If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) = True Then
@@ -1341,7 +1340,7 @@ Public Class PMMain
             'HACK - determine which node is the parent
             Dim hoverNode As TreeNode = CType(sender, TreeView).SelectedNode
 
-            ' The drop target is the tree's SelectedNode, which TreeView1_DragOver moves to
+            ' The drop target is the tree's SelectedNode, which trv1_DragOver moves to
             ' the hovered node. A drop is accepted only on an FmsNode at level 3, or on a
             ' level-2 node whose next visible node is a ProjektNode or which has no children.
             ' Any other target drops silently with no database change.
@@ -1723,7 +1722,6 @@ Public Class PMMain
 
         Dim scr As Screen = Screen.FromHandle(frmReports.Handle)
         Dim WinWidth As Integer
-        Dim WinHeight As Integer
 
         ' The working width is split evenly. Example: 1920 pixels and 3 windows give a width
         ' of 640 at x = 0, 640 and 1280.
@@ -1805,9 +1803,9 @@ Public Class PMMain
     End Sub
 
     Private Sub cmdOffeneProjekte_Click(sender As Object, e As EventArgs) Handles cmdOffeneProjekte.Click
-        Using startpos As New FOffeneProjekte(m_datasource, m_UID)
-            startpos.StartPosition = FormStartPosition.CenterParent
-            startpos.ShowDialog()
+        Using frm As New FOffeneProjekte(m_datasource, m_UID)
+            frm.StartPosition = FormStartPosition.CenterParent
+            frm.ShowDialog()
         End Using
     End Sub
 
@@ -1829,8 +1827,7 @@ Public Class PMMain
 
     Private Sub OnSessionValueChanged(sender As Object, e As TORTERIO.SessionValueChangedEventArgs)
 
-        Dim key As String = e.Key
-        If key = "Projekt_ShowProjekt" Then
+        If e.Key = "Projekt_ShowProjekt" Then
             Dim msg As String = Nothing
             Try
                 Dim OId As String = e.NewValue

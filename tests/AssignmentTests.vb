@@ -1,7 +1,7 @@
 Imports GarlaRen
 Imports TORTERIO.BLL
 
-''' <summary>J24–J27: a project's assignments, each opened from its node below "Dachsanierung Rathaus".</summary>
+''' <summary>A project's assignments, each opened from its node below "Dachsanierung Rathaus".</summary>
 Public Class AssignmentTests
     Private Shared pm As PMMain
 

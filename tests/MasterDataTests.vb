@@ -2,7 +2,7 @@ Imports GarlaRen
 Imports TORTERIO.BLL
 Imports TORTERIO.BLL.DRARALIO
 
-''' <summary>J9–J13: the master-data nodes behind the "Stammdaten" button, as an administrator.</summary>
+''' <summary>The master-data nodes behind the "Stammdaten" button, as an administrator.</summary>
 Public Class MasterDataTests
     Private Shared m_DialogError As Exception
 

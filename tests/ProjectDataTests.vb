@@ -1,7 +1,7 @@
 Imports GarlaRen
 Imports TORTERIO.BLL
 
-''' <summary>J14–J17: projects from templates, templates, project master data with its exports, and the cost-item lookup.</summary>
+''' <summary>Projects from templates, templates, project master data with its exports, and the cost-item lookup.</summary>
 Public Class ProjectDataTests
     ''' <summary>PMMain switched to the master-data tree with the node selected; the control it shows.</summary>
     Private Shared Function OpenNode(Of T As Control)(node As String) As T

@@ -3,7 +3,7 @@ Imports TORTERIO.BLL
 Imports TORTERIO.BLL.DRARALIO
 Imports TORTERIO.PlugInLib
 
-''' <summary>J18–J23: a project's nodes in PMMain's tree (Baubeschreibung, Bezugsgrößen, Dokumente, Kostenübersicht, Plandaten, Projektsabwicklung).</summary>
+''' <summary>A project's nodes in PMMain's tree (Baubeschreibung, Bezugsgrößen, Dokumente, Kostenübersicht, Plandaten, Projektsabwicklung).</summary>
 Public Class ProjectNodeTests
     Private Shared ReadOnly Example As String = IO.Path.Combine(RepoRoot, "stubs", "example")
 

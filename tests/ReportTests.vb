@@ -1,7 +1,7 @@
 Imports GarlaRen
 Imports TORTERIO.BLL.DRARALIO
 
-''' <summary>J28 reports on the checked projects, J29 Offene Projekte.</summary>
+''' <summary>Reports on the checked projects, and Offene Projekte.</summary>
 Public Class ReportTests
     Private Shared Function Nodes(ns As TreeNodeCollection) As IEnumerable(Of TreeNode)
         Return ns.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(Nodes(n.Nodes)))

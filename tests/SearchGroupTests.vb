@@ -1,7 +1,7 @@
 Imports GarlaRen
 Imports TORTERIO.PlugInLib
 
-''' <summary>J30 the host's search through the registered project search; J31 the project groups windows.</summary>
+''' <summary>The host's search through the registered project search; the project groups windows.</summary>
 Public Class SearchGroupTests
     ''' <summary>Opens the host's search, empties the values a former search left, fills the named parameters as the user types them and returns the rows found (number:lead:CAD carer).</summary>
     Private Shared Function Search(ParamArray values As String()) As String

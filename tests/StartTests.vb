@@ -1,7 +1,7 @@
 Imports GarlaRen
 Imports TORTERIO.PlugInLib
 
-''' <summary>J1–J3: the plug-in opens in the host window with its tree, filter and buttons by level.</summary>
+''' <summary>The plug-in opens in the host window with its tree, filter and buttons by level.</summary>
 Public Class StartTests
     Private Shared Function Projects(tree As TreeView) As List(Of String)
         Return TreeText(tree.Nodes).Where(Function(t) t.StartsWith("   ")).Select(Function(t) t.Trim()).ToList()

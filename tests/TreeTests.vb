@@ -1,6 +1,6 @@
 Imports GarlaRen
 
-''' <summary>J4–J8: the project tree's overview, drag and drop, import, navigation by session value and opening files.</summary>
+''' <summary>The project tree's overview, drag and drop, import, navigation by session value and opening files.</summary>
 Public Class TreeTests
     ''' <summary>Raises a control's event as the control itself does (its protected On… method).</summary>
     Private Shared Sub Raise(ctrl As Control, method As String, e As EventArgs)

@@ -1,4 +1,4 @@
--- Example data of a project's nodes (J18–J23): SAP rows of two years for the manually created
+-- Example data of a project's nodes: SAP rows of two years for the manually created
 -- project 1000003 (technically completed), the two reference quantities the program computes
 -- (110 net area from qrr_raum, 111 gross area from t_items_area) with the areas of property
 -- 100001, and the documents and plan data of project 1000001. The files sit in stubs/example

@@ -1,6 +1,5 @@
 Imports TORTERIO
 Imports TORTERIO.BLL
-Imports TORTERIO.PlugInLib
 
 Public Class ucProjektZuweisung
     Private m_ds As TORTERIO.XMLStructure.TORTERIODataSource
@@ -371,7 +370,7 @@ Public Class ucProjektZuweisung
                     End If
 
                     ' Guid.Empty is passed here. The rename path passes the row's GROUP_UID instead.
-                    BLL.FMProjektDigitaleBaustelle.SetOrUpdateProjectGroup(m_ds, PlugInManager.Instance.SecurityProvider.CurrentUser.ID, m_ProjektID, Guid.Empty, frm.m_GroupName)
+                    BLL.FMProjektDigitaleBaustelle.SetOrUpdateProjectGroup(m_ds, DRARALIOSecurityProvider.CurrentUser.ID, m_ProjektID, Guid.Empty, frm.m_GroupName)
 
                     LoadDatenGroups()
                 End If
@@ -394,7 +393,7 @@ Public Class ucProjektZuweisung
             End If
             ' After saving, the groups are loaded again so the grid matches the stored names: once
             ' the edit has ended, since rebinding the grid while it commits the cell commits again.
-            BLL.FMProjektDigitaleBaustelle.SetOrUpdateProjectGroup(m_ds, PlugInManager.Instance.SecurityProvider.CurrentUser.ID, m_ProjektID, dgZuweisungen.Rows(e.RowIndex).Cells("colGroupUID").Value, newGroupName)
+            BLL.FMProjektDigitaleBaustelle.SetOrUpdateProjectGroup(m_ds, DRARALIOSecurityProvider.CurrentUser.ID, m_ProjektID, dgZuweisungen.Rows(e.RowIndex).Cells("colGroupUID").Value, newGroupName)
             BeginInvoke(New MethodInvoker(AddressOf LoadDatenGroups))
         End If
     End Sub

@@ -118,12 +118,12 @@ Public Class ucProjektVorlagen
         cmdSave.Enabled = True
     End Sub
 
-    Private Sub cmbID1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbEbene1.SelectedIndexChanged
+    Private Sub cmbEbene1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbEbene1.SelectedIndexChanged
         LoadDaten()
         LoadComboID2()
     End Sub
 
-    Private Sub cmbID2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbEbene2.SelectedIndexChanged
+    Private Sub cmbEbene2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbEbene2.SelectedIndexChanged
         LoadDaten()
         LoadDG()
     End Sub

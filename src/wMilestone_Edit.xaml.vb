@@ -79,7 +79,7 @@ Public Class wMilestone_Edit
         ' Add any initialization after the InitializeComponent() call.
     End Sub
 
-    Private Sub wMileStones_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub wMilestone_Edit_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         Try
             ' Top-level milestones keep the disabled state from the XAML, so only the name,
             ' condition and description can be edited.

@@ -100,7 +100,7 @@ Public Class wMileStones
 
     End Sub
 
-    Private Sub EditMilestone(dokuUid As Guid, isSubMileStone As Boolean)
+    Private Sub EditMilestone(milestoneUid As Guid, isSubMileStone As Boolean)
 
         Try
 
@@ -108,11 +108,11 @@ Public Class wMileStones
 
             If isSubMileStone Then
 
-                drv = m_SubMilestones?.Cast(Of DataRowView).FirstOrDefault(Function(tDrv) dokuUid.Equals(tDrv("UID")))
+                drv = m_SubMilestones?.Cast(Of DataRowView).FirstOrDefault(Function(tDrv) milestoneUid.Equals(tDrv("UID")))
 
             Else
 
-                drv = m_Milestones?.Cast(Of DataRowView).FirstOrDefault(Function(tDrv) dokuUid.Equals(tDrv("UID")))
+                drv = m_Milestones?.Cast(Of DataRowView).FirstOrDefault(Function(tDrv) milestoneUid.Equals(tDrv("UID")))
 
             End If
 
@@ -297,7 +297,7 @@ Public Class wMileStones
     ''' the parameter or selection themselves. Field initialisers run inside the constructor
     ''' before InitializeComponent, so the commands exist when XAML binds to the properties.
     ''' </summary>
-    Private m_CommandEditMileStone As New DelegateCommand(Of Object)(AddressOf OnEditDoku, AddressOf OnCanEditDoku)
+    Private m_CommandEditMileStone As New DelegateCommand(Of Object)(AddressOf OnEditMileStone, AddressOf OnCanEditMileStone)
 
     Public ReadOnly Property CommandEditMileStone() As DelegateCommand(Of Object)
         Get
@@ -305,7 +305,7 @@ Public Class wMileStones
         End Get
     End Property
 
-    Private Sub OnEditDoku(param As Object)
+    Private Sub OnEditMileStone(param As Object)
 
         Try
 
@@ -325,7 +325,7 @@ Public Class wMileStones
 
     End Sub
 
-    Private Function OnCanEditDoku(param As Object) As Boolean
+    Private Function OnCanEditMileStone(param As Object) As Boolean
 
         Return True
 

@@ -33,10 +33,10 @@ Public Class ucKostenDef
                 ' combo stays unbound.
                 Struktur = row.Item("PSP_Element_Identifikation").ToString.Split("."c)
                 ' nrList keeps each project number once, in order of first appearance.
-                If Not nrList.Contains(Struktur(1).ToString) Then
+                If Not nrList.Contains(Struktur(1)) Then
                     Dim newRow As DataRow
                     newRow = dtNew.NewRow
-                    newRow("PSP_Element_Identifikation") = Struktur(1).ToString
+                    newRow("PSP_Element_Identifikation") = Struktur(1)
                     dtNew.Rows.Add(newRow)
                     nrList.Add(CStr(newRow("PSP_Element_Identifikation")))
                 End If
@@ -63,10 +63,10 @@ Public Class ucKostenDef
                 Struktur = row.Item("PSP_Element_Identifikation").ToString.Split("."c)
                 ' The third segment is ID1, so every row returned for the project needs at least
                 ' three segments.
-                If Not nrList.Contains(Struktur(2).ToString) Then
+                If Not nrList.Contains(Struktur(2)) Then
                     Dim newRow As DataRow
                     newRow = dtNew.NewRow
-                    newRow("PSP_Element_Identifikation") = Struktur(2).ToString
+                    newRow("PSP_Element_Identifikation") = Struktur(2)
                     dtNew.Rows.Add(newRow)
                     nrList.Add(CStr(newRow("PSP_Element_Identifikation")))
                 End If
@@ -104,10 +104,10 @@ Public Class ucKostenDef
                     Struktur = row.Item("PSP_Element_Identifikation").ToString.Split("."c)
                     ' Identifiers with only three segments have no ID2 part and are skipped.
                     If Struktur.Length > 3 Then
-                        If Not nrList.Contains(Struktur(3).ToString) Then
+                        If Not nrList.Contains(Struktur(3)) Then
                             Dim newRow As DataRow
                             newRow = dtNew.NewRow
-                            newRow("PSP_Element_Identifikation") = Struktur(3).ToString
+                            newRow("PSP_Element_Identifikation") = Struktur(3)
                             dtNew.Rows.Add(newRow)
                             nrList.Add(CStr(newRow("PSP_Element_Identifikation")))
                         End If
@@ -132,8 +132,8 @@ Public Class ucKostenDef
     Private Sub LoadProjektnrBez()
         Try
             ' An empty project number skips the lookup, and the previous description stays.
-            If Me.cmbProjektnr.Text.ToString <> String.Empty Then
-                Me.tbProjektbez.Text = Dblayer.GetPsp_BezByProjektnr(m_ds, Me.cmbProjektnr.Text.ToString)
+            If Me.cmbProjektnr.Text <> String.Empty Then
+                Me.tbProjektbez.Text = Dblayer.GetPsp_BezByProjektnr(m_ds, Me.cmbProjektnr.Text)
             End If
 
         Catch ex As Exception
@@ -143,7 +143,7 @@ Public Class ucKostenDef
 
     Private Sub LoadID1Bez()
         Try
-            Dim pspStr As String = Me.cmbProjektnr.Text.ToString & "." & Me.cmbID1.Text.ToString
+            Dim pspStr As String = Me.cmbProjektnr.Text & "." & Me.cmbID1.Text
 
             Me.tbID1Bez.Text = Dblayer.GetPsp_BezByProjektnr(m_ds, pspStr)
 
@@ -155,7 +155,7 @@ Public Class ucKostenDef
     Private Sub LoadID2Bez()
         Try
             ' The full path is built from the combo texts, so typed values are looked up as well.
-            Dim pspStr As String = Me.cmbProjektnr.Text.ToString & "." & Me.cmbID1.Text.ToString & "." & Me.cmbID2.Text.ToString
+            Dim pspStr As String = Me.cmbProjektnr.Text & "." & Me.cmbID1.Text & "." & Me.cmbID2.Text
 
             Me.tbID2Bez.Text = Dblayer.GetPsp_BezByProjektnr(m_ds, pspStr)
 

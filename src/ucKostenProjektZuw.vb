@@ -112,7 +112,7 @@ Public Class ucKostenProjektZuw
                 ' The project itself is stored only after at least one cost group was written;
                 ' with nothing ticked nothing is stored.
                 If erfolg Then
-                    FMProjektLayer.InsertProjektData(m_ds, DRARALIOSecurityProvider.CurrentUser.PNR, tbProjektnummer.Text, cmbLiegenschaft.SelectedValue, tbProjektbezeichnung.Text.ToString, 1, FMCommon.ToX14Date(Now))
+                    FMProjektLayer.InsertProjektData(m_ds, DRARALIOSecurityProvider.CurrentUser.PNR, tbProjektnummer.Text, cmbLiegenschaft.SelectedValue, tbProjektbezeichnung.Text, 1, FMCommon.ToX14Date(Now))
                     MsgBox("Anlegen erfolgreich", MsgBoxStyle.Information)
                 Else
                     MsgBox("Keine Kostengruppen ausgewählt." & vbNewLine & "Projekt wurde nicht angelegt.", MsgBoxStyle.Information)
@@ -132,25 +132,25 @@ Public Class ucKostenProjektZuw
         Try
             Dim Bed As Boolean = True
 
-            If tbProjektnummer.Text.ToString = String.Empty Then
+            If tbProjektnummer.Text = String.Empty Then
                 ErrorProvider1.SetError(tbProjektnummer, "Projektnummer muss ausgefüllt werden!")
                 Bed = False
             Else
                 ErrorProvider1.SetError(tbProjektnummer, "")
             End If
-            If tbProjektbezeichnung.Text.ToString = String.Empty Then
+            If tbProjektbezeichnung.Text = String.Empty Then
                 ErrorProvider1.SetError(tbProjektbezeichnung, "Projektbezeichnung muss ausgefüllt werden!")
                 Bed = False
             Else
                 ErrorProvider1.SetError(tbProjektbezeichnung, "")
             End If
-            If tbVerantwortlicher.Text.ToString = String.Empty Then
+            If tbVerantwortlicher.Text = String.Empty Then
                 ErrorProvider1.SetError(tbVerantwortlicher, "Verantwortlicher muss ausgewählt werden!")
                 Bed = False
             Else
                 ErrorProvider1.SetError(tbVerantwortlicher, "")
             End If
-            If tbGruppierung.Text.ToString = String.Empty Then
+            If tbGruppierung.Text = String.Empty Then
                 ErrorProvider1.SetError(tbGruppierung, "Gruppierung muss ausgefüllt werden!")
                 Bed = False
             Else

@@ -102,9 +102,9 @@ Public Class ucKostenProjektZuw
                         ' with "LH.1234567.300.310", then the same with "UH".
                         For i As Integer = 0 To projektebenen.Length - 1
                             Dim projekt As String = projektebenen(i) & "." & tbProjektnummer.Text
-                            Dim liegenschaft As String = projektebenen(i) & "." & ebene1
+                            Dim pspElement As String = projektebenen(i) & "." & ebene1
 
-                            FMProjektLayer.InsertSAPProjektData(m_ds, projekt, liegenschaft, ebene1bez, tbJahr.Value.ToString, vertreterid, tbGruppierung.Text, tbProjektbezeichnung.Text)
+                            FMProjektLayer.InsertSAPProjektData(m_ds, projekt, pspElement, ebene1bez, tbJahr.Value.ToString, vertreterid, tbGruppierung.Text, tbProjektbezeichnung.Text)
                         Next
 
                     End If

@@ -49,8 +49,7 @@ Public Class ucFirmenzuweisung
     End Sub
     Private Sub Loaddaten()
         Try
-            Dim dt As DataTable = Dblayer.GetZugewFirmenByProjektID(m_ds, m_ProjektID)
-            dgZuweisungen.DataSource = dt
+            dgZuweisungen.DataSource = Dblayer.GetZugewFirmenByProjektID(m_ds, m_ProjektID)
         Catch ex As Exception
             TORTERIO.LogHandler.ShowError(GetType(ucFirmenzuweisung), "Fehler beim Laden der Daten " & ex.Message, ex)
         End Try

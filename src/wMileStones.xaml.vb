@@ -1,6 +1,5 @@
 Imports TORTERIO.XMLStructure
 Imports System.Data
-Imports System.ComponentModel
 Imports System.Windows
 Imports System.Windows.Controls
 Imports TORTERIO.BLL

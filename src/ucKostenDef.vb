@@ -255,7 +255,7 @@ Public Class ucKostenDef
     Private Sub cmdIpaSelect_Click(sender As Object, e As EventArgs) Handles cmdIpaSelect.Click
         Dim selector As TORTERIO.BLL.Persons.PersonSelector
         Try
-            selector = New TORTERIO.BLL.Persons.PersonSelector(CStr(Me.tbVerantwortlicher.Tag), 1, Me.m_ds,
+            selector = New TORTERIO.BLL.Persons.PersonSelector(CStr(Me.tbVerantwortlicher.Tag), TORTERIO.BLL.Persons.PersonSelector.Berechtigung.Berechtigung_Projekt, Me.m_ds,
                                                             TORTERIO.BLL.Persons.PersonSelector.FormContent.PersonCollection,
                                                             TORTERIO.BLL.Persons.PersonSelector.FormInitialState.List,
                                                             TORTERIO.BLL.Persons.PersonSelector.ExternalActions.CustomButton,

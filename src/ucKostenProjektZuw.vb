@@ -173,7 +173,7 @@ Public Class ucKostenProjektZuw
     End Function
 
     Private Sub cmdIpaSelect_Click(sender As Object, e As EventArgs) Handles cmdIpaSelect.Click
-        Dim frm As New TORTERIO.BLL.Persons.PersonSelector(tbVerantwortlicher.Tag, 1, m_ds, TORTERIO.BLL.Persons.PersonSelector.FormContent.iPA, TORTERIO.BLL.Persons.PersonSelector.FormInitialState.Former, TORTERIO.BLL.Persons.PersonSelector.ExternalActions.SearchOnly, Nothing)
+        Dim frm As New TORTERIO.BLL.Persons.PersonSelector(tbVerantwortlicher.Tag, TORTERIO.BLL.Persons.PersonSelector.Berechtigung.Berechtigung_Projekt, m_ds, TORTERIO.BLL.Persons.PersonSelector.FormContent.iPA, TORTERIO.BLL.Persons.PersonSelector.FormInitialState.Former, TORTERIO.BLL.Persons.PersonSelector.ExternalActions.SearchOnly, Nothing)
         frm.ShowSelector(Nothing)
         ' Tag and Text change together, and only when the selector returned a selection, so
         ' closing it without one keeps the previous person.

@@ -244,7 +244,7 @@ Public Class ucProjektZuweisung
         DeleteAssign(BLL.FMProjektDigitaleBaustelle.ProjektMgmtAssignTypes.FMSProject, e.ColumnIndex, e.RowIndex, dgPlaene, "colFMSProjectID", "colDelete")
     End Sub
 
-    Private Sub dgAnsprechpersonen_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgAnsprechpartner.CellContentClick
+    Private Sub dgAnsprechpartner_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgAnsprechpartner.CellContentClick
         DeleteAssign(BLL.FMProjektDigitaleBaustelle.ProjektMgmtAssignTypes.Ansp, e.ColumnIndex, e.RowIndex, dgAnsprechpartner, "colAnspID", "colDelete")
     End Sub
 

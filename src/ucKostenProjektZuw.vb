@@ -102,9 +102,9 @@ Public Class ucKostenProjektZuw
                         ' with "LH.1234567.300.310", then the same with "UH".
                         For i As Integer = 0 To projektebenen.Length - 1
                             Dim projekt As String = projektebenen(i) & "." & tbProjektnummer.Text
-                            Dim liegenschaft As String = projektebenen(i) & "." & ebene1
+                            Dim pspElement As String = projektebenen(i) & "." & ebene1
 
-                            FMProjektLayer.InsertSAPProjektData(m_ds, projekt, liegenschaft, ebene1bez, tbJahr.Value.ToString, vertreterid, tbGruppierung.Text, tbProjektbezeichnung.Text)
+                            FMProjektLayer.InsertSAPProjektData(m_ds, projekt, pspElement, ebene1bez, tbJahr.Value.ToString, vertreterid, tbGruppierung.Text, tbProjektbezeichnung.Text)
                         Next
 
                     End If
@@ -112,7 +112,7 @@ Public Class ucKostenProjektZuw
                 ' The project itself is stored only after at least one cost group was written;
                 ' with nothing ticked nothing is stored.
                 If erfolg Then
-                    FMProjektLayer.InsertProjektData(m_ds, DRARALIOSecurityProvider.CurrentUser.PNR, tbProjektnummer.Text, cmbLiegenschaft.SelectedValue, tbProjektbezeichnung.Text.ToString, 1, FMCommon.ToX14Date(Now))
+                    FMProjektLayer.InsertProjektData(m_ds, DRARALIOSecurityProvider.CurrentUser.PNR, tbProjektnummer.Text, cmbLiegenschaft.SelectedValue, tbProjektbezeichnung.Text, 1, FMCommon.ToX14Date(Now))
                     MsgBox("Anlegen erfolgreich", MsgBoxStyle.Information)
                 Else
                     MsgBox("Keine Kostengruppen ausgewählt." & vbNewLine & "Projekt wurde nicht angelegt.", MsgBoxStyle.Information)
@@ -132,25 +132,25 @@ Public Class ucKostenProjektZuw
         Try
             Dim Bed As Boolean = True
 
-            If tbProjektnummer.Text.ToString = String.Empty Then
+            If tbProjektnummer.Text = String.Empty Then
                 ErrorProvider1.SetError(tbProjektnummer, "Projektnummer muss ausgefüllt werden!")
                 Bed = False
             Else
                 ErrorProvider1.SetError(tbProjektnummer, "")
             End If
-            If tbProjektbezeichnung.Text.ToString = String.Empty Then
+            If tbProjektbezeichnung.Text = String.Empty Then
                 ErrorProvider1.SetError(tbProjektbezeichnung, "Projektbezeichnung muss ausgefüllt werden!")
                 Bed = False
             Else
                 ErrorProvider1.SetError(tbProjektbezeichnung, "")
             End If
-            If tbVerantwortlicher.Text.ToString = String.Empty Then
+            If tbVerantwortlicher.Text = String.Empty Then
                 ErrorProvider1.SetError(tbVerantwortlicher, "Verantwortlicher muss ausgewählt werden!")
                 Bed = False
             Else
                 ErrorProvider1.SetError(tbVerantwortlicher, "")
             End If
-            If tbGruppierung.Text.ToString = String.Empty Then
+            If tbGruppierung.Text = String.Empty Then
                 ErrorProvider1.SetError(tbGruppierung, "Gruppierung muss ausgefüllt werden!")
                 Bed = False
             Else
@@ -173,7 +173,7 @@ Public Class ucKostenProjektZuw
     End Function
 
     Private Sub cmdIpaSelect_Click(sender As Object, e As EventArgs) Handles cmdIpaSelect.Click
-        Dim frm As New TORTERIO.BLL.Persons.PersonSelector(tbVerantwortlicher.Tag, 1, m_ds, TORTERIO.BLL.Persons.PersonSelector.FormContent.iPA, TORTERIO.BLL.Persons.PersonSelector.FormInitialState.Former, TORTERIO.BLL.Persons.PersonSelector.ExternalActions.SearchOnly, Nothing)
+        Dim frm As New TORTERIO.BLL.Persons.PersonSelector(tbVerantwortlicher.Tag, TORTERIO.BLL.Persons.PersonSelector.Berechtigung.Berechtigung_Projekt, m_ds, TORTERIO.BLL.Persons.PersonSelector.FormContent.iPA, TORTERIO.BLL.Persons.PersonSelector.FormInitialState.Former, TORTERIO.BLL.Persons.PersonSelector.ExternalActions.SearchOnly, Nothing)
         frm.ShowSelector(Nothing)
         ' Tag and Text change together, and only when the selector returned a selection, so
         ' closing it without one keeps the previous person.

@@ -1,6 +1,5 @@
 Imports TORTERIO.XMLStructure
 Imports System.Data
-Imports System.ComponentModel
 Imports System.Windows
 Imports System.Windows.Controls
 Imports TORTERIO.BLL
@@ -100,7 +99,7 @@ Public Class wMileStones
 
     End Sub
 
-    Private Sub EditMilestone(dokuUid As Guid, isSubMileStone As Boolean)
+    Private Sub EditMilestone(milestoneUid As Guid, isSubMileStone As Boolean)
 
         Try
 
@@ -108,11 +107,11 @@ Public Class wMileStones
 
             If isSubMileStone Then
 
-                drv = m_SubMilestones?.Cast(Of DataRowView).FirstOrDefault(Function(tDrv) dokuUid.Equals(tDrv("UID")))
+                drv = m_SubMilestones?.Cast(Of DataRowView).FirstOrDefault(Function(tDrv) milestoneUid.Equals(tDrv("UID")))
 
             Else
 
-                drv = m_Milestones?.Cast(Of DataRowView).FirstOrDefault(Function(tDrv) dokuUid.Equals(tDrv("UID")))
+                drv = m_Milestones?.Cast(Of DataRowView).FirstOrDefault(Function(tDrv) milestoneUid.Equals(tDrv("UID")))
 
             End If
 
@@ -297,7 +296,7 @@ Public Class wMileStones
     ''' the parameter or selection themselves. Field initialisers run inside the constructor
     ''' before InitializeComponent, so the commands exist when XAML binds to the properties.
     ''' </summary>
-    Private m_CommandEditMileStone As New DelegateCommand(Of Object)(AddressOf OnEditDoku, AddressOf OnCanEditDoku)
+    Private m_CommandEditMileStone As New DelegateCommand(Of Object)(AddressOf OnEditMileStone, AddressOf OnCanEditMileStone)
 
     Public ReadOnly Property CommandEditMileStone() As DelegateCommand(Of Object)
         Get
@@ -305,7 +304,7 @@ Public Class wMileStones
         End Get
     End Property
 
-    Private Sub OnEditDoku(param As Object)
+    Private Sub OnEditMileStone(param As Object)
 
         Try
 
@@ -325,7 +324,7 @@ Public Class wMileStones
 
     End Sub
 
-    Private Function OnCanEditDoku(param As Object) As Boolean
+    Private Function OnCanEditMileStone(param As Object) As Boolean
 
         Return True
 

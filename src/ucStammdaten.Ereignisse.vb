@@ -373,7 +373,7 @@ Partial Public Class ucStammdaten
 
     ''' <summary>
     ''' The Tag is a re-entrancy guard. Setting tbJahr.Value below raises ValueChanged again, and
-    ''' that nested call finds Tag set and does nothing. loaddaten2 runs once per outer change,
+    ''' that nested call finds Tag set and does nothing. DatenNeuLaden runs once per outer change,
     ''' after Tag is cleared.
     ''' </summary>
     Private Sub tbJahr_ValueChanged(sender As Object, e As System.EventArgs)
@@ -406,7 +406,7 @@ Partial Public Class ucStammdaten
                     End If
                 End If
                 tbJahr.Tag = Nothing
-                loaddaten2()
+                DatenNeuLaden()
             End If
         Catch ex As Exception
 

@@ -8,7 +8,7 @@ Imports TORTERIO.BLL.Persons
 Partial Public Class ucStammdaten
     Inherits System.Windows.Forms.UserControl
 
-    Private Sub loaddaten2()
+    Private Sub DatenNeuLaden()
         Loaddaten("")
     End Sub
 

@@ -12,7 +12,7 @@ Partial Public Class ucStammdaten
     ''' One handler serves all modes and branches on m_Mode. Column names decide which rule applies
     ''' to each cell.
     ''' </summary>
-    Private Sub dgStamm_CellCellFormatting(sender As Object, e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgStamm.CellFormatting
+    Private Sub dgStamm_CellFormatting(sender As Object, e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgStamm.CellFormatting
         Try
             If dgStamm.Columns(e.ColumnIndex).Name = "colDurchschnitt" Then
                 e.Value = FormatNumber(e.Value, 3)
@@ -497,13 +497,13 @@ Partial Public Class ucStammdaten
     End Sub
 
 #Region "Suchfilter"
-    Private Sub tbSearch_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtFilter.KeyDown
+    Private Sub txtFilter_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtFilter.KeyDown
         txtFilter.ForeColor = Color.Black
         m_lastKeytime = Now
     End Sub
 
     ''' <summary>
-    ''' Filters only after typing pauses. Each key press in tbSearch_KeyDown resets m_lastKeytime.
+    ''' Filters only after typing pauses. Each key press in txtFilter_KeyDown resets m_lastKeytime.
     ''' Clearing it before FillList makes the filter run once per pause.
     ''' </summary>
     Private Sub OnTimer(sender As Object, e As System.EventArgs)

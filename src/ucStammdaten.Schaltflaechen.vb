@@ -454,7 +454,7 @@ Partial Public Class ucStammdaten
         End Try
     End Sub
 
-    Private Sub cmdAbschließenBestand_Click(sender As Object, e As EventArgs) Handles cmdAbschliessenBestand.Click
+    Private Sub cmdAbschliessenBestand_Click(sender As Object, e As EventArgs) Handles cmdAbschliessenBestand.Click
         Try
             ' The current user's PNR is stored as the one who closed the reconciliation.
             Dblayer.UpdatePlandatenBestand(m_datasource, CStr(m_projektID), m_pnr)

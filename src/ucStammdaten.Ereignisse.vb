@@ -339,10 +339,10 @@ Partial Public Class ucStammdaten
     Private Sub tbTextbox1_TextChanged(sender As Object, e As System.EventArgs) Handles tbTextbox1.TextChanged
         If m_Mode = PMMain.ModeEnum.Indexverwaltung OrElse
             m_Mode = PMMain.ModeEnum.IndexGrunddaten Then
-            If tbTextbox1.Text.ToString().Contains(".") Then
+            If tbTextbox1.Text.Contains(".") Then
                 ' The dot is replaced by the decimal comma. Setting Text raises TextChanged once
                 ' more, and that second pass finds no dot.
-                tbTextbox1.Text = tbTextbox1.Text.ToString.Replace(".", ",")
+                tbTextbox1.Text = tbTextbox1.Text.Replace(".", ",")
             End If
         ElseIf m_Mode = PMMain.ModeEnum.Kostenuebersicht Then
             ' Any text change in this mode enables saving and closing.
@@ -353,8 +353,8 @@ Partial Public Class ucStammdaten
 
     Private Sub tbTextbox2_TextChanged(sender As Object, e As System.EventArgs) Handles tbTextbox2.TextChanged
         If m_Mode = PMMain.ModeEnum.Bezugsgroessen Then
-            If tbTextbox2.Text.ToString().Contains(".") Then
-                tbTextbox2.Text = tbTextbox2.Text.ToString.Replace(".", ",")
+            If tbTextbox2.Text.Contains(".") Then
+                tbTextbox2.Text = tbTextbox2.Text.Replace(".", ",")
             End If
         End If
     End Sub

@@ -156,26 +156,18 @@ Partial Public Class ucStammdaten
                 cmdSchnelleUebersicht.Visible = True
                 lbTextbox1.Text = "Geschätzte Kosten"
                 lbTextbox2.Text = "Tatsächliche Kosten"
-                Dim lbTextboxTemp As New Label
-                lbTextboxTemp = lbTextbox1
                 ' The TextChanged handler is attached only in this mode. The other modes do not
                 ' react to edits of tbTextbox1 through it.
                 AddHandler tbTextbox1.TextChanged, AddressOf tbTextbox1_TextChanged
                 ' Adding a control that already has a parent to another Controls collection moves
                 ' it. These calls re-parent the existing label and text box pairs into
                 ' FlowLayoutPanel1 in this order.
-                FlowLayoutPanel1.Controls.Add(lbTextboxTemp)
-                Dim tbTextboxTemp As New TextBox
-                tbTextboxTemp = tbTextbox1
-                FlowLayoutPanel1.Controls.Add(tbTextboxTemp)
-                Dim lbTextboxTemp2 As New Label
-                lbTextboxTemp2 = lbTextbox2
-                FlowLayoutPanel1.Controls.Add(lbTextboxTemp2)
-                Dim tbTextboxTemp2 As New TextBox
-                tbTextboxTemp2 = tbTextbox2
+                FlowLayoutPanel1.Controls.Add(lbTextbox1)
+                FlowLayoutPanel1.Controls.Add(tbTextbox1)
+                FlowLayoutPanel1.Controls.Add(lbTextbox2)
                 ' The second value is displayed, not entered.
-                tbTextboxTemp2.ReadOnly = True
-                FlowLayoutPanel1.Controls.Add(tbTextboxTemp2)
+                tbTextbox2.ReadOnly = True
+                FlowLayoutPanel1.Controls.Add(tbTextbox2)
 
             ElseIf m_Mode = PMMain.ModeEnum.Dokumente Then
                 lbUeberschrift.Text = "Übersicht der Dokumente"

@@ -110,7 +110,6 @@ Partial Public Class ucStammdaten
     Private Sub cmdSchnelleUebersicht_Click(sender As Object, e As EventArgs) Handles cmdSchnelleUebersicht.Click
         Try
             Dim rkvIDs As String() = {"000000-000-000"}
-            Dim paramRKVID As String = ""
 
             Dim reportPath As String = PlugInManager.ReportsPath
 
@@ -142,8 +141,6 @@ Partial Public Class ucStammdaten
 
                 rep.SQLParameters.Add("@startyear", 1982)
                 rep.SQLParameters.Add("@endyear", 2015)
-
-                paramRKVID = paramRKVID.TrimEnd(","c)
 
                 rep.SelectedReport = "Baukostenindex"
                 rep.SelectReportEnabled = False

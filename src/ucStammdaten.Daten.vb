@@ -196,8 +196,7 @@ Partial Public Class ucStammdaten
                         ' The second row is also imported as a project line. It is then imported
                         ' again below as itself, because no sum was added for it.
                         If (i = 1) Then 'UH
-                            Dim nrow = dtOriginal.NewRow()
-                            nrow = dt.Rows(i)
+                            Dim nrow = dt.Rows(i)
                             nrow("unterscheidung") = "UH"
                             nrow("anzeige_tiefe") = "PRO " & nrow("projektdefinition") & " " & nrow("projektbezeichnung")
                             dtSorted.ImportRow(nrow)
@@ -208,8 +207,7 @@ Partial Public Class ucStammdaten
                             ' next row, so it throws and lands in the Catch.
                             dr("budget") = dt.Rows(i + 1)("schaetzkosten")
                             dtSorted.ImportRow(dr)
-                            Dim nrow = dtOriginal.NewRow()
-                            nrow = dt.Rows(i + 1)
+                            Dim nrow = dt.Rows(i + 1)
                             nrow("unterscheidung") = "LH"
                             nrow("anzeige_tiefe") = "PRO " & nrow("projektdefinition") & " " & nrow("projektbezeichnung")
                             dtSorted.ImportRow(nrow)
@@ -219,8 +217,7 @@ Partial Public Class ucStammdaten
                             dr("anzeige_tiefe") = "Summe LIG und GBM-Projekte   bud.wirksame Summe"
                             dr("budget") = dt.Rows(i + 1)("schaetzkosten")
                             dtSorted.ImportRow(dr)
-                            Dim nrow = dtOriginal.NewRow()
-                            nrow = dt.Rows(i + 1)
+                            Dim nrow = dt.Rows(i + 1)
                             nrow("unterscheidung") = "Ges"
                             nrow("anzeige_tiefe") = "PRO " & nrow("projektdefinition") & " " & nrow("projektbezeichnung")
                             dtSorted.ImportRow(nrow)
@@ -239,8 +236,7 @@ Partial Public Class ucStammdaten
                         End If
 
                         If (i = 1) Then 'UH
-                            Dim nrow = dtOriginal.NewRow()
-                            nrow = dt.Rows(i)
+                            Dim nrow = dt.Rows(i)
                             nrow("unterscheidung") = "AlleUH"
                             nrow("anzeige_tiefe") = "PRO " & nrow("projektdefinition") & " " & nrow("projektbezeichnung")
                             dtSorted.ImportRow(nrow)
@@ -250,8 +246,7 @@ Partial Public Class ucStammdaten
                             dr("anzeige_tiefe") = "GBM-Projekte Gesamt      bud.wirksame Summe"
                             dr("budget") = dt.Rows(i + 1)("schaetzkosten")
                             dtSorted.ImportRow(dr)
-                            Dim nrow = dtOriginal.NewRow()
-                            nrow = dt.Rows(i + 1)
+                            Dim nrow = dt.Rows(i + 1)
                             nrow("unterscheidung") = "AlleLH"
                             nrow("anzeige_tiefe") = "PRO " & nrow("projektdefinition") & " " & nrow("projektbezeichnung")
                             dtSorted.ImportRow(nrow)
@@ -261,8 +256,7 @@ Partial Public Class ucStammdaten
                             dr("anzeige_tiefe") = "Summe LIG und GBM-Projekte Gesamt      bud.wirksame Summe"
                             dr("budget") = dt.Rows(i + 1)("schaetzkosten")
                             dtSorted.ImportRow(dr)
-                            Dim nrow = dtOriginal.NewRow()
-                            nrow = dt.Rows(i + 1)
+                            Dim nrow = dt.Rows(i + 1)
                             nrow("unterscheidung") = "AlleGes"
                             nrow("anzeige_tiefe") = "PRO " & nrow("projektdefinition") & " " & nrow("projektbezeichnung")
                             dtSorted.ImportRow(nrow)

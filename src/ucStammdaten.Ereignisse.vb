@@ -1,8 +1,4 @@
-Imports System.Data.OleDb
-Imports System.Data
 Imports GarlaRen.Dblayer
-Imports Microsoft.VisualBasic.Logging
-Imports Microsoft.VisualBasic
 
 Partial Public Class ucStammdaten
     Inherits System.Windows.Forms.UserControl

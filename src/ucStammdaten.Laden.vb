@@ -2,7 +2,6 @@ Imports GarlaRen.PMMain
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.XMLStructure
 Imports TORTERIO.RKVView.CommonUIControls.Tools
-Imports System.Windows.Forms
 
 Partial Public Class ucStammdaten
     Inherits System.Windows.Forms.UserControl

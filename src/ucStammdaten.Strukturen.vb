@@ -1,6 +1,4 @@
-Imports System.Data.OleDb
 Imports TORTERIO.RKVView.CommonUIControls
-Imports System.Windows.Forms
 
 Partial Public Class ucStammdaten
     Inherits System.Windows.Forms.UserControl

@@ -1,9 +1,7 @@
 Imports TORTERIO.XMLStructure
 Imports TORTERIO.Forms
 Imports TORTERIO.Wpf
-Imports System.Windows
 Imports TORTERIO.Wpf.Controls.Controls
-Imports System.Windows.Controls.Primitives
 Imports TORTERIO.Plugin.Common
 Imports TORTERIO.Widgets
 Imports TORTERIO.Localization

@@ -1,8 +1,4 @@
-Imports System.Data.OleDb
-Imports System.Data
 Imports GarlaRen.Dblayer
-Imports Microsoft.VisualBasic.Logging
-Imports Microsoft.VisualBasic
 
 Partial Public Class ucStammdaten
     Inherits System.Windows.Forms.UserControl
@@ -12,7 +8,7 @@ Partial Public Class ucStammdaten
     ''' One handler serves all modes and branches on m_Mode. Column names decide which rule applies
     ''' to each cell.
     ''' </summary>
-    Private Sub dgStamm_CellCellFormatting(sender As Object, e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgStamm.CellFormatting
+    Private Sub dgStamm_CellFormatting(sender As Object, e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles dgStamm.CellFormatting
         Try
             If dgStamm.Columns(e.ColumnIndex).Name = "colDurchschnitt" Then
                 e.Value = FormatNumber(e.Value, 3)
@@ -339,10 +335,10 @@ Partial Public Class ucStammdaten
     Private Sub tbTextbox1_TextChanged(sender As Object, e As System.EventArgs) Handles tbTextbox1.TextChanged
         If m_Mode = PMMain.ModeEnum.Indexverwaltung OrElse
             m_Mode = PMMain.ModeEnum.IndexGrunddaten Then
-            If tbTextbox1.Text.ToString().Contains(".") Then
+            If tbTextbox1.Text.Contains(".") Then
                 ' The dot is replaced by the decimal comma. Setting Text raises TextChanged once
                 ' more, and that second pass finds no dot.
-                tbTextbox1.Text = tbTextbox1.Text.ToString.Replace(".", ",")
+                tbTextbox1.Text = tbTextbox1.Text.Replace(".", ",")
             End If
         ElseIf m_Mode = PMMain.ModeEnum.Kostenuebersicht Then
             ' Any text change in this mode enables saving and closing.
@@ -353,8 +349,8 @@ Partial Public Class ucStammdaten
 
     Private Sub tbTextbox2_TextChanged(sender As Object, e As System.EventArgs) Handles tbTextbox2.TextChanged
         If m_Mode = PMMain.ModeEnum.Bezugsgroessen Then
-            If tbTextbox2.Text.ToString().Contains(".") Then
-                tbTextbox2.Text = tbTextbox2.Text.ToString.Replace(".", ",")
+            If tbTextbox2.Text.Contains(".") Then
+                tbTextbox2.Text = tbTextbox2.Text.Replace(".", ",")
             End If
         End If
     End Sub
@@ -373,7 +369,7 @@ Partial Public Class ucStammdaten
 
     ''' <summary>
     ''' The Tag is a re-entrancy guard. Setting tbJahr.Value below raises ValueChanged again, and
-    ''' that nested call finds Tag set and does nothing. loaddaten2 runs once per outer change,
+    ''' that nested call finds Tag set and does nothing. DatenNeuLaden runs once per outer change,
     ''' after Tag is cleared.
     ''' </summary>
     Private Sub tbJahr_ValueChanged(sender As Object, e As System.EventArgs)
@@ -406,7 +402,7 @@ Partial Public Class ucStammdaten
                     End If
                 End If
                 tbJahr.Tag = Nothing
-                loaddaten2()
+                DatenNeuLaden()
             End If
         Catch ex As Exception
 
@@ -497,13 +493,13 @@ Partial Public Class ucStammdaten
     End Sub
 
 #Region "Suchfilter"
-    Private Sub tbSearch_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtFilter.KeyDown
+    Private Sub txtFilter_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtFilter.KeyDown
         txtFilter.ForeColor = Color.Black
         m_lastKeytime = Now
     End Sub
 
     ''' <summary>
-    ''' Filters only after typing pauses. Each key press in tbSearch_KeyDown resets m_lastKeytime.
+    ''' Filters only after typing pauses. Each key press in txtFilter_KeyDown resets m_lastKeytime.
     ''' Clearing it before FillList makes the filter run once per pause.
     ''' </summary>
     Private Sub OnTimer(sender As Object, e As System.EventArgs)

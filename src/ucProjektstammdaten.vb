@@ -395,7 +395,7 @@ Public Class ucProjektstammdaten
         Try
             ' The current Tag is passed in, so it must not be Nothing. LoadProjektdaten sets it to
             ' "" when no project data exists.
-            Dim selector As New PersonSelector(tbProjektleiter.Tag.ToString, 1, m_ds, PersonSelector.FormContent.OnlyPersona, PersonSelector.FormInitialState.Maximized, PersonSelector.ExternalActions.NoDataGrid, Nothing)
+            Dim selector As New PersonSelector(tbProjektleiter.Tag.ToString, PersonSelector.Berechtigung.Berechtigung_Projekt, m_ds, PersonSelector.FormContent.OnlyPersona, PersonSelector.FormInitialState.Maximized, PersonSelector.ExternalActions.NoDataGrid, Nothing)
             selector.ShowSelector(Nothing)
 
             ' Semicolons are removed from PNRs, so Tag holds the bare value that cmdSave_Click

@@ -159,7 +159,7 @@ Public Class ucBaubeschreibung
                     ' The comparison includes the leading space of " TABG". m_Status_bo stays True
                     ' only if every row holds exactly that value. OrElse keeps DBNull rows out of
                     ' the comparison.
-                    If IsDBNull(tempDR("systemstatus")) OrElse tempDR("systemstatus") <> " TABG" Then
+                    If IsDBNull(tempDR("systemstatus")) OrElse tempDR("systemstatus") <> PMMain.TechnischAbgeschlossen Then
                         m_Status_bo = False
                     End If
 
@@ -430,7 +430,7 @@ Public Class ucBaubeschreibung
                             If m_Status_bo Then
                                 Dblayer.UpdateProjektStatus(m_ds, m_ProjektNr, "FREI")
                             Else
-                                Dblayer.UpdateProjektStatus(m_ds, m_ProjektNr, " TABG")
+                                Dblayer.UpdateProjektStatus(m_ds, m_ProjektNr, PMMain.TechnischAbgeschlossen)
                             End If
                             cmdStatus.Tag = Nothing
                         End If
@@ -521,7 +521,7 @@ Public Class ucBaubeschreibung
             If m_Status_bo Then
                 cmdStatus.Tag = "Frei"
             Else
-                cmdStatus.Tag = " TABG"
+                cmdStatus.Tag = PMMain.TechnischAbgeschlossen
             End If
 
             If m_SecPolicy.AllowWrite Then

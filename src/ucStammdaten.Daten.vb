@@ -99,7 +99,7 @@ Partial Public Class ucStammdaten
                 For Each dr As DataRow In drTechAbg.Rows
                     ' The comparison value includes the leading space. The flag is only ever
                     ' cleared here, never set back to True.
-                    If (dr("systemstatus") <> " TABG") Then
+                    If (dr("systemstatus") <> PMMain.TechnischAbgeschlossen) Then
                         m_technischAbgeschlossen = False
                     End If
                 Next

@@ -1,7 +1,6 @@
 Option Explicit On
 Option Strict Off
 Imports TORTERIO.XMLStructure
-Imports System.Windows.Forms
 Public Class AnsprechpersonAuswahl
     Private m_ds As TORTERIODataSource
     Private m_dt As DataTable

@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Grid column whose cells are edited with a DateTimePicker through CalendarCell.
 ''' </summary>

@@ -1,4 +1,3 @@
-Imports System.Windows.Forms
 Imports ISH.XMLStructure
 Imports ISH.ISH2DEngine
 Imports TORTERIO.PlugInLib

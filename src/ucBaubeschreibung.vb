@@ -1,4 +1,3 @@
-Imports System.Windows.Forms
 Imports TORTERIO.XMLStructure
 Imports TORTERIO.BLL
 Imports TORTERIO.BLL.Persons

@@ -1,5 +1,4 @@
 Imports TORTERIO.XMLStructure
-Imports System.Data
 Imports System.Windows
 Imports System.Windows.Controls
 Imports TORTERIO.BLL

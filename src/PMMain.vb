@@ -244,10 +244,10 @@ Public Class PMMain
             ' The project-creation nodes depend on read access under the "Rechnungsverwaltung"
             ' policy, not on this plug-in's policy.
             If (m_SecPolicyRechnung.AllowRead = True) Then
-                AddNode(40, 1, 4, "Def. Kosteneingabe")
-                AddNode(41, 1, 4, "Projekt anlegen")
-                AddNode(42, 1, 4, "Projektvorlagen") 'Bug 809 Testphase 5
-                AddNode(43, 1, 4, "Projektstammdaten") 'Bug 809 Testphase 5
+                AddNode(ModeEnum.Kosteneingabe, 1, 4, "Def. Kosteneingabe")
+                AddNode(ModeEnum.Projektzuweisung, 1, 4, "Projekt anlegen")
+                AddNode(ModeEnum.ProjektVorlagen, 1, 4, "Projektvorlagen") 'Bug 809 Testphase 5
+                AddNode(ModeEnum.ProjektStammdaten, 1, 4, "Projektstammdaten") 'Bug 809 Testphase 5
             End If
 
         Catch ex As Exception
@@ -389,32 +389,28 @@ Public Class PMMain
                         baubeschreibung.Dock = DockStyle.Fill
 
                     ElseIf e.Node.Text = "Bezugsgrößen" Then
-                        Dim mode As ModeEnum = ModeEnum.Bezugsgroessen
-                        Dim stammdaten As New ucStammdaten(m_datasource, m_pluginmanager, mode, dt, kat, projektid) 'Projektid übergeben
+                        Dim stammdaten As New ucStammdaten(m_datasource, m_pluginmanager, ModeEnum.Bezugsgroessen, dt, kat, projektid) 'Projektid übergeben
                         splMain.Panel2.Controls.Clear()
                         splMain.Panel2.Controls.Add(stammdaten)
                         splMain.Panel2.Visible = True
                         stammdaten.Dock = DockStyle.Fill
 
                     ElseIf e.Node.Text = "Dokumente" Then
-                        Dim mode As ModeEnum = ModeEnum.Dokumente
-                        Dim stammdaten As New ucStammdaten(m_datasource, m_pluginmanager, mode, dt, kat, projektid) 'Projektid übergeben
+                        Dim stammdaten As New ucStammdaten(m_datasource, m_pluginmanager, ModeEnum.Dokumente, dt, kat, projektid) 'Projektid übergeben
                         splMain.Panel2.Controls.Clear()
                         splMain.Panel2.Controls.Add(stammdaten)
                         splMain.Panel2.Visible = True
                         stammdaten.Dock = DockStyle.Fill
 
                     ElseIf e.Node.Text = "Kostenübersicht" Then
-                        Dim mode As ModeEnum = ModeEnum.Kostenuebersicht
-                        Dim stammdaten As New ucStammdaten(m_datasource, m_pluginmanager, mode, dt, kat, projektid) 'Projektid übergeben
+                        Dim stammdaten As New ucStammdaten(m_datasource, m_pluginmanager, ModeEnum.Kostenuebersicht, dt, kat, projektid) 'Projektid übergeben
                         splMain.Panel2.Controls.Clear()
                         splMain.Panel2.Controls.Add(stammdaten)
                         splMain.Panel2.Visible = True
                         stammdaten.Dock = DockStyle.Fill
 
                     ElseIf e.Node.Text = "Plandaten" Then 'Subnode Plandaten ausgewählt
-                        Dim mode As ModeEnum = ModeEnum.Plandaten
-                        Dim stammdaten As New ucStammdaten(m_datasource, m_pluginmanager, mode, dt, kat, projektid) 'Projektid übergeben
+                        Dim stammdaten As New ucStammdaten(m_datasource, m_pluginmanager, ModeEnum.Plandaten, dt, kat, projektid) 'Projektid übergeben
                         splMain.Panel2.Controls.Clear()
                         splMain.Panel2.Controls.Add(stammdaten)
                         splMain.Panel2.Visible = True
@@ -455,8 +451,7 @@ Public Class PMMain
                         End If
 
                     ElseIf e.Node.Text = "Projektsabwicklung" Then
-                        Dim mode As ModeEnum = ModeEnum.Projektsabwicklung
-                        Dim stammdaten As New ucStammdaten(m_datasource, m_pluginmanager, mode, dt, kat, projektid) 'Projektid übergeben
+                        Dim stammdaten As New ucStammdaten(m_datasource, m_pluginmanager, ModeEnum.Projektsabwicklung, dt, kat, projektid) 'Projektid übergeben
                         splMain.Panel2.Controls.Clear()
                         splMain.Panel2.Controls.Add(stammdaten)
                         splMain.Panel2.Visible = True
@@ -578,8 +573,7 @@ Public Class PMMain
                     stammdaten.Dock = DockStyle.Fill
 
                 ElseIf e.Node.Text = "Bezugsgrößenverwaltung" Then 'Bug 1169
-                    Dim mode As ModeEnum = ModeEnum.Bezugsgroessen
-                    Dim stammdaten As New ucStammdaten(m_datasource, m_pluginmanager, mode, dt, "ka", 0)
+                    Dim stammdaten As New ucStammdaten(m_datasource, m_pluginmanager, ModeEnum.Bezugsgroessen, dt, "ka", 0)
                     splMain.Panel2.Controls.Clear()
                     splMain.Panel2.Controls.Add(stammdaten)
                     splMain.Panel2.Visible = True

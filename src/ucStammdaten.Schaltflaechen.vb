@@ -37,7 +37,7 @@ Partial Public Class ucStammdaten
                         ' "0001234". If more than seven characters remain, New String gets a
                         ' negative count and throws, and the empty Catch ends the method before
                         ' any button is set.
-                        projektVeranwortung = CType(dr.Item("veranw_pnr").ToString.Substring(0, dr.Item("veranw_pnr").ToString.Length - 1), String)
+                        projektVeranwortung = dr.Item("veranw_pnr").ToString.Substring(0, dr.Item("veranw_pnr").ToString.Length - 1)
                         projektVeranwortung = New String("0"c, 7 - projektVeranwortung.Length) & projektVeranwortung
                     End If
                 End If
